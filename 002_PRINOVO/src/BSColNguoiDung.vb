@@ -100,7 +100,7 @@ Public Class BSColNguoiDung
             Dim mShowPassword As String = IIf(Not IsDBNull(mRow(2)), mRow(2), "")
             Dim mShowDescription As String = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
             Dim bSymmCrypto As New BSSymmCrypto
-            bSymmCrypto.SymmetricProviderType = BSSymmCrypto.SymmProvEnum.DES
+            bSymmCrypto.Provider = BSSymmCrypto.SymmProvEnum.DES
             If (mvarIsCrytoUserName) Then
                 mObj.UserName = bSymmCrypto.Decrypting(mShowUserName, "856N0")
                 mObj.Description = bSymmCrypto.Decrypting(mShowDescription, "856N0")
@@ -141,7 +141,7 @@ Public Class BSColNguoiDung
             Dim mShowPassword As String = IIf(Not IsDBNull(mRow(2)), mRow(2), "")
             Dim mShowDescription As String = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
             Dim bSymmCrypto As New BSSymmCrypto
-            bSymmCrypto.SymmetricProviderType = BSSymmCrypto.SymmProvEnum.DES
+            bSymmCrypto.Provider = BSSymmCrypto.SymmProvEnum.DES
             If (mvarIsCrytoUserName) Then
                 mObj.UserName = bSymmCrypto.Decrypting(mShowUserName, "856N0")
                 mObj.Description = bSymmCrypto.Decrypting(mShowDescription, "856N0")

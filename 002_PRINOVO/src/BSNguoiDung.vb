@@ -27,6 +27,8 @@ Public Class BSNguoiDung
     Public Enum TypeStatusControls
         ShowOnly
         ChangePassword
+        ' Showing a user leaves its password read-only.
+        [ReadOnly] = ShowOnly
     End Enum
 
     Public Property CheckCode() As String

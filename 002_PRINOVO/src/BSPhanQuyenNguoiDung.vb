@@ -8,6 +8,7 @@ Public Class BSPhanQuyenNguoiDung
 
     Public Enum TypeStatusControls
         ShowOnly = 1
+        EnableAfterSave = 2
     End Enum
 
     Private Shared mintCount As Integer

@@ -17,19 +17,28 @@ Public Class BSSubFunction
         BSClassMaTenParentCacQuyen = 5
         BSClassThoiGianTruyNhap = 6
         BSClassTheoDoiHanhDong = 7
+        ' The names DalneRen's list window uses for the same windows.
+        CongTy = BSClassNguoiDung
+        Group_Roles = BSClassNhom
+        NhanVien = BSClassPhanQuyenNguoiDung
+        QuanTriVien = BSClassPhanQuyenNhom
+        Quyen = BSClassMaTenParentCacQuyen
+        AccessFactor = BSClassThoiGianTruyNhap
+        NguoiDung = BSClassTheoDoiHanhDong
+        _frmTheoDoiThaoTac = BSClassTheoDoiHanhDong
     End Enum
     'Dinh nghia khoa gon
     Public Const KEY_CRYT As String = "G56Q7"
 
     Public Shared Function Decrypting(ByRef Value As String) As Boolean
         Dim cryptdata As New BSSymmCrypto
-        cryptdata.setSymmetricProvider = BSSymmCrypto.SymmProvEnum.DES
+        cryptdata.Provider = BSSymmCrypto.SymmProvEnum.DES
         Value = cryptdata.Decrypting(Value, KEY_CRYT)
     End Function
 
     Public Shared Function Encrypting(ByRef Value As String) As Boolean
         Dim cryptdata As New BSSymmCrypto
-        cryptdata.setSymmetricProvider = BSSymmCrypto.SymmProvEnum.DES
+        cryptdata.Provider = BSSymmCrypto.SymmProvEnum.DES
         Value = cryptdata.Encrypting(Value, KEY_CRYT)
     End Function
     Public Shared Function EncryptingMd5(ByRef Value As String) As Boolean

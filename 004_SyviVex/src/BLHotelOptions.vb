@@ -367,7 +367,7 @@ Public Class BLHotelOptions
     ''' ID. The audit runs only after ExecuteNonQuery succeeds. If the audit throws, the option row
     ''' is already stored but the method shows the error and returns False.
     ''' </summary>
-    Public Function Save(ByRef mObjLogin As PRINOVO.BSNguoiDung) As Boolean
+    Public Overloads Function Save(ByRef mObjLogin As PRINOVO.BSNguoiDung) As Boolean
         Dim cmdPro As New System.Data.SqlClient.SqlCommand
         Dim isUpdate As Boolean
         If mvarID = 0 Then

@@ -1,3 +1,4 @@
+Namespace Global
 Public Class SOLVIZASystemConstDefine
 
     ''' <summary>
@@ -245,3 +246,4 @@ Public Class SOLVIZASystemConstDefine
     End Enum
 
 End Class
+End Namespace

@@ -400,3 +400,9 @@ Public Class LanbeRexEnumConst
         DATA_FOGiaoDichHangHoaLostBroken = 125
     End Enum
 End Class
+
+''' <summary>The actions on a logged value change, as SystemActionID codes.</summary>
+Public Enum EnumHotelActionsInvoice
+    Add = LanbeRexEnumConst.SystemActionID.InsertData
+    Edit = LanbeRexEnumConst.SystemActionID.UpdateData
+End Enum
