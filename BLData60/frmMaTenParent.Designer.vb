@@ -22,35 +22,45 @@ Partial Class frmMaTenParent
         Me.cmdOK = New System.Windows.Forms.Button
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
+        Me.lblParentCaption.Name = "lblParentCaption"
         Me.lblParentCaption.Location = New System.Drawing.Point(12, 15)
         Me.lblParentCaption.Size = New System.Drawing.Size(80, 20)
         Me.lblParentCaption.Text = "Thuộc:"
+        Me.lblParent.Name = "lblParent"
         Me.lblParent.Location = New System.Drawing.Point(100, 15)
         Me.lblParent.Size = New System.Drawing.Size(260, 20)
+        Me.lblMa.Name = "lblMa"
         Me.lblMa.Location = New System.Drawing.Point(12, 45)
         Me.lblMa.Size = New System.Drawing.Size(80, 20)
         Me.lblMa.Text = "Mã:"
+        Me.txtMa.Name = "txtMa"
         Me.txtMa.Location = New System.Drawing.Point(100, 42)
         Me.txtMa.Size = New System.Drawing.Size(260, 20)
         Me.txtMa.TabIndex = 0
+        Me.lblTen.Name = "lblTen"
         Me.lblTen.Location = New System.Drawing.Point(12, 75)
         Me.lblTen.Size = New System.Drawing.Size(80, 20)
         Me.lblTen.Text = "Tên:"
+        Me.txtTen.Name = "txtTen"
         Me.txtTen.Location = New System.Drawing.Point(100, 72)
         Me.txtTen.Size = New System.Drawing.Size(260, 20)
         Me.txtTen.TabIndex = 1
+        Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Location = New System.Drawing.Point(12, 105)
         Me.lblGhiChu.Size = New System.Drawing.Size(80, 20)
         Me.lblGhiChu.Text = "Ghi chú:"
+        Me.txtGhiChu.Name = "txtGhiChu"
         Me.txtGhiChu.Location = New System.Drawing.Point(100, 102)
         Me.txtGhiChu.Size = New System.Drawing.Size(260, 20)
         Me.txtGhiChu.TabIndex = 2
+        Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Enabled = False
         Me.cmdOK.Location = New System.Drawing.Point(204, 140)
         Me.cmdOK.Size = New System.Drawing.Size(75, 25)
         Me.cmdOK.TabIndex = 3
         Me.cmdOK.Text = "OK"
         Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.Location = New System.Drawing.Point(285, 140)
         Me.cmdCancel.Size = New System.Drawing.Size(75, 25)
@@ -64,6 +74,7 @@ Partial Class frmMaTenParent
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Name = "frmMaTenParent"
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -424,8 +424,8 @@ DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Seed rows: the rights catalogue, the administrators' group and the administrator `admin`
--- (password `admin`; the lead replaces @ADMIN_PASSWORD_HASH@ with BSSymmCrypto.EncryptingMd5's
--- hash of it). Every right is given to the group and to the user.
+-- (password `admin`: the Password column holds BSSymmCrypto.EncryptingMd5's hash of it under
+-- BSNguoiDung's key pair). Every right is given to the group and to the user.
 -- ---------------------------------------------------------------------------------------------
 INSERT IGNORE INTO BS_DMUC_Quyen (ID, Parent, Ma, Ten, GhiChu) VALUES
     (1, 0, 'NGUOIDUNG', 'Quản lý người dùng', 'Tạo, sửa, xoá người dùng'),
@@ -440,7 +440,7 @@ INSERT IGNORE INTO BS_DMUC_Nhom (ID, GroupName, Description, CapDo, GroupCode) V
 
 INSERT IGNORE INTO BS_DMUC_NguoiDung (ID, UserName, Password, Description, Nhom, CapDo,
     OpenTime, CheckCode, JobTitle, GhiChu, CapDo2, FullName) VALUES
-    (1, 'admin', '@ADMIN_PASSWORD_HASH@', 'Quản trị hệ thống', 1, 0, 0, '0', NULL, NULL, 0,
+    (1, 'admin', 'QiX4ml9YkSzuzAITycYUfw==', 'Quản trị hệ thống', 1, 0, 0, '0', NULL, NULL, 0,
      'Administrator');
 
 INSERT IGNORE INTO BS_DMUC_QuyenNhom (ID, Parent, Quyen) VALUES

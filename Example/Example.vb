@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ''' SOLVIZA05.INI beside it, opens the SQL Server connection, sets the IO method, logs the user
 ''' in) and then opens the job its command line names.
 ''' </summary>
-Module Example
+Public Module Example
     Public SQLOpen As SqlConnection
     Public mUser As PRINOVO.BSNguoiDung
 
@@ -25,14 +25,19 @@ Module Example
         Return True
     End Function
 
+    ' Logs the user in through the log-in dialog; the user is then mUser.
+    Public Function LogIn() As Boolean
+        mUser = New PRINOVO.BSNguoiDung
+        mUser.DBWork = SQLOpen
+        mUser.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
+        Return mUser.LogIn()
+    End Function
+
     Public Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
         Try
             If Not OpenDatabase() Then Exit Sub
-            mUser = New PRINOVO.BSNguoiDung
-            mUser.DBWork = SQLOpen
-            mUser.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
-            If Not mUser.LogIn() Then
+            If Not LogIn() Then
                 Console.WriteLine("Not logged in.")
                 Exit Sub
             End If

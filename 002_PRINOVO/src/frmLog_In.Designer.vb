@@ -18,24 +18,30 @@ Partial Class frmLog_In
         Me.cmdOK = New System.Windows.Forms.Button
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
+        Me.lblUserName.Name = "lblUserName"
         Me.lblUserName.Location = New System.Drawing.Point(12, 18)
         Me.lblUserName.Size = New System.Drawing.Size(100, 20)
         Me.lblUserName.Text = "Tên người dùng:"
+        Me.txtUserName.Name = "txtUserName"
         Me.txtUserName.Location = New System.Drawing.Point(118, 15)
         Me.txtUserName.Size = New System.Drawing.Size(180, 20)
         Me.txtUserName.TabIndex = 0
+        Me.lblPassword.Name = "lblPassword"
         Me.lblPassword.Location = New System.Drawing.Point(12, 48)
         Me.lblPassword.Size = New System.Drawing.Size(100, 20)
         Me.lblPassword.Text = "Mật khẩu:"
+        Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.Location = New System.Drawing.Point(118, 45)
         Me.txtPassword.PasswordChar = "*"c
         Me.txtPassword.Size = New System.Drawing.Size(180, 20)
         Me.txtPassword.TabIndex = 1
+        Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdOK.Location = New System.Drawing.Point(142, 82)
         Me.cmdOK.Size = New System.Drawing.Size(75, 25)
         Me.cmdOK.TabIndex = 2
         Me.cmdOK.Text = "OK"
+        Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.Location = New System.Drawing.Point(223, 82)
         Me.cmdCancel.Size = New System.Drawing.Size(75, 25)
@@ -50,6 +56,7 @@ Partial Class frmLog_In
         Me.MinimizeBox = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Đăng nhập"
+        Me.Name = "frmLog_In"
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -1,0 +1,25 @@
+Imports Xunit
+
+' P1: the example's log in, through PRINOVO.BSNguoiDung.LogIn and its dialog, over the SQL Server
+' stand-in; the administrator the database seeds is admin / admin.
+Public Class LogInTests
+    <Fact>
+    Public Sub TheRightPasswordLogsTheUserIn()
+        Assert.True(TestHost.OpenDatabase())
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", "admin"), Dialogs.Type("txtPassword", "admin"), Dialogs.Click("cmdOK")))
+            Assert.True(Example.LogIn())
+        End Using
+        Assert.Equal("admin", Example.mUser.UserName)
+        Assert.Equal(1, Example.mUser.ID)
+    End Sub
+
+    <Fact>
+    Public Sub AWrongPasswordIsRefused()
+        Assert.True(TestHost.OpenDatabase())
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", "admin"), Dialogs.Type("txtPassword", "nimda"), Dialogs.Click("cmdOK")), _
+                               Dialogs.Close, Dialogs.Click("cmdCancel"))
+            Assert.False(Example.LogIn())
+            Assert.Equal(New String() {"Đăng nhập", "LogIn", "Đăng nhập"}, d.Seen.ToArray)
+        End Using
+    End Sub
+End Class
