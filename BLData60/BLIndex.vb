@@ -79,18 +79,18 @@ Public Class BLDiaChi
     End Sub
 End Class
 
-''' <summary>The rows of a look-up table, for a combo box.</summary>
+''' <summary>The rows of a look-up table, for a combo box; keyed by each object's Count.</summary>
 Public Class BLColIndex
     Inherits BNHBaseDataClass
     Implements IEnumerable
-    Private mCol As New SortedList
+    Protected mCol As New SortedList
 
     Public Sub New(ByVal Table As String)
         MyBase.New()
         TableName = Table
     End Sub
 
-    Public Sub Add(ByRef mObj As BLIndex)
+    Public Sub Add(ByVal mObj As BLIndex)
         mCol.Add(mObj.Count, mObj)
     End Sub
 
@@ -100,15 +100,26 @@ Public Class BLColIndex
         End Get
     End Property
 
+    ' A new row object of this list's table.
+    Friend Overridable Function NewItem() As BLIndex
+        Return New BLIndex(TableName)
+    End Function
+
+    ' A new row object with this list's connections, IO method and caption.
+    Friend Function NewRow() As BLIndex
+        NewRow = NewItem()
+        NewRow.DBWork = DBWork
+        NewRow.ACCWork = ACCWork
+        NewRow.DataIOMethod = DataIOMethod
+        NewRow.Title = Title
+    End Function
+
     ''' <summary>Adds every row of TableName_Load_All.</summary>
     Public Function LoadAll() As Boolean
         Try
             Dim Rs As IDataReader = NewCommand("_Load_All", False).ExecuteReader()
             While Rs.Read
-                Dim mObj As New BLIndex(TableName)
-                mObj.DBWork = DBWork
-                mObj.DataIOMethod = DataIOMethod
-                mObj.Title = Title
+                Dim mObj As BLIndex = NewRow()
                 mObj.ReadRow(Rs)
                 Add(mObj)
             End While

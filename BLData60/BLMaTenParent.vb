@@ -93,29 +93,16 @@ Public Class BLMaTenParent
     End Function
 End Class
 
-''' <summary>The rows of a code table, keyed by each object's Count.</summary>
+''' <summary>The rows of a code table.</summary>
 Public Class BLColMaTenParent
-    Inherits BNHBaseDataClass
-    Implements IEnumerable
-    Private mCol As New SortedList
+    Inherits BLColIndex
 
     Public Sub New()
-        MyBase.New()
+        MyBase.New(Nothing)
     End Sub
 
     Public Sub New(ByVal Table As String)
-        MyBase.New()
-        TableName = Table
-    End Sub
-
-    Public ReadOnly Property Count() As Integer
-        Get
-            Return mCol.Count
-        End Get
-    End Property
-
-    Public Sub Add(ByRef mObj As BLMaTenParent)
-        mCol.Add(mObj.Count, mObj)
+        MyBase.New(Table)
     End Sub
 
     Public Sub Remove(ByRef mObj As BLMaTenParent)
@@ -126,29 +113,8 @@ Public Class BLColMaTenParent
         mCol.Clear()
     End Sub
 
-    Private Function NewItem() As BLMaTenParent
-        NewItem = New BLMaTenParent(TableName)
-        NewItem.DBWork = DBWork
-        NewItem.ACCWork = ACCWork
-        NewItem.DataIOMethod = DataIOMethod
-        NewItem.Title = Title
-    End Function
-
-    ''' <summary>Adds every row of TableName_Load_All.</summary>
-    Public Function LoadAll() As Boolean
-        Try
-            Dim Rs As IDataReader = NewCommand("_Load_All", False).ExecuteReader()
-            While Rs.Read
-                Dim mObj As BLMaTenParent = NewItem()
-                mObj.ReadRow(Rs)
-                Add(mObj)
-            End While
-            Rs.Close()
-            Return True
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
-        End Try
+    Friend Overrides Function NewItem() As BLIndex
+        Return New BLMaTenParent(TableName)
     End Function
 
     Public Function ShowToListView(ByRef Lv As ListView, Optional ByVal AddItem As Boolean = False) As Boolean
@@ -177,7 +143,7 @@ Public Class BLColMaTenParent
             If Trim(frmCaption) <> "" Then mFrm.Text = frmCaption
             If mObjParent IsNot Nothing Then mFrm.lblParent.Text = mObjParent.Ma & " - " & mObjParent.Ten
             Do While mFrm.ShowDialog() = DialogResult.OK
-                Dim mObj As BLMaTenParent = NewItem()
+                Dim mObj As BLMaTenParent = NewRow()
                 If mObjParent IsNot Nothing Then mObj.Parent = mObjParent.ID
                 mObj.Ma = mFrm.txtMa.Text.Trim
                 mObj.Ten = mFrm.txtTen.Text.Trim
@@ -194,9 +160,5 @@ Public Class BLColMaTenParent
         Finally
             mFrm.Dispose()
         End Try
-    End Function
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return mCol.Values.GetEnumerator
     End Function
 End Class
