@@ -105,8 +105,9 @@ Friend Class frmKhachHang1
             mvarObjCurrent.Title = mvarCol.Title
             mvarObjCurrent.TableName = mvarCol.TableName
 
-            ' Carries the current flag type over to the next entry so it need not be picked again.
-            mvarObjCurrent.FlagType = cboFlagType.SelectedItem
+            ' Carries the current flag type over to the next entry so it need not be picked again;
+            ' with none picked the new entry keeps its own blank kind.
+            If Not cboFlagType.SelectedItem Is Nothing Then mvarObjCurrent.FlagType = cboFlagType.SelectedItem
             ShowObject()
             ' This must come after ShowObject, because setting the combo indexes there fires the
             ' change handlers that re-enable OK. Keeping OK off until the next edit stops the same
@@ -158,10 +159,11 @@ Friend Class frmKhachHang1
 
     Public Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboDiaChi.SelectedIndexChanged, cboFlagType.SelectedIndexChanged, cboNguoiDung.SelectedIndexChanged
         Try
+            ' SelectedItem is Nothing when the index is -1 (ShowObject clearing the box for a new
+            ' entry); the object then keeps what it holds.
+            If sender.SelectedItem Is Nothing Then Exit Sub
             Select Case True
                 Case sender Is cboDiaChi
-                    ' SelectedItem is Nothing when the index is -1, and that Nothing is stored on
-                    ' the object as it is.
                     mvarObjCurrent.DiaChi = cboDiaChi.SelectedItem
                 Case sender Is cboFlagType
                     mvarObjCurrent.FlagType = cboFlagType.SelectedItem
@@ -189,6 +191,25 @@ Friend Class frmKhachHang1
                     mvarColRateCode.ShowToComboBox(cboRateCode2)
                 End If
             End If
+
+            ' Users and addresses are listed over the kind list's connection; the address box
+            ' takes BLDiaChi items, as the object's DiaChi is one.
+            Dim mColNguoiDung As New PRINOVO.BSColNguoiDung
+            mColNguoiDung.DBWork = mvarColFlagType.DBWork
+            mColNguoiDung.DataIOMethod = mvarColFlagType.DataIOMethod
+            mColNguoiDung.LoadAll()
+            mColNguoiDung.ShowToComboBox(cboNguoiDung)
+            Dim mColDiaChi As New BLData60.BLColIndex("DMUC_CHDiaChi")
+            mColDiaChi.DBWork = mvarColFlagType.DBWork
+            mColDiaChi.DataIOMethod = mvarColFlagType.DataIOMethod
+            mColDiaChi.LoadAll()
+            cboDiaChi.Items.Clear()
+            For Each mIndex As BLData60.BLIndex In mColDiaChi
+                Dim mDiaChi As New BLData60.BLDiaChi
+                mDiaChi.ID = mIndex.ID
+                mDiaChi.Ten = mIndex.Ten
+                cboDiaChi.Items.Add(mDiaChi)
+            Next
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -225,6 +246,7 @@ Friend Class frmKhachHang1
                 ' FindStringExact returns -1 when no item matches, which clears the selection.
                 cboFlagType.SelectedIndex = cboFlagType.FindStringExact(.FlagType.Ten)
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName)
+                cboDiaChi.SelectedIndex = cboDiaChi.FindStringExact(.DiaChi.Ten)
 
                 ' Rate lookups that fail are ignored so the other fields still show. A code of 0
                 ' or less leaves the combo's previous selection in place.

@@ -323,6 +323,11 @@ Public Class BSColNguoiDung
                 .mObject = New BSNguoiDung(TableName)
                 .mObject.SetControlToObject(frmNhom)
                 If Trim(frmCaption) <> "" Then .Text = frmCaption
+                ' The groups the form's combo offers, from this list's connection.
+                .ColNhom = IIf(mvarTableNameNhom Is Nothing, New BSColNhom, New BSColNhom(mvarTableNameNhom))
+                .ColNhom.DBWork = DBWork
+                .ColNhom.DataIOMethod = DataIOMethod
+                .ColNhom.LoadAll()
                 .PrepareControls()
                 .mObject.ShowObject()
                 .ShowDialog()

@@ -717,7 +717,10 @@ Public Class BSNguoiDung
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSNguoiDung
         Try
             Copy = New BSNguoiDung
-            Copy = Me
+            ' The copy is another object with this one's values and its own key (Count).
+            Dim nCount As Integer = Copy.Count
+            Copy = Me.MemberwiseClone
+            Copy.mvarCountMe = nCount
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then

@@ -180,8 +180,40 @@ Public Class BSThoiGianTruyNhap
             mvarTableNameCacHanhDong = value
         End Set
     End Property
+    ''' <summary>
+    ''' Lists the user's actions of this session (from the login's day to the logout's) that the
+    ''' action log TableNameCacHanhDong (BS_DATA_TheoDoiHoatDong by default) holds.
+    ''' </summary>
     Public Function ShowCacHanhDong() As Boolean
-
+        Try
+            lvCacHanhDong.Items.Clear()
+            If lvCacHanhDong.Columns.Count = 0 Then
+                lvCacHanhDong.Columns.Add("Thời gian", 140, HorizontalAlignment.Left)
+                lvCacHanhDong.Columns.Add("Hành động", 80, HorizontalAlignment.Left)
+                lvCacHanhDong.Columns.Add("Bảng", 70, HorizontalAlignment.Left)
+                lvCacHanhDong.Columns.Add("Đối tượng", 80, HorizontalAlignment.Left)
+            End If
+            If mvarUserName.ID = 0 Then Return True
+            Dim mCommand As New SqlCommand
+            mCommand.CommandText = IIf(mvarTableNameCacHanhDong Is Nothing, mLib.TABLE_TheoDoiHoatDong, mvarTableNameCacHanhDong) & "_Load_ByNgayThangVaUser"
+            mCommand.Connection = DBWork
+            mCommand.CommandType = CommandType.StoredProcedure
+            mCommand.Parameters.AddWithValue("@mvarNgayDau", mvarLogIn)
+            mCommand.Parameters.AddWithValue("@mvarNgayCuoi", IIf(mvarLogOut > mvarLogIn, mvarLogOut, mvarLogIn))
+            mCommand.Parameters.AddWithValue("@mvarUserID", mvarUserName.ID)
+            Dim mReader As SqlDataReader = mCommand.ExecuteReader()
+            ' Columns: 0 ID, 1 user, 2 TableID, 3 ActionID, 4 ObjectID, 5 NgayThang
+            While mReader.Read
+                Dim itm As ListViewItem = lvCacHanhDong.Items.Add(mReader.GetValue(5).ToString)
+                itm.SubItems.Add(mReader.GetValue(3).ToString)
+                itm.SubItems.Add(mReader.GetValue(2).ToString)
+                itm.SubItems.Add(mReader.GetValue(4).ToString)
+            End While
+            mReader.Close()
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Function
     Public Function ShowCacHanhDong(ByRef Lv As ListView, Optional ByRef AddNew As Boolean = True) As Boolean
 

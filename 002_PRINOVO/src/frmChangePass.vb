@@ -5,8 +5,9 @@ Public Class frmChangePass
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         Dim mCrypto As New BSSymmCrypto
-        Dim s_PassWordCode1 As String = "A63HT1"
-        Dim s_PassWordCode2 As String = "UY298D"
+        ' The pair BSNguoiDung stores the password's hash with.
+        Dim s_PassWordCode1 As String = "<MD5_ENCODE_KEY>"
+        Dim s_PassWordCode2 As String = "<MD5_CODE_KEY>"
         If Not IsNotCheckOldPassword AndAlso mCrypto.EncryptingMd5(txtOldPassWord.Text, s_PassWordCode1, s_PassWordCode2) <> OLD_PASSWORD Then
             MessageBox.Show("The Old Password You Typed Do Not Match", "Change Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub

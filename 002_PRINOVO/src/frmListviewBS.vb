@@ -167,13 +167,17 @@ Public Class frmListviewBS
                         If ndung.Show(mColNhom, mColRights, "Người dùng") Then
                             ndung.Save()
                             Dim mSymmcrypto As New BSSymmCrypto
-                            Dim mSalt As String = "A63HT1"
-                            Dim mHashRounds As String = "UY298D"
+                            ' The pair Save stored the hash with.
+                            Dim mSalt As String = "<MD5_ENCODE_KEY>"
+                            Dim mHashRounds As String = "<MD5_CODE_KEY>"
                             ndung.Password = mSymmcrypto.EncryptingMd5(ndung.Password, mSalt, mHashRounds)
                             mColNguoiDung.Add(ndung)
                             ndung.ShowToListView(Me.lvListview)
                         End If
                     Case mvarTypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassMaTenParentCacQuyen
+                        For Each maten As BLData60.BLMaTenParent In BSSubFunction.CreateInputMaTenParent(mColRights.DBWork, mvarTypeClass, Nothing, mColRights)
+                            maten.ShowToListView(Me.lvListview)
+                        Next
                     Case mvarTypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassNhom
                         Dim ngdung As New BSNhom
                         ngdung.DBWork = mColNhom.DBWork
@@ -262,6 +266,14 @@ Public Class frmListviewBS
             Dim frm As New frmListviewBS
             Select Case True
                 Case TypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassNguoiDung
+                    ' A new user made from the selected one, entered and stored as a created one.
+                    Dim ndung As BSNguoiDung = CType(Me.lvListview.SelectedItems(0).Tag, BSNguoiDung).Copy
+                    If ndung.Show(mColNhom, mColRights, "Người dùng") Then
+                        ndung.Save()
+                        ndung.Password = New BSSymmCrypto().EncryptingMd5(ndung.Password, "<MD5_ENCODE_KEY>", "<MD5_CODE_KEY>")
+                        mColNguoiDung.Add(ndung)
+                        ndung.ShowToListView(Me.lvListview)
+                    End If
                 Case mvarTypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassMaTenParentCacQuyen
                 Case mvarTypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassNhom
                 Case mvarTypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassPhanQuyenNguoiDung

@@ -149,7 +149,8 @@ Friend Class frmNguoiDung
     End Function
     Public Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboNhom.SelectedIndexChanged
         Try
-            If sender Is Me.cboNhom Then
+            ' ShowObject clears the selection (index -1) for a new user, which keeps its own group.
+            If sender Is Me.cboNhom AndAlso cboNhom.SelectedItem IsNot Nothing Then
                 mvarObjCurrent.Nhom = CType(cboNhom.SelectedItem, BSNhom)
             End If
             cmdOk.Enabled = True

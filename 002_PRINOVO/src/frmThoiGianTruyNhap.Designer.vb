@@ -48,32 +48,32 @@ Partial Class frmThoiGianTruyNhap
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(362, 265)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
-        Me.cmdCancel.Text = "&Bá qua"
+        Me.cmdCancel.Text = "&Bỏ qua"
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(272, 265)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
-        Me.cmdOk.Text = "&NhËn"
+        Me.cmdOk.Text = "&Nhận"
         '
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(452, 265)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
-        Me.cmdNone.Text = "&Dõng"
+        Me.cmdNone.Text = "&Dừng"
         '
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(37, 265)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&In"
@@ -98,14 +98,14 @@ Partial Class frmThoiGianTruyNhap
         'lblLogIn
         '
         Me.lblLogIn.AutoSize = True
-        Me.lblLogIn.Location = New System.Drawing.Point(37, 42)
+        Me.lblLogIn.Location = New System.Drawing.Point(37, 72)
         Me.lblLogIn.Name = "lblLogIn"
         Me.lblLogIn.Size = New System.Drawing.Size(87, 19)
         Me.lblLogIn.Text = "LogIn"
         '
         'txtLogIn
         '
-        Me.txtLogIn.Location = New System.Drawing.Point(147, 40)
+        Me.txtLogIn.Location = New System.Drawing.Point(147, 70)
         Me.txtLogIn.MaxLength = 15
         Me.txtLogIn.Name = "txtLogIn"
         Me.txtLogIn.Size = New System.Drawing.Size(116, 23)
@@ -115,14 +115,14 @@ Partial Class frmThoiGianTruyNhap
         'lblLogOut
         '
         Me.lblLogOut.AutoSize = True
-        Me.lblLogOut.Location = New System.Drawing.Point(37, 42)
+        Me.lblLogOut.Location = New System.Drawing.Point(37, 102)
         Me.lblLogOut.Name = "lblLogOut"
         Me.lblLogOut.Size = New System.Drawing.Size(87, 19)
         Me.lblLogOut.Text = "LogOut"
         '
         'txtLogOut
         '
-        Me.txtLogOut.Location = New System.Drawing.Point(147, 40)
+        Me.txtLogOut.Location = New System.Drawing.Point(147, 100)
         Me.txtLogOut.MaxLength = 15
         Me.txtLogOut.Name = "txtLogOut"
         Me.txtLogOut.Size = New System.Drawing.Size(116, 23)
@@ -132,7 +132,7 @@ Partial Class frmThoiGianTruyNhap
         'lblCacHanhDong
         '
         Me.lblCacHanhDong.AutoSize = True
-        Me.lblCacHanhDong.Location = New System.Drawing.Point(37, 42)
+        Me.lblCacHanhDong.Location = New System.Drawing.Point(37, 132)
         Me.lblCacHanhDong.Name = "lblCacHanhDong"
         Me.lblCacHanhDong.Size = New System.Drawing.Size(87, 19)
         Me.lblCacHanhDong.Text = "CacHanhDong"
@@ -141,9 +141,9 @@ Partial Class frmThoiGianTruyNhap
         '
         Me.lvCacHanhDong.FullRowSelect = True
         Me.lvCacHanhDong.GridLines = True
-        Me.lvCacHanhDong.Location = New System.Drawing.Point(147, 40)
+        Me.lvCacHanhDong.Location = New System.Drawing.Point(147, 130)
         Me.lvCacHanhDong.Name = " lvCacHanhDong"
-        Me.lvCacHanhDong.Size = New System.Drawing.Size(50, 50)
+        Me.lvCacHanhDong.Size = New System.Drawing.Size(385, 120)
         Me.lvCacHanhDong.TabIndex = 5
         Me.lvCacHanhDong.View = System.Windows.Forms.View.Details
         '
@@ -152,7 +152,7 @@ Partial Class frmThoiGianTruyNhap
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 305)
         Me.Controls.Add(Me.cboUserName)
         Me.Controls.Add(Me.lblUserName)
         Me.Controls.Add(Me.txtLogIn)

@@ -32,8 +32,8 @@ Friend Class frmThoiGianTruyNhap
     End Property
 
     ''' <summary>
-    ''' An empty LogIn or LogOut passes. Only non-empty text has to parse with CDate. Col must be
-    ''' set before this runs, since its Title captions the error box.
+    ''' An empty LogIn or LogOut passes. Only non-empty text has to parse with CDate. The error box
+    ''' takes Col's Title, or the record's where there is no Col (BSThoiGianTruyNhap.Show).
     ''' </summary>
     Private Function CheckValid() As Boolean
         Dim strErr As String
@@ -63,7 +63,7 @@ Friend Class frmThoiGianTruyNhap
         Exit Function
 
 lblErr:
-        MessageBox.Show(strErr, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show(strErr, If(Col Is Nothing, mObject.Title, Col.Title), MessageBoxButtons.OK, MessageBoxIcon.Error)
         CheckValid = False
     End Function
     Public Property Col() As BSColThoiGianTruyNhap
@@ -144,7 +144,11 @@ lblErr:
     End Sub
     Public Function PrepareControls() As Boolean
         Try
-
+            ' The users to choose from, over the input list's connection or else the record's.
+            Dim mColUser As New BSColNguoiDung
+            mColUser.DBWork = If(mvarCol Is Nothing, mObject.DBWork, mvarCol.DBWork)
+            mColUser.LoadAll()
+            mColUser.ShowToComboBox(cboUserName)
             PrepareControls = True
             Exit Function
 
@@ -154,8 +158,8 @@ lblErr:
     End Function
     Public Sub Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboUserName.SelectedIndexChanged
         Try
-            If sender Is cboUserName Then
-                ' With DropDownList style, SelectedItem is always one of the listed items.
+            ' ShowObject clears the selection (index -1) for a new record, which keeps its own user.
+            If sender Is cboUserName AndAlso cboUserName.SelectedItem IsNot Nothing Then
                 mvarObjCurrent.UserName = cboUserName.SelectedItem
             End If
             cmdOk.Enabled = True

@@ -279,6 +279,7 @@ Public Class BLHAccTaiKhoanGiamTru
             ' For example, 42 shows as "42" and 0 shows as "0". IIf evaluates both branches either
             ' way.
             txtParentOwners.Text = IIf(mvarParentOwners <> 0, mvarParentOwners.ToString("######"), 0)
+            txtFlagType.Text = IIf(mvarFlagType <> 0, mvarFlagType.ToString("######"), 0)
             txtMa.Text = mvarMa
             txtTen.Text = mvarTen
             txtGhiChu.Text = mvarGhiChu
@@ -306,12 +307,13 @@ Public Class BLHAccTaiKhoanGiamTru
     Friend Function TakeObject() As Boolean
         Try
             mvarParentOwners = IIf(txtParentOwners.Text.Trim <> "", CInt(txtParentOwners.Text.Trim), 0)
+            mvarFlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
             mvarMa = txtMa.Text.Trim
             mvarTen = txtTen.Text.Trim
             mvarGhiChu = txtGhiChu.Text.Trim
             mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
             mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
-            mvarTGTN = IIf(txtTGTN.Text.Trim <> "", CInt(txtTGTN.Text.Trim), 0)
+            ' TGTN is not taken from the box: Save stamps it with the server's clock.
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -536,6 +538,7 @@ Public Class BLHAccTaiKhoanGiamTru
         myCommand.Parameters.AddWithValue("@mvarStatus", mvarStatus)
         myCommand.Parameters.AddWithValue("@mvarNguoiDung", mvarNguoiDung.ID)
         myCommand.Parameters.AddWithValue("@mvarCapDo", mvarCapDo)
+        GetServeDate(mvarTGTN, Me.DBWork)
         myCommand.Parameters.AddWithValue("@mvarTGTN", mvarTGTN)
 
         Try

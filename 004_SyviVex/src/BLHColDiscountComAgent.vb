@@ -679,7 +679,7 @@ Public Class BLHColDiscountComAgent
             Loop
             dr.Close()
             For Each row As Object In ArrRows
-                GetObject(mObj, row, True)
+                GetObject(mObj, row)
                 Me.Add(mObj)
                 mObj = Nothing
             Next

@@ -277,6 +277,8 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
     ''' </summary>
     Friend Function ShowObject() As Boolean
         Try
+            ' A guest not in the list (a new record) leaves nothing selected.
+            cboGuest.SelectedIndex = cboGuest.FindStringExact(mvarGuest.FullName)
             txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, mvarNgayThang.ToString("MM/dd/yyyy"), Today())
             ' The "######" format turns zero into an empty string, so a zero rate is written as 0
             ' instead. Other values are rounded to whole numbers, so 12.6 shows as 13 and 0.4

@@ -269,6 +269,18 @@ Public Class DATA_FOLogKeyCard_CLS
 
             myTrans.Commit()
             If mvarIsSpyAction = True Then
+                ' The action log has no table code for the key-card log, so only the action,
+                ' the row and the user are written.
+                With New DalneRen.BSTheoDoiHanhDong
+                    .DBWork = DBWork
+                    .DataIOMethod = DataIOMethod
+                    .Title = Title
+                    .Parent = mvarNguoiDung
+                    .ObjectID = mvarID
+                    .ActionID = DalneRen.LanbeRexEnumConst.SystemActionID.CreateKeyCard
+                    .NgayThang = mvarTGTN
+                    .Save()
+                End With
             End If
             Save = True
 
@@ -367,14 +379,13 @@ Public Class DATA_FOLogKeyCard_CLS
 #End Region
     End Function
     ''' <summary>
-    ''' Copy returns this same instance, not a new one: the object built on the line below is
-    ''' dropped, and setting ID to 0 clears the ID on this object. A Save that follows therefore
-    ''' inserts this object as a new row and leaves the new ID on it.
+    ''' Copy returns a new object with every value of this one and ID 0, so a Save of the copy
+    ''' inserts it as a new row and this object keeps its own row.
     ''' </summary>
     Public Overloads Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOLogKeyCard_CLS
         Try
             Copy = New DATA_FOLogKeyCard_CLS
-            Copy = Me
+            Copy = MemberwiseClone()
             Copy.ID = 0
 
             If IsSave = True Then

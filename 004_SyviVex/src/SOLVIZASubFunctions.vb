@@ -20,12 +20,16 @@ Public Class SOLVIZASubFunctions
             ' the Catch below handles it.
             _Command.Connection = SQLOpen
             _Command.CommandType = CommandType.StoredProcedure
-
+            _Command.Parameters.AddWithValue("@mvarCurrency1", IDCurrency1)
+            _Command.Parameters.AddWithValue("@mvarCurrency2", IDCurrency2)
 
             Dim _DataReader As SqlDataReader
             _DataReader = _Command.ExecuteReader
-            ' True only means the stored procedure executed without throwing.
-            Return True
+            ' True when the pair has a rate; Value is then 1 IDCurrency1 in IDCurrency2. The reader
+            ' is closed so SQLOpen can run the caller's next command.
+            GetLastesExchangeRate = _DataReader.Read
+            If GetLastesExchangeRate Then Value = CDbl(_DataReader.GetValue(0))
+            _DataReader.Close()
         Catch ex As Exception
             ' No Return follows, so after the message the function returns the Boolean
             ' default, False.

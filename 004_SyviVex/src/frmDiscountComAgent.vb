@@ -192,6 +192,13 @@ ShowMsg:
                 mvarColKhachHang1.LoadByFlagType2(mvarObjCurrent.FlagType, Nothing)
             End If
             mvarColKhachHang1.ShowToComboBox(cboComAgent)
+            ' The users to choose from, read on the record's connection.
+            Dim mColNguoiDung As New BSColNguoiDung
+            mColNguoiDung.DBWork = mvarObjCurrent.DBWork
+            mColNguoiDung.DataIOMethod = mvarObjCurrent.DataIOMethod
+            mColNguoiDung.Title = mvarObjCurrent.Title
+            mColNguoiDung.LoadAll()
+            mColNguoiDung.ShowToComboBox(cboNguoiDung)
             PrepareControls = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -209,7 +216,8 @@ ShowMsg:
             If bResult = (sender Is cboComAgent) Then
                 mvarObjCurrent.ComAgent = CType(cboComAgent.SelectedItem, BLKhachHang1)
             ElseIf bResult = (sender Is cboNguoiDung) Then
-                mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, BSNguoiDung)
+                ' A list cleared for a new record leaves the record's own user (not Nothing).
+                If cboNguoiDung.SelectedItem IsNot Nothing Then mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, BSNguoiDung)
             End If
             cmdOk.Enabled = True
         Catch ex As Exception

@@ -49,7 +49,7 @@ Partial Class frmDiscountGuest
 		'cmdCancel
 		'
 		Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-		Me.cmdCancel.Location = New System.Drawing.Point(396, 147)
+		Me.cmdCancel.Location = New System.Drawing.Point(396, 219)
 		Me.cmdCancel.Name = "cmdCancel"
 		Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
 		Me.cmdCancel.TabIndex = 5
@@ -57,7 +57,7 @@ Partial Class frmDiscountGuest
 		'
 		'cmdOk
 		'
-		Me.cmdOk.Location = New System.Drawing.Point(317, 147)
+		Me.cmdOk.Location = New System.Drawing.Point(317, 219)
 		Me.cmdOk.Name = "cmdOk"
 		Me.cmdOk.Size = New System.Drawing.Size(80, 25)
 		Me.cmdOk.TabIndex = 4
@@ -65,7 +65,7 @@ Partial Class frmDiscountGuest
 		'
 		'cmdNone
 		'
-		Me.cmdNone.Location = New System.Drawing.Point(472, 147)
+		Me.cmdNone.Location = New System.Drawing.Point(472, 219)
 		Me.cmdNone.Name = "cmdNone"
 		Me.cmdNone.Size = New System.Drawing.Size(80, 25)
 		Me.cmdNone.TabIndex = 16
@@ -73,7 +73,7 @@ Partial Class frmDiscountGuest
 		'
 		'cmdPrint
 		'
-		Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+		Me.cmdPrint.Location = New System.Drawing.Point(12, 219)
 		Me.cmdPrint.Name = "cmdPrint"
 		Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
 		Me.cmdPrint.TabIndex = 17
@@ -82,7 +82,7 @@ Partial Class frmDiscountGuest
 		'lblGuest
 		'
 		Me.lblGuest.AutoSize = True
-		Me.lblGuest.Location = New System.Drawing.Point(37, 42)
+		Me.lblGuest.Location = New System.Drawing.Point(12, 17)
 		Me.lblGuest.Name = "lblGuest"
 		Me.lblGuest.Size = New System.Drawing.Size(46, 17)
 		Me.lblGuest.TabIndex = 3
@@ -91,15 +91,15 @@ Partial Class frmDiscountGuest
 		'cboGuest
 		'
 		Me.cboGuest.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.cboGuest.Location = New System.Drawing.Point(147, 40)
+		Me.cboGuest.Location = New System.Drawing.Point(170, 15)
 		Me.cboGuest.Name = "cboGuest"
-		Me.cboGuest.Size = New System.Drawing.Size(116, 24)
+		Me.cboGuest.Size = New System.Drawing.Size(160, 24)
 		Me.cboGuest.TabIndex = 2
 		'
 		'lblNgayThang
 		'
 		Me.lblNgayThang.AutoSize = True
-		Me.lblNgayThang.Location = New System.Drawing.Point(37, 42)
+		Me.lblNgayThang.Location = New System.Drawing.Point(12, 45)
 		Me.lblNgayThang.Name = "lblNgayThang"
 		Me.lblNgayThang.Size = New System.Drawing.Size(82, 17)
 		Me.lblNgayThang.TabIndex = 4
@@ -107,7 +107,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtNgayThang
 		'
-		Me.txtNgayThang.Location = New System.Drawing.Point(147, 40)
+		Me.txtNgayThang.Location = New System.Drawing.Point(170, 43)
 		Me.txtNgayThang.MaxLength = 15
 		Me.txtNgayThang.Name = "txtNgayThang"
 		Me.txtNgayThang.Size = New System.Drawing.Size(116, 23)
@@ -117,7 +117,7 @@ Partial Class frmDiscountGuest
 		'lblDiscountFB
 		'
 		Me.lblDiscountFB.AutoSize = True
-		Me.lblDiscountFB.Location = New System.Drawing.Point(37, 42)
+		Me.lblDiscountFB.Location = New System.Drawing.Point(12, 73)
 		Me.lblDiscountFB.Name = "lblDiscountFB"
 		Me.lblDiscountFB.Size = New System.Drawing.Size(80, 17)
 		Me.lblDiscountFB.TabIndex = 5
@@ -125,7 +125,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtDiscountFB
 		'
-		Me.txtDiscountFB.Location = New System.Drawing.Point(147, 40)
+		Me.txtDiscountFB.Location = New System.Drawing.Point(170, 71)
 		Me.txtDiscountFB.MaxLength = 30
 		Me.txtDiscountFB.Name = "txtDiscountFB"
 		Me.txtDiscountFB.Size = New System.Drawing.Size(116, 23)
@@ -136,7 +136,7 @@ Partial Class frmDiscountGuest
 		'lblDiscountRoom
 		'
 		Me.lblDiscountRoom.AutoSize = True
-		Me.lblDiscountRoom.Location = New System.Drawing.Point(37, 42)
+		Me.lblDiscountRoom.Location = New System.Drawing.Point(12, 101)
 		Me.lblDiscountRoom.Name = "lblDiscountRoom"
 		Me.lblDiscountRoom.Size = New System.Drawing.Size(100, 17)
 		Me.lblDiscountRoom.TabIndex = 6
@@ -144,7 +144,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtDiscountRoom
 		'
-		Me.txtDiscountRoom.Location = New System.Drawing.Point(147, 40)
+		Me.txtDiscountRoom.Location = New System.Drawing.Point(170, 99)
 		Me.txtDiscountRoom.MaxLength = 30
 		Me.txtDiscountRoom.Name = "txtDiscountRoom"
 		Me.txtDiscountRoom.Size = New System.Drawing.Size(116, 23)
@@ -155,7 +155,7 @@ Partial Class frmDiscountGuest
 		'lblDiscountMiniBar
 		'
 		Me.lblDiscountMiniBar.AutoSize = True
-		Me.lblDiscountMiniBar.Location = New System.Drawing.Point(37, 42)
+		Me.lblDiscountMiniBar.Location = New System.Drawing.Point(12, 129)
 		Me.lblDiscountMiniBar.Name = "lblDiscountMiniBar"
 		Me.lblDiscountMiniBar.Size = New System.Drawing.Size(110, 17)
 		Me.lblDiscountMiniBar.TabIndex = 7
@@ -163,7 +163,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtDiscountMiniBar
 		'
-		Me.txtDiscountMiniBar.Location = New System.Drawing.Point(147, 40)
+		Me.txtDiscountMiniBar.Location = New System.Drawing.Point(170, 127)
 		Me.txtDiscountMiniBar.MaxLength = 30
 		Me.txtDiscountMiniBar.Name = "txtDiscountMiniBar"
 		Me.txtDiscountMiniBar.Size = New System.Drawing.Size(116, 23)
@@ -174,7 +174,7 @@ Partial Class frmDiscountGuest
 		'lblDiscountLaundry
 		'
 		Me.lblDiscountLaundry.AutoSize = True
-		Me.lblDiscountLaundry.Location = New System.Drawing.Point(37, 42)
+		Me.lblDiscountLaundry.Location = New System.Drawing.Point(12, 157)
 		Me.lblDiscountLaundry.Name = "lblDiscountLaundry"
 		Me.lblDiscountLaundry.Size = New System.Drawing.Size(115, 17)
 		Me.lblDiscountLaundry.TabIndex = 8
@@ -182,7 +182,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtDiscountLaundry
 		'
-		Me.txtDiscountLaundry.Location = New System.Drawing.Point(147, 40)
+		Me.txtDiscountLaundry.Location = New System.Drawing.Point(170, 155)
 		Me.txtDiscountLaundry.MaxLength = 30
 		Me.txtDiscountLaundry.Name = "txtDiscountLaundry"
 		Me.txtDiscountLaundry.Size = New System.Drawing.Size(116, 23)
@@ -193,7 +193,7 @@ Partial Class frmDiscountGuest
 		'lblDiscountOtherSerices
 		'
 		Me.lblDiscountOtherSerices.AutoSize = True
-		Me.lblDiscountOtherSerices.Location = New System.Drawing.Point(37, 42)
+		Me.lblDiscountOtherSerices.Location = New System.Drawing.Point(12, 185)
 		Me.lblDiscountOtherSerices.Name = "lblDiscountOtherSerices"
 		Me.lblDiscountOtherSerices.Size = New System.Drawing.Size(146, 17)
 		Me.lblDiscountOtherSerices.TabIndex = 9
@@ -201,7 +201,7 @@ Partial Class frmDiscountGuest
 		'
 		'txtDiscountOtherSerices
 		'
-		Me.txtDiscountOtherSerices.Location = New System.Drawing.Point(147, 40)
+		Me.txtDiscountOtherSerices.Location = New System.Drawing.Point(170, 183)
 		Me.txtDiscountOtherSerices.MaxLength = 30
 		Me.txtDiscountOtherSerices.Name = "txtDiscountOtherSerices"
 		Me.txtDiscountOtherSerices.Size = New System.Drawing.Size(116, 23)
@@ -212,7 +212,7 @@ Partial Class frmDiscountGuest
 		'lblNguoiDung
 		'
 		Me.lblNguoiDung.AutoSize = True
-		Me.lblNguoiDung.Location = New System.Drawing.Point(37, 42)
+		Me.lblNguoiDung.Location = New System.Drawing.Point(340, 17)
 		Me.lblNguoiDung.Name = "lblNguoiDung"
 		Me.lblNguoiDung.Size = New System.Drawing.Size(79, 17)
 		Me.lblNguoiDung.TabIndex = 10
@@ -221,15 +221,15 @@ Partial Class frmDiscountGuest
 		'cboNguoiDung
 		'
 		Me.cboNguoiDung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.cboNguoiDung.Location = New System.Drawing.Point(147, 40)
+		Me.cboNguoiDung.Location = New System.Drawing.Point(430, 15)
 		Me.cboNguoiDung.Name = "cboNguoiDung"
-		Me.cboNguoiDung.Size = New System.Drawing.Size(116, 24)
+		Me.cboNguoiDung.Size = New System.Drawing.Size(115, 24)
 		Me.cboNguoiDung.TabIndex = 9
 		'
 		'lblCapDo
 		'
 		Me.lblCapDo.AutoSize = True
-		Me.lblCapDo.Location = New System.Drawing.Point(37, 42)
+		Me.lblCapDo.Location = New System.Drawing.Point(340, 45)
 		Me.lblCapDo.Name = "lblCapDo"
 		Me.lblCapDo.Size = New System.Drawing.Size(51, 17)
 		Me.lblCapDo.TabIndex = 11
@@ -237,10 +237,10 @@ Partial Class frmDiscountGuest
 		'
 		'txtCapDo
 		'
-		Me.txtCapDo.Location = New System.Drawing.Point(147, 40)
+		Me.txtCapDo.Location = New System.Drawing.Point(430, 43)
 		Me.txtCapDo.MaxLength = 30
 		Me.txtCapDo.Name = "txtCapDo"
-		Me.txtCapDo.Size = New System.Drawing.Size(116, 23)
+		Me.txtCapDo.Size = New System.Drawing.Size(115, 23)
 		Me.txtCapDo.TabIndex = 10
 		Me.txtCapDo.Text = "txtCapDo"
 		Me.txtCapDo.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -248,7 +248,7 @@ Partial Class frmDiscountGuest
 		'lblTGTN
 		'
 		Me.lblTGTN.AutoSize = True
-		Me.lblTGTN.Location = New System.Drawing.Point(37, 42)
+		Me.lblTGTN.Location = New System.Drawing.Point(340, 73)
 		Me.lblTGTN.Name = "lblTGTN"
 		Me.lblTGTN.Size = New System.Drawing.Size(47, 17)
 		Me.lblTGTN.TabIndex = 12
@@ -256,17 +256,17 @@ Partial Class frmDiscountGuest
 		'
 		'txtTGTN
 		'
-		Me.txtTGTN.Location = New System.Drawing.Point(147, 40)
+		Me.txtTGTN.Location = New System.Drawing.Point(430, 71)
 		Me.txtTGTN.MaxLength = 15
 		Me.txtTGTN.Name = "txtTGTN"
-		Me.txtTGTN.Size = New System.Drawing.Size(116, 23)
+		Me.txtTGTN.Size = New System.Drawing.Size(115, 23)
 		Me.txtTGTN.TabIndex = 11
 		Me.txtTGTN.Text = "txtTGTN"
 		'
 		'lblFlagType
 		'
 		Me.lblFlagType.AutoSize = True
-		Me.lblFlagType.Location = New System.Drawing.Point(37, 42)
+		Me.lblFlagType.Location = New System.Drawing.Point(340, 101)
 		Me.lblFlagType.Name = "lblFlagType"
 		Me.lblFlagType.Size = New System.Drawing.Size(67, 17)
 		Me.lblFlagType.TabIndex = 13
@@ -274,10 +274,10 @@ Partial Class frmDiscountGuest
 		'
 		'txtFlagType
 		'
-		Me.txtFlagType.Location = New System.Drawing.Point(147, 40)
+		Me.txtFlagType.Location = New System.Drawing.Point(430, 99)
 		Me.txtFlagType.MaxLength = 30
 		Me.txtFlagType.Name = "txtFlagType"
-		Me.txtFlagType.Size = New System.Drawing.Size(116, 23)
+		Me.txtFlagType.Size = New System.Drawing.Size(115, 23)
 		Me.txtFlagType.TabIndex = 12
 		Me.txtFlagType.Text = "txtFlagType"
 		Me.txtFlagType.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -285,7 +285,7 @@ Partial Class frmDiscountGuest
 		'lblStatus
 		'
 		Me.lblStatus.AutoSize = True
-		Me.lblStatus.Location = New System.Drawing.Point(37, 42)
+		Me.lblStatus.Location = New System.Drawing.Point(340, 129)
 		Me.lblStatus.Name = "lblStatus"
 		Me.lblStatus.Size = New System.Drawing.Size(48, 17)
 		Me.lblStatus.TabIndex = 14
@@ -293,10 +293,10 @@ Partial Class frmDiscountGuest
 		'
 		'txtStatus
 		'
-		Me.txtStatus.Location = New System.Drawing.Point(147, 40)
+		Me.txtStatus.Location = New System.Drawing.Point(430, 127)
 		Me.txtStatus.MaxLength = 30
 		Me.txtStatus.Name = "txtStatus"
-		Me.txtStatus.Size = New System.Drawing.Size(116, 23)
+		Me.txtStatus.Size = New System.Drawing.Size(115, 23)
 		Me.txtStatus.TabIndex = 13
 		Me.txtStatus.Text = "txtStatus"
 		Me.txtStatus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -304,7 +304,7 @@ Partial Class frmDiscountGuest
 		'lblGhiChu
 		'
 		Me.lblGhiChu.AutoSize = True
-		Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+		Me.lblGhiChu.Location = New System.Drawing.Point(340, 157)
 		Me.lblGhiChu.Name = "lblGhiChu"
 		Me.lblGhiChu.Size = New System.Drawing.Size(55, 17)
 		Me.lblGhiChu.TabIndex = 15
@@ -312,11 +312,11 @@ Partial Class frmDiscountGuest
 		'
 		'txtGhiChu
 		'
-		Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+		Me.txtGhiChu.Location = New System.Drawing.Point(430, 155)
 		Me.txtGhiChu.MaxLength = 50
 		Me.txtGhiChu.Multiline = True
 		Me.txtGhiChu.Name = "txtGhiChu"
-		Me.txtGhiChu.Size = New System.Drawing.Size(116, 23)
+		Me.txtGhiChu.Size = New System.Drawing.Size(115, 51)
 		Me.txtGhiChu.TabIndex = 14
 		Me.txtGhiChu.Text = "txtGhiChu"
 		'
@@ -325,7 +325,7 @@ Partial Class frmDiscountGuest
 		Me.AcceptButton = Me.cmdOk
 		Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
 		Me.CancelButton = Me.cmdCancel
-		Me.ClientSize = New System.Drawing.Size(557, 194)
+		Me.ClientSize = New System.Drawing.Size(557, 256)
 		Me.Controls.Add(Me.cboGuest)
 		Me.Controls.Add(Me.lblGuest)
 		Me.Controls.Add(Me.txtNgayThang)

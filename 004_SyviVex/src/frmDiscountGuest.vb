@@ -85,8 +85,8 @@ Friend Class frmDiscountGuest
         End Try
         Return True
 System_Error:
-        ' Col must be set even when InputData is False, because the error title is read from it.
-        MessageBox.Show(sError, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' Col is set only in input mode; an edit (Show) has only the record's Title.
+        MessageBox.Show(sError, If(mvarCol Is Nothing, mvarObjCurrent.Title, mvarCol.Title), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Return False
     End Function
     Public Property Col() As BLHColDiscountGuest
@@ -176,6 +176,19 @@ System_Error:
     End Function
     Public Function PrepareControls() As Boolean
         Try
+            ' The guests and the users to choose from, read on the record's connection.
+            Dim mColGuest As New BFOGuest05.BFOColGuest
+            mColGuest.DBWork = mvarObjCurrent.DBWork
+            mColGuest.DataIOMethod = mvarObjCurrent.DataIOMethod
+            mColGuest.Title = mvarObjCurrent.Title
+            mColGuest.LoadAll()
+            mColGuest.ShowToComboBox(cboGuest)
+            Dim mColNguoiDung As New PRINOVO.BSColNguoiDung
+            mColNguoiDung.DBWork = mvarObjCurrent.DBWork
+            mColNguoiDung.DataIOMethod = mvarObjCurrent.DataIOMethod
+            mColNguoiDung.Title = mvarObjCurrent.Title
+            mColNguoiDung.LoadAll()
+            mColNguoiDung.ShowToComboBox(cboNguoiDung)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -186,9 +199,10 @@ System_Error:
         Try
             Select Case True
                 Case sender Is cboGuest
-                    mvarObjCurrent.Guest = CType(cboGuest.SelectedItem, BFOGuest05.BFOGuest)
+                    ' A list cleared for a new record leaves the record's own guest and user (not Nothing).
+                    If cboGuest.SelectedItem IsNot Nothing Then mvarObjCurrent.Guest = CType(cboGuest.SelectedItem, BFOGuest05.BFOGuest)
                 Case sender Is cboNguoiDung
-                    mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, PRINOVO.BSNguoiDung)
+                    If cboNguoiDung.SelectedItem IsNot Nothing Then mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, PRINOVO.BSNguoiDung)
             End Select
             ' If the cast above throws, this is skipped and Ok keeps its previous state.
             cmdOk.Enabled = True

@@ -188,6 +188,13 @@ Friend Class frmTaiKhoanGiamTru
     
     Public Function PrepareControls() As Boolean
         Try
+            ' The users to choose from, read on the record's connection.
+            Dim mColNguoiDung As New BSColNguoiDung
+            mColNguoiDung.DBWork = mvarObjCurrent.DBWork
+            mColNguoiDung.DataIOMethod = mvarObjCurrent.DataIOMethod
+            mColNguoiDung.Title = mvarObjCurrent.Title
+            mColNguoiDung.LoadAll()
+            mColNguoiDung.ShowToComboBox(cboNguoiDung)
             PrepareControls = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Stop)
@@ -201,7 +208,8 @@ Friend Class frmTaiKhoanGiamTru
                 Case sender Is cboNguoiDung
                     ' This also fires when the selection is set from code, so loading a record
                     ' re-enables cmdOk.
-                    mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, BSNguoiDung)
+                    ' A list cleared for a new record leaves the record's own user (not Nothing).
+                    If cboNguoiDung.SelectedItem IsNot Nothing Then mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, BSNguoiDung)
             End Select
             cmdOk.Enabled = True
         Catch ex As Exception

@@ -81,8 +81,8 @@ Friend Partial Class frmTheoDoiTyGia
         End Try
         Return True
 InvalidField:
-        ' Col must be set before OK is clicked, because its Title captions this message.
-        MessageBox.Show(mng, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        ' Col is set only in input mode; an edit (Show) has only the record's Title.
+        MessageBox.Show(mng, If(mvarCol Is Nothing, mvarObjCurrent.Title, mvarCol.Title), MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Return False
     End Function
 

@@ -157,9 +157,9 @@ Partial Class frmMain
         'lvList
         '
         Me.lvList.GridLines = True
-        Me.lvList.Location = New System.Drawing.Point(9, 36)
+        Me.lvList.Location = New System.Drawing.Point(9, 80)
         Me.lvList.Name = "lvList"
-        Me.lvList.Size = New System.Drawing.Size(458, 295)
+        Me.lvList.Size = New System.Drawing.Size(458, 251)
         Me.lvList.TabIndex = 16
         Me.lvList.UseCompatibleStateImageBehavior = False
         Me.lvList.View = System.Windows.Forms.View.Details
@@ -338,7 +338,7 @@ Partial Class frmMain
         Me.cmdRead.BackColor = System.Drawing.Color.Transparent
         Me.cmdRead.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.cmdRead.ForeColor = System.Drawing.Color.Red
-        Me.cmdRead.Location = New System.Drawing.Point(33, 18)
+        Me.cmdRead.Location = New System.Drawing.Point(300, 12)
         Me.cmdRead.Name = "cmdRead"
         Me.cmdRead.Size = New System.Drawing.Size(134, 46)
         Me.cmdRead.TabIndex = 2
@@ -419,9 +419,9 @@ Partial Class frmMain
         '
         Me.txtDatabase.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.txtDatabase.ForeColor = System.Drawing.Color.Blue
-        Me.txtDatabase.Location = New System.Drawing.Point(91, 15)
+        Me.txtDatabase.Location = New System.Drawing.Point(300, 15)
         Me.txtDatabase.Name = "txtDatabase"
-        Me.txtDatabase.Size = New System.Drawing.Size(100, 26)
+        Me.txtDatabase.Size = New System.Drawing.Size(160, 26)
         Me.txtDatabase.TabIndex = 18
         Me.txtDatabase.Text = "HotelSystem"
         Me.txtDatabase.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -429,7 +429,7 @@ Partial Class frmMain
         'Label2
         '
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(20, 18)
+        Me.Label2.Location = New System.Drawing.Point(225, 18)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(65, 16)
         Me.Label2.TabIndex = 0
@@ -438,7 +438,7 @@ Partial Class frmMain
         'Label3
         '
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(49, 46)
+        Me.Label3.Location = New System.Drawing.Point(225, 46)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(37, 16)
         Me.Label3.TabIndex = 2
@@ -448,9 +448,9 @@ Partial Class frmMain
         '
         Me.txtServer.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.txtServer.ForeColor = System.Drawing.Color.Blue
-        Me.txtServer.Location = New System.Drawing.Point(91, 42)
+        Me.txtServer.Location = New System.Drawing.Point(300, 42)
         Me.txtServer.Name = "txtServer"
-        Me.txtServer.Size = New System.Drawing.Size(100, 26)
+        Me.txtServer.Size = New System.Drawing.Size(160, 26)
         Me.txtServer.TabIndex = 19
         Me.txtServer.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -461,7 +461,7 @@ Partial Class frmMain
         Me.cmdCheckOut.ForeColor = System.Drawing.Color.White
         Me.cmdCheckOut.Image = Global.VellaRex.My.Resources.Resources._104_Errors_64x64_72
         Me.cmdCheckOut.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.cmdCheckOut.Location = New System.Drawing.Point(469, 337)
+        Me.cmdCheckOut.Location = New System.Drawing.Point(480, 279)
         Me.cmdCheckOut.Name = "cmdCheckOut"
         Me.cmdCheckOut.Size = New System.Drawing.Size(149, 52)
         Me.cmdCheckOut.TabIndex = 37

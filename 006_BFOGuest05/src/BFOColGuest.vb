@@ -838,6 +838,21 @@ Public Class BFOColGuest
                                         ByRef mvarColPhanLoaiKhach As BLColIndex, _
                                         ByRef mvarColAgent As BLColKhachHang1, _
                                         ByRef mvarColCompany As BLColKhachHang1) As BFOGuest
+        ' The search dialog lists the guests found by name, phone, passport or e-mail; OK gives
+        ' back the one chosen. Finding a guest needs none of the look-up lists.
+        Dim mFrm As New frmSearchGuest
+        Try
+            mFrm.ColGuest = New BFOColGuest
+            mFrm.ColGuest.DBWork = SQLOpen
+            mFrm.ColGuest.DataIOMethod = IOMethod
+            mFrm.ColGuest.ReportFileName = ReportFileName
+            mFrm.ColGuest.Title = mFrm.Text
+            If mFrm.ShowDialog() = DialogResult.OK Then Return mFrm.lvGuest.SelectedItems(0).Tag
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, mFrm.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            mFrm.Dispose()
+        End Try
         Return Nothing
     End Function
 End Class

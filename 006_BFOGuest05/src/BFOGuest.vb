@@ -1671,6 +1671,8 @@ Public Class BFOGuest
             Catch ex As Exception
                 Tran.Rollback()
                 MessageBox.Show(ex.Message.ToString, "Save Scan Passport", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' Nothing was written.
+                Return False
             End Try
             cmdTemp = Nothing
             Return True

@@ -186,7 +186,44 @@ Public Class BFOGuestReservation
     End Property
 #End Region
 #Region " Object's functions MUST have "
+    ''' <summary>
+    ''' Opens the edit dialog on this guest, its combo boxes listing the look-up rows of DBWork.
+    ''' True when OK took the entries back into the object; saving is left to the caller.
+    ''' </summary>
     Public Function Show(Optional ByRef frmCaption As String = "") As Boolean
+        Dim mForm As New frmGuestReservation
+        Try
+            If Trim(frmCaption) <> "" Then mForm.Text = frmCaption
+            If Not SetControlToObject(mForm) Then Return False
+            Dim mColTitles As New BLData60.BLColIndex(mLib.TABLE_GuestTitle)
+            Dim mColGuestType As New BLData60.BLColIndex(mLib.TABLE_GuestType)
+            Dim mColCountry As New BLData60.BLColMaTenParent(mLib.TABLE_CHQuocGia)
+            Dim mColSource As New BLData60.BLColMaTenParent(mLib.TABLE_GuestSource)
+            Dim mColKhachHang As New BL05KhachHang1.BLColKhachHang1(mLib.TABLE_KhachHang)
+            For Each mCol As Object In New Object() {mColTitles, mColGuestType, mColCountry, mColSource, mColKhachHang}
+                mCol.DBWork = Me.DBWork
+                mCol.DataIOMethod = Me.DataIOMethod
+                mCol.Title = Me.Title
+                mCol.LoadAll()
+            Next
+            mColTitles.ShowToComboBox(Me.cboTitles)
+            mColGuestType.ShowToComboBox(Me.cboGuestType)
+            For Each mObj As BLData60.BLMaTenParent In mColCountry
+                Me.cboCountry.Items.Add(mObj)
+            Next
+            For Each mObj As BLData60.BLMaTenParent In mColSource
+                Me.cboSource.Items.Add(mObj)
+            Next
+            mColKhachHang.ShowToComboBox(Me.cboAgent)
+            mColKhachHang.ShowToComboBox(Me.cboCompany)
+            ShowObject()
+            Return mForm.ShowDialog() = DialogResult.OK
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        Finally
+            mForm.Dispose()
+        End Try
     End Function
     ''' <summary>
     ''' mForm is late bound, so the form must expose controls with exactly these names. A missing
@@ -286,6 +323,13 @@ Public Class BFOGuestReservation
             'Other properties here
             mvarGroupsGuest = If(txtGroupsGuest.Text.Trim <> "", CInt(txtGroupsGuest.Text.Trim), 0)
             mvarFlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            ' The combo boxes hold the look-up objects themselves (Show fills them).
+            If Me.cboTitles.SelectedItem IsNot Nothing Then mvarTitles = Me.cboTitles.SelectedItem
+            If Me.cboCountry.SelectedItem IsNot Nothing Then mvarCountry = Me.cboCountry.SelectedItem
+            If Me.cboAgent.SelectedItem IsNot Nothing Then mvarAgent = Me.cboAgent.SelectedItem
+            If Me.cboCompany.SelectedItem IsNot Nothing Then mvarCompany = Me.cboCompany.SelectedItem
+            If Me.cboSource.SelectedItem IsNot Nothing Then mvarSource = Me.cboSource.SelectedItem
+            If Me.cboGuestType.SelectedItem IsNot Nothing Then mvarGuestType = Me.cboGuestType.SelectedItem
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -526,6 +570,11 @@ Public Class BFOGuestReservation
         If Not BLData60.BNHDataLibrary.IsNumber(e) Then
             e.Handled = True
         End If
+    End Sub
+
+    ' OK closes the dialog only once the entries are taken back into the object.
+    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
+        If TakeObject() Then cmdOK.FindForm().DialogResult = DialogResult.OK
     End Sub
 #End Region
 

@@ -167,7 +167,8 @@ Public Class DATA_FOGuestPassport
                 mvarGUID = IIf(myReader.IsDBNull(1), System.Guid.Empty, myReader.GetValue(1))
                 mvarParent = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
                 mvarParentGUID = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
-                mvarPassImage = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
+                ' The column holds the image's BMP bytes; the Bitmap is read back from them.
+                mvarPassImage = If(myReader.IsDBNull(4), Nothing, New Bitmap(New MemoryStream(CType(myReader.GetValue(4), Byte()))))
                 mvarGhiChu = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
                 mvarPathOfImage = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
@@ -244,7 +245,8 @@ Public Class DATA_FOGuestPassport
         ' PassImage must be set before Save; this runs outside the Try, so a missing image throws
         ' to the caller with no message box.
         mvarPassImage.Save(ms, ImageFormat.Bmp)
-        Dim _Fig As Byte() = ms.GetBuffer()
+        ' Only the bytes written, not the stream's whole buffer.
+        Dim _Fig As Byte() = ms.ToArray()
         mySQL.Parameters.AddWithValue("@mvarPassImage", _Fig)
 
         mySQL.Parameters.AddWithValue("@mvarGhiChu", mvarGhiChu)

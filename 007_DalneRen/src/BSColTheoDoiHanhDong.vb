@@ -665,7 +665,7 @@ Public Class BSColTheoDoiHanhDong
         Dim ArrList As ArrayList, mRow As Object, FieldsArray() As Object
 
         Try
-            strSQL = "BS_DATA_TheoDoiHoatDong_Load_ByNgayThangActionID"
+            strSQL = "BS_DATA_TheoDoiHoatDong_Load_ByNgayThangObjectID"
             mCmd.CommandText = strSQL
             mCmd.Connection = DBWork
 

@@ -36,6 +36,7 @@ Public Class BSHSubFunctions
                     .ShowCollectionToListview(False)
                     .Show()
                 End With
+                Return True
 
             End If
         Catch ex As Exception
@@ -65,6 +66,7 @@ Public Class BSHSubFunctions
                     .ShowCollectionToListview(False)
                     .Show()
                 End With
+                Return True
 
             End If
         Catch ex As Exception
@@ -94,6 +96,7 @@ Public Class BSHSubFunctions
                     .ShowCollectionToListview(False)
                     .Show()
                 End With
+                Return True
 
             End If
         Catch ex As Exception
@@ -124,6 +127,7 @@ Public Class BSHSubFunctions
                     .ShowCollectionToListview(False)
                     .Show()
                 End With
+                Return True
 
             End If
         Catch ex As Exception
@@ -154,6 +158,7 @@ Public Class BSHSubFunctions
                     .ShowCollectionToListview(False)
                     .Show()
                 End With
+                Return True
 
             End If
         Catch ex As Exception
@@ -171,12 +176,21 @@ Public Class BSHSubFunctions
             ColNguoiDung.DBWork = SQLOpen
             ColNguoiDung.DataIOMethod = DataIO
             ColNguoiDung.LoadAll(0)
+            ' The groups, for the group picker of a user without a group (Apply group).
+            Dim mColNhom As New BSColNhom
+            mColNhom.DBWork = SQLOpen
+            mColNhom.DataIOMethod = DataIO
+            mColNhom.LoadAll()
             Dim frmPhanQuyen As New frmPhanQuyenNguoiDung
             With frmPhanQuyen
                 .Text = "Phân quyền người dùng"
                 .CreateHeaderListview()
                 .ColNguoiDung = ColNguoiDung
+                .ColNhom = mColNhom
                 .UserLogin = mObjLogin
+                ' Every error box of the form takes its caption from mObject.
+                .mObject = New BSPhanQuyenNguoiDung
+                .mObject.Title = .Text
                 ' The rights list is built from the BS_DMUC_Quyen table name, the same name as in
                 ' SystemTableID.
                 .ColQuyen = New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
@@ -214,6 +228,8 @@ Public Class BSHSubFunctions
                 .CreateHeaderListview()
                 .ColNhom = mColNhom
                 .UserLogin = mObjLogin
+                .mObject = New BSPhanQuyenNguoiDung("BS_DMUC_QuyenNhom")
+                .mObject.Title = .Text
                 .ColQuyen = New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
                 .ColQuyen.DBWork = SQLOpen
                 .ColQuyen.DataIOMethod = DataIO

@@ -226,7 +226,7 @@ TheExit:
         Else
             cmdNone.Enabled = False
             cmdNone.Visible = False
-            ' Without Done, OK takes Cancel's spot (x 373 to 452) and Cancel takes Done's (452 to
+            ' Without Done, OK takes Cancel's spot (x 340 to 425) and Cancel takes Done's (425 to
             ' 510), closing the gap.
             cmdOk.Location = cmdCancel.Location
             cmdCancel.Location = cmdNone.Location

@@ -320,6 +320,11 @@ Friend Class frmPhanQuyenNhom
 
     Private Sub cmdRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveAll.Click
         Try
+            ' Each listed right is deleted at once, as Remove does.
+            For Each mSelect As ListViewItem In Me.lvQuyen.Items
+                Dim mUser As BSPhanQuyenNguoiDung = mSelect.Tag
+                mUser.Delete()
+            Next
             ' This single-line If also ends at Else, so the list is cleared and cmdOk is enabled
             ' in both modes, but group rights are emptied only when mvarIsNhom is set.
             If mvarIsNhom Then mvarGroupCurrent.Rights.RemoveAll() Else

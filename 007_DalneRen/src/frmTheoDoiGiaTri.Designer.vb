@@ -54,7 +54,7 @@ Partial Class frmTheoDoiGiaTri
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(375, 235)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -62,7 +62,7 @@ Partial Class frmTheoDoiGiaTri
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(290, 235)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -71,7 +71,7 @@ Partial Class frmTheoDoiGiaTri
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(460, 235)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Dõng"
@@ -79,7 +79,7 @@ Partial Class frmTheoDoiGiaTri
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 235)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&In"
@@ -87,31 +87,31 @@ Partial Class frmTheoDoiGiaTri
         'lblNgayThang
         '
         Me.lblNgayThang.AutoSize = True
-        Me.lblNgayThang.Location = New System.Drawing.Point(37, 42)
+        Me.lblNgayThang.Location = New System.Drawing.Point(37, 17)
         Me.lblNgayThang.Name = "lblNgayThang"
         Me.lblNgayThang.Size = New System.Drawing.Size(87, 19)
         Me.lblNgayThang.Text = "NgayThang"
         '
         'txtNgayThang
         '
-        Me.txtNgayThang.Location = New System.Drawing.Point(147, 40)
+        Me.txtNgayThang.Location = New System.Drawing.Point(147, 15)
         Me.txtNgayThang.MaxLength = 15
         Me.txtNgayThang.Name = "txtNgayThang"
-        Me.txtNgayThang.Size = New System.Drawing.Size(116, 23)
+        Me.txtNgayThang.Size = New System.Drawing.Size(180, 23)
         Me.txtNgayThang.TabIndex = 2
         Me.txtNgayThang.Text = "txtNgayThang"
         '
         'lblOldValue
         '
         Me.lblOldValue.AutoSize = True
-        Me.lblOldValue.Location = New System.Drawing.Point(37, 42)
+        Me.lblOldValue.Location = New System.Drawing.Point(37, 47)
         Me.lblOldValue.Name = "lblOldValue"
         Me.lblOldValue.Size = New System.Drawing.Size(87, 19)
         Me.lblOldValue.Text = "OldValue"
         '
         'txtOldValue
         '
-        Me.txtOldValue.Location = New System.Drawing.Point(147, 40)
+        Me.txtOldValue.Location = New System.Drawing.Point(147, 45)
         Me.txtOldValue.MaxLength = 30
         Me.txtOldValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtOldValue.Name = "txtOldValue"
@@ -122,14 +122,14 @@ Partial Class frmTheoDoiGiaTri
         'lblNewValue
         '
         Me.lblNewValue.AutoSize = True
-        Me.lblNewValue.Location = New System.Drawing.Point(37, 42)
+        Me.lblNewValue.Location = New System.Drawing.Point(37, 77)
         Me.lblNewValue.Name = "lblNewValue"
         Me.lblNewValue.Size = New System.Drawing.Size(87, 19)
         Me.lblNewValue.Text = "NewValue"
         '
         'txtNewValue
         '
-        Me.txtNewValue.Location = New System.Drawing.Point(147, 40)
+        Me.txtNewValue.Location = New System.Drawing.Point(147, 75)
         Me.txtNewValue.MaxLength = 30
         Me.txtNewValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtNewValue.Name = "txtNewValue"
@@ -140,14 +140,14 @@ Partial Class frmTheoDoiGiaTri
         'lblFlagType
         '
         Me.lblFlagType.AutoSize = True
-        Me.lblFlagType.Location = New System.Drawing.Point(37, 42)
+        Me.lblFlagType.Location = New System.Drawing.Point(37, 107)
         Me.lblFlagType.Name = "lblFlagType"
         Me.lblFlagType.Size = New System.Drawing.Size(87, 19)
         Me.lblFlagType.Text = "FlagType"
         '
         'txtFlagType
         '
-        Me.txtFlagType.Location = New System.Drawing.Point(147, 40)
+        Me.txtFlagType.Location = New System.Drawing.Point(147, 105)
         Me.txtFlagType.MaxLength = 30
         Me.txtFlagType.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtFlagType.Name = "txtFlagType"
@@ -158,14 +158,14 @@ Partial Class frmTheoDoiGiaTri
         'lblStatus
         '
         Me.lblStatus.AutoSize = True
-        Me.lblStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblStatus.Location = New System.Drawing.Point(37, 137)
         Me.lblStatus.Name = "lblStatus"
         Me.lblStatus.Size = New System.Drawing.Size(87, 19)
         Me.lblStatus.Text = "Status"
         '
         'txtStatus
         '
-        Me.txtStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtStatus.Location = New System.Drawing.Point(147, 135)
         Me.txtStatus.MaxLength = 30
         Me.txtStatus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtStatus.Name = "txtStatus"
@@ -176,16 +176,16 @@ Partial Class frmTheoDoiGiaTri
         'lblNguoiDung
         '
         Me.lblNguoiDung.AutoSize = True
-        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 42)
+        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 167)
         Me.lblNguoiDung.Name = "lblNguoiDung"
         Me.lblNguoiDung.Size = New System.Drawing.Size(87, 19)
         Me.lblNguoiDung.Text = "NguoiDung"
         '
         'cboNguoiDung
         '
-        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 40)
+        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 165)
         Me.cboNguoiDung.Name = "cboNguoiDung"
-        Me.cboNguoiDung.Size = New System.Drawing.Size(116, 23)
+        Me.cboNguoiDung.Size = New System.Drawing.Size(180, 23)
         Me.cboNguoiDung.TabIndex = 7
         Me.cboNguoiDung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboNguoiDung.Text = "cboNguoiDung"
@@ -193,17 +193,17 @@ Partial Class frmTheoDoiGiaTri
         'lblTGTN
         '
         Me.lblTGTN.AutoSize = True
-        Me.lblTGTN.Location = New System.Drawing.Point(37, 42)
+        Me.lblTGTN.Location = New System.Drawing.Point(37, 197)
         Me.lblTGTN.Name = "lblTGTN"
         Me.lblTGTN.Size = New System.Drawing.Size(87, 19)
         Me.lblTGTN.Text = "TGTN"
         '
         'txtTGTN
         '
-        Me.txtTGTN.Location = New System.Drawing.Point(147, 40)
+        Me.txtTGTN.Location = New System.Drawing.Point(147, 195)
         Me.txtTGTN.MaxLength = 15
         Me.txtTGTN.Name = "txtTGTN"
-        Me.txtTGTN.Size = New System.Drawing.Size(116, 23)
+        Me.txtTGTN.Size = New System.Drawing.Size(180, 23)
         Me.txtTGTN.TabIndex = 8
         Me.txtTGTN.Text = "txtTGTN"
         '
@@ -212,7 +212,7 @@ Partial Class frmTheoDoiGiaTri
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 275)
         Me.Controls.Add(Me.txtNgayThang)
         Me.Controls.Add(Me.lblNgayThang)
         Me.Controls.Add(Me.txtOldValue)

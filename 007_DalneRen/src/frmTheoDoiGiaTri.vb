@@ -77,7 +77,7 @@ Partial Friend Class frmTheoDoiGiaTri
         End Try
         Return True
 ErrorHandler:
-        System.Windows.Forms.MessageBox.Show(vURLField, Col.Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+        System.Windows.Forms.MessageBox.Show(vURLField, mObject.Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         Return False
     End Function
     Private mvarCol As BSColTheoDoiGiaTri
@@ -178,7 +178,7 @@ ErrorHandler:
         Else
             cmdNone.Enabled = False
             cmdNone.Visible = False
-            ' With cmdNone hidden, OK takes Cancel's place (452) and Cancel takes None's (510).
+            ' With cmdNone hidden, OK takes Cancel's place (375) and Cancel takes None's (460).
             cmdOk.Location = cmdCancel.Location
             cmdCancel.Location = cmdNone.Location
         End If
@@ -224,6 +224,15 @@ ErrorHandler:
     End Function
     Public Function PrepareControls() As Boolean
         Try
+            ' The user combo lists the users; they are loaded over the record's connection when
+            ' the caller gave none.
+            If mvarColNguoiDung Is Nothing Then
+                mvarColNguoiDung = New PRINOVO.BSColNguoiDung
+                mvarColNguoiDung.DBWork = mvarObjCurrent.DBWork
+                mvarColNguoiDung.DataIOMethod = mvarObjCurrent.DataIOMethod
+                mvarColNguoiDung.LoadAll()
+            End If
+            mvarColNguoiDung.ShowToComboBox(cboNguoiDung)
             Return True
         Catch ex As System.Exception
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, mObject.Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)

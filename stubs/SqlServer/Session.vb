@@ -304,6 +304,8 @@ Public Class Session
     Private Function CallProcedure(name As String, params As List(Of RpcParam), w As TdsWriter) As Long
         name = name.Replace("[", "").Replace("]", "")
         name = name.Substring(name.LastIndexOf("."c) + 1)
+        ' MariaDB names are at most 64 characters: a longer procedure name stands for its first 64.
+        If name.Length > 64 Then name = name.Substring(0, 64)
         Dim procParams = ProcedureParameters(name)
         Dim sql As New StringBuilder, args As New List(Of String), outs As New List(Of Integer)
         Dim outRow As Object() = Nothing
