@@ -49,12 +49,6 @@ Public Class CustomerTests
                End Sub
     End Function
 
-    ' Presses a button after the step returns, so a message box the click shows is answered by the
-    ' next step.
-    Private Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New Action(Sub() CType(f.Controls.Find(sButton, True)(0), Button).PerformClick()))
-    End Function
-
     Private Shared Function Entry(ByVal sMa As String, ByVal ParamArray steps() As Action(Of Form)) As Action(Of Form)
         Return Dialogs.Both(Dialogs.Both(steps), Dialogs.Type("txtMa", sMa), Dialogs.Type("txtTen", "Khách " & sMa), Dialogs.Click("cmdOk"))
     End Function
@@ -132,7 +126,7 @@ Public Class CustomerTests
     Public Sub ANumberFieldWithLettersIsRefusedAndNothingIsSaved()
         Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "N", 1)
         Assert.True(mKH.Save())
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtTen", "Đổi tên"), Dialogs.Type("txtCapDo", "abc"), ClickLater("cmdOk")),
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtTen", "Đổi tên"), Dialogs.Type("txtCapDo", "abc"), Dialogs.ClickLater("cmdOk")),
                                Dialogs.Close, Dialogs.Click("cmdCancel"))
             Assert.False(mKH.Show(mColLoai, mColRate))
             Assert.Equal("Take Object", d.Seen(1))

@@ -70,11 +70,6 @@ Public Class DalneRenTests
         Return CType(f.Controls.Find(sName, True)(0), T)
     End Function
 
-    ' Presses a button after the step has returned, for a button that opens a dialog of its own.
-    Private Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() Find(Of Button)(f, sButton).PerformClick()))
-    End Function
-
     Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
         For Each o As Object In cbo.Items
             If o.ToString = sText Then cbo.SelectedItem = o
@@ -168,7 +163,7 @@ Public Class DalneRenTests
         Assert.True(mRight.Save())
         Using d As New Dialogs(Sub(f)
                                    Pick(Find(Of ComboBox)(f, "cboNguoiDung"), mUser.UserName)
-                                   ClickLater("cmdApplyGroup")(f)
+                                   Dialogs.ClickLater("cmdApplyGroup")(f)
                                End Sub, _
                                Dialogs.Close, _
                                Sub(f)
@@ -324,7 +319,7 @@ Public Class DalneRenTests
     Public Sub AWrongDateIsRefused()
         Dim mGT As New BSColTheoDoiGiaTri
         mGT.DBWork = Example.SQLOpen
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNgayThang", "abc"), ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNgayThang", "abc"), Dialogs.ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
             mGT.InputData("Giá trị", True, Example.mUser)
             Assert.Equal(New String() {"Giá trị", "", "Giá trị"}, d.Seen.ToArray)
         End Using
@@ -332,7 +327,7 @@ Public Class DalneRenTests
 
         Dim mCa As New BS_DATA_TraceShift_COLL
         mCa.DBWork = Example.SQLOpen
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtOpenTime", "xyz"), ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtOpenTime", "xyz"), Dialogs.ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
             BS_DATA_TraceShift_CTRL.InputData(Example.SQLOpen, mCa, "Ca", True)
             Assert.Equal(3, d.Seen.Count)
         End Using

@@ -48,6 +48,12 @@ Friend Class Dialogs
         Return Sub(f) CType(f.Controls.Find(sButton, True)(0), Button).PerformClick()
     End Function
 
+    ' Presses the button once the step is over: for a button whose click shows a message box, which
+    ' the next step then answers.
+    Public Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf CType(f.Controls.Find(sButton, True)(0), Button).PerformClick))
+    End Function
+
     ' Several steps on one form.
     Public Shared Function Both(ByVal ParamArray steps() As Action(Of Form)) As Action(Of Form)
         Return Sub(f)

@@ -32,12 +32,6 @@ Public Class GuestTests
         Return g
     End Function
 
-    ' A click whose handler shows a message box: it runs once this step is over, so the next step
-    ' can answer the box.
-    Private Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf CType(f.Controls.Find(sButton, True)(0), Button).PerformClick))
-    End Function
-
     ' A guest saved by the admin user (ID 1), with its look-ups set.
     Private Function SavedGuest(Optional ByVal nParent As Integer = 0) As BFOGuest
         Dim g As BFOGuest = NewGuest()
@@ -195,8 +189,8 @@ Public Class GuestTests
     ' G3: searching with no box filled and OK with no guest chosen are refused; Cancel gives Nothing.
     <Fact>
     Public Sub TheSearchDialogRefusesOKWithoutAGuestAndCancelGivesNothing()
-        Using d As New Dialogs(ClickLater("cmdSearch"), Dialogs.Close, ClickLater("cmdOK"), Dialogs.Close,
-                               Dialogs.Both(Dialogs.Type("txtPhone", "x" & sTag), Dialogs.Click("cmdSearch"), ClickLater("cmdOK")), Dialogs.Close,
+        Using d As New Dialogs(Dialogs.ClickLater("cmdSearch"), Dialogs.Close, Dialogs.ClickLater("cmdOK"), Dialogs.Close,
+                               Dialogs.Both(Dialogs.Type("txtPhone", "x" & sTag), Dialogs.Click("cmdSearch"), Dialogs.ClickLater("cmdOK")), Dialogs.Close,
                                Dialogs.Click("cmdCancel"))
             Assert.Null(BFOColGuest.SearchGuest1(Example.SQLOpen, mIO, "", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing))
             Assert.Equal(7, d.Seen.Count)
@@ -303,7 +297,7 @@ Public Class GuestTests
     <Fact>
     Public Sub ABadNumberKeepsTheReservationDialogOpen()
         Dim r As BFOGuestReservation = NewReservationGuest()
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtGuestName", "Res" & sTag), Dialogs.Type("txtGroupsGuest", "12a"), ClickLater("cmdOK")),
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtGuestName", "Res" & sTag), Dialogs.Type("txtGroupsGuest", "12a"), Dialogs.ClickLater("cmdOK")),
                                Dialogs.Close, Dialogs.Click("cmdCancel"))
             Assert.False(r.Show())
             Assert.Equal(New String() {"Khách đặt phòng", "Khách đặt phòng", "Khách đặt phòng"}, d.Seen.ToArray)

@@ -70,15 +70,6 @@ Public Class PRINOVOTests
                End Sub
     End Function
 
-    ' Presses the button once the step is over: for a button whose click shows a message box,
-    ' which the next step then answers.
-    Private Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim cmd As Button = f.Controls.Find(sButton, True)(0)
-                   f.BeginInvoke(New MethodInvoker(AddressOf cmd.PerformClick))
-               End Sub
-    End Function
-
     ' The OK button of a message box that asks OK / Cancel.
     Private Shared ReadOnly ClickOK As Action(Of Form) = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
@@ -94,7 +85,7 @@ Public Class PRINOVOTests
         Dim frm As frmListviewBS = ListWindow(lv)
         Try
             Row(lv, "<Thêm mới>..")
-            Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sUser), Dialogs.Type("txtPassword", "mk1"), Dialogs.Type("txtRetypePass", "mk2"), ClickLater("cmdOk")), _
+            Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sUser), Dialogs.Type("txtPassword", "mk1"), Dialogs.Type("txtRetypePass", "mk2"), Dialogs.ClickLater("cmdOk")), _
                                    Dialogs.Close, _
                                    Dialogs.Both(Dialogs.Type("txtRetypePass", "mk1"), Pick("cboNhom", "Quản trị"), Dialogs.Click("cmdOk")))
                 frm.lvListview_DoubleClick(Nothing, EventArgs.Empty)
@@ -262,9 +253,9 @@ Public Class PRINOVOTests
         Dim nd As BSNguoiDung = NewUser("cu")
         Assert.True(LogsIn(nd.UserName, "cu"))
         Dim bEmptyOK As Boolean = True
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtOldPassWord", "sai"), Dialogs.Type("txtNewPassword", "moi"), Dialogs.Type("txtNewPasswordConfirm", "moi"), ClickLater("cmdOk")), _
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtOldPassWord", "sai"), Dialogs.Type("txtNewPassword", "moi"), Dialogs.Type("txtNewPasswordConfirm", "moi"), Dialogs.ClickLater("cmdOk")), _
                                Dialogs.Close, _
-                               Dialogs.Both(Dialogs.Type("txtOldPassWord", "cu"), Dialogs.Type("txtNewPasswordConfirm", "khac"), ClickLater("cmdOk")), _
+                               Dialogs.Both(Dialogs.Type("txtOldPassWord", "cu"), Dialogs.Type("txtNewPasswordConfirm", "khac"), Dialogs.ClickLater("cmdOk")), _
                                Dialogs.Close, _
                                Dialogs.Both(Dialogs.Type("txtNewPassword", ""), Sub(f) bEmptyOK = f.Controls.Find("cmdOk", True)(0).Enabled, _
                                             Dialogs.Type("txtNewPassword", "moi"), Dialogs.Type("txtNewPasswordConfirm", "moi"), Dialogs.Click("cmdOk")), _
@@ -340,7 +331,7 @@ Public Class PRINOVOTests
         Dim sNgay As String = Today.ToString("MM/dd/yyyy")
         Dim col As New BSColThoiGianTruyNhap
         col.DBWork = Example.SQLOpen
-        Using d As New Dialogs(Dialogs.Both(Pick("cboUserName", nd.UserName), Dialogs.Type("txtLogIn", "13/45/2024"), ClickLater("cmdOk")), _
+        Using d As New Dialogs(Dialogs.Both(Pick("cboUserName", nd.UserName), Dialogs.Type("txtLogIn", "13/45/2024"), Dialogs.ClickLater("cmdOk")), _
                                Dialogs.Close, _
                                Dialogs.Both(Dialogs.Type("txtLogIn", sNgay), Dialogs.Type("txtLogOut", sNgay), Dialogs.Click("cmdOk"), Dialogs.Click("cmdNone")))
             Assert.True(col.InputData("Nhập thời gian truy nhập"))
@@ -380,7 +371,7 @@ Public Class PRINOVOTests
         Assert.True(tg.Save())
         Dim nActions As Integer = -1
         Using d As New Dialogs(Dialogs.Both(Sub(f) nActions = f.Controls.OfType(Of ListView)().First().Items.Count, _
-                                            Dialogs.Type("txtLogOut", "99/99/9999"), ClickLater("cmdOk")), _
+                                            Dialogs.Type("txtLogOut", "99/99/9999"), Dialogs.ClickLater("cmdOk")), _
                                Dialogs.Close, Dialogs.Click("cmdCancel"))
             Assert.False(tg.Show("Thời gian truy nhập"))
             Assert.Equal(3, d.Seen.Count)

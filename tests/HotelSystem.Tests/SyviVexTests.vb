@@ -36,12 +36,6 @@ Public Class SyviVexTests
                End Sub
     End Function
 
-    ' A click whose handler shows a message box: it runs once this step is over, so the next step
-    ' can answer the box.
-    Private Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(AddressOf CType(f.Controls.Find(sButton, True)(0), Button).PerformClick))
-    End Function
-
     Private Shared Function Currencies() As BLData60.BLColIndex
         Dim mCol As New BLData60.BLColIndex("DMUC_CHDonViTienTe") With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tỷ giá"}
         Assert.True(mCol.LoadAll())
@@ -144,7 +138,7 @@ Public Class SyviVexTests
         Dim mTG As BLTheoDoiTyGia = Rate(Today, 100)
         Dim mEdit As New BLTheoDoiTyGia With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tỷ giá " & sTag, .ID = mTG.ID}
         Assert.True(mEdit.Load())
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNgayThang", "13/45/2026"), ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNgayThang", "13/45/2026"), Dialogs.ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
             Assert.False(mEdit.Show(Currencies()))
             Assert.Equal(3, d.Seen.Count)
             Assert.Equal("Tỷ giá " & sTag, d.Seen(1))
