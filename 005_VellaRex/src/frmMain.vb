@@ -76,20 +76,9 @@ Public Class frmMain
         Try
             If Not KiemTraHanhKhach(txtGuestName.Text.Trim, txtRoomNo.Text.Trim, dtpDep.Value.Date, dtpArr.Value.Date) Then Exit Sub
             If Not CheckReader() Then Exit Sub
-            mObj = New SyviVex.DATA_FOLogKeyCard_CLS
-            mObj.DBWork = SQLOpen
-            mObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
-            mObj.Title = Me.Text
-            mObj.SoPhong = txtRoomNo.Text.Trim
-            mObj.GuestName = txtGuestName.Text.Trim
-            mObj.DateIn = dtpArr.Value.Date
-            mObj.DateOut = dtpDep.Value.Date
+            mObj = LogFromFields()
             mObj.CardNo = mEncoder.WriteKey(TimKhoa(mObj.SoPhong), mObj.GuestName, mObj.DateIn, mObj.DateOut)
-            mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKeySuccess
-            If mObj.Save() Then
-                SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
-                lvList.EnsureVisible(lvList.Items.Count - 1)
-            End If
+            SaveAndList(mObj, SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKeySuccess)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -125,6 +114,32 @@ Public Class frmMain
         Return True
     End Function
 
+    ' A key-card log row over this form's connection.
+    Private Function NewLog() As SyviVex.DATA_FOLogKeyCard_CLS
+        NewLog = New SyviVex.DATA_FOLogKeyCard_CLS
+        NewLog.DBWork = SQLOpen
+        NewLog.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
+        NewLog.Title = Me.Text
+    End Function
+
+    ' A log row of the room, guest and dates in the fields.
+    Private Function LogFromFields() As SyviVex.DATA_FOLogKeyCard_CLS
+        LogFromFields = NewLog()
+        LogFromFields.SoPhong = txtRoomNo.Text.Trim
+        LogFromFields.GuestName = txtGuestName.Text.Trim
+        LogFromFields.DateIn = dtpArr.Value.Date
+        LogFromFields.DateOut = dtpDep.Value.Date
+    End Function
+
+    ' Saves the row in the status given and lists it.
+    Private Sub SaveAndList(ByVal mObj As SyviVex.DATA_FOLogKeyCard_CLS, ByVal nStatus As SyviVex.DATA_FOLogKeyCard_CLS.LockStatus)
+        mObj.Parent = nStatus
+        If mObj.Save() Then
+            SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
+            lvList.EnsureVisible(lvList.Items.Count - 1)
+        End If
+    End Sub
+
     'Tim khoa cua phong trong mColAllPhongLock, "" khi khong co
     Private Function TimKhoa(ByVal RoomNo As String) As String
         TimKhoa = ""
@@ -140,22 +155,11 @@ Public Class frmMain
                 mObj = CType(lvList.SelectedItems(0).Tag, SyviVex.DATA_FOLogKeyCard_CLS).Copy()
             Else
                 If Not KiemTraHanhKhach(txtGuestName.Text.Trim, txtRoomNo.Text.Trim, dtpDep.Value.Date, dtpArr.Value.Date) Then Exit Sub
-                mObj = New SyviVex.DATA_FOLogKeyCard_CLS
-                mObj.DBWork = SQLOpen
-                mObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
-                mObj.Title = Me.Text
-                mObj.SoPhong = txtRoomNo.Text.Trim
-                mObj.GuestName = txtGuestName.Text.Trim
-                mObj.DateIn = dtpArr.Value.Date
-                mObj.DateOut = dtpDep.Value.Date
+                mObj = LogFromFields()
             End If
             If Not CheckReader() Then Exit Sub
             mEncoder.EraseKey()
-            mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKeySucsess
-            If mObj.Save() Then
-                SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
-                lvList.EnsureVisible(lvList.Items.Count - 1)
-            End If
+            SaveAndList(mObj, SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKeySucsess)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -186,10 +190,7 @@ Public Class frmMain
         Try
             nMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
             Do While mMaxID < nMaxID
-                mObj = New SyviVex.DATA_FOLogKeyCard_CLS
-                mObj.DBWork = SQLOpen
-                mObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
-                mObj.Title = Me.Text
+                mObj = NewLog()
                 mObj.ID = mMaxID
                 mMaxID += 1
                 ' A missing ID leaves the room empty.
@@ -198,19 +199,11 @@ Public Class frmMain
                         Case SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKey
                             If KiemTraHanhKhach(mObj.GuestName, mObj.SoPhong, mObj.DateOut, mObj.DateIn) Then
                                 mObj.CardNo = mEncoder.WriteKey(TimKhoa(mObj.SoPhong), mObj.GuestName, mObj.DateIn, mObj.DateOut)
-                                mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKeySuccess
-                                If mObj.Save() Then
-                                    SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
-                                    lvList.EnsureVisible(lvList.Items.Count - 1)
-                                End If
+                                SaveAndList(mObj, SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKeySuccess)
                             End If
                         Case SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKey
                             mEncoder.EraseKey()
-                            mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKeySucsess
-                            If mObj.Save() Then
-                                SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
-                                lvList.EnsureVisible(lvList.Items.Count - 1)
-                            End If
+                            SaveAndList(mObj, SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKeySucsess)
                     End Select
                 End If
             Loop
