@@ -228,10 +228,13 @@ Public Class BSNguoiDung
                 .mObject = Me
                 .CreateHeaderListview()
                 .ColNhom = mColNhom
+                .ColRight = mColRight
 
                 SetControlToObject(frm)
                 .PrepareControls()
                 ShowObject()
+                LoadRight()
+                Rights.ShowToListViewQuyen(.lvQuyen)
 
                 If mvarID = 0 Then
                     .SetSatusControl(TypeStatusControls.ChangePassword)
@@ -981,13 +984,11 @@ Public Class BSNguoiDung
                         Else
                             MessageBox.Show("Mật khẩu không hợp lệ!", "LogIn", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             mvarPassword = ""
-                            .txtUserName.Select()
-                            .ShowDialog()
+                            LogIn = LogIn()
                         End If
                     Else
                         MessageBox.Show("Không tìm thấy người dùng này!", "LogIn", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        .txtUserName.Select()
-                        .ShowDialog()
+                        LogIn = LogIn()
                     End If
                 Else
                     LogIn = False
@@ -1031,13 +1032,12 @@ Public Class BSNguoiDung
                                 LogIn = True
                             Else
                                 MessageBox.Show("Mật khẩu không hợp lệ!", "LogIn", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                .txtUserName.Select()
-                                .ShowDialog()
+                                mvarPassword = ""
+                                LogIn = LogIn(frmRef)
                             End If
                         Else
                             MessageBox.Show("Không tìm thấy người dùng này!", "LogIn", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            .txtUserName.Select()
-                            .ShowDialog()
+                            LogIn = LogIn(frmRef)
                         End If
                     Else
                         LogIn = False

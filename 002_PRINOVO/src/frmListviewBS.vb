@@ -268,6 +268,8 @@ Public Class frmListviewBS
                 Case TypeClass = BSSubFunction.TypePhanLoaiObejctBS.BSClassNguoiDung
                     ' A new user made from the selected one, entered and stored as a created one.
                     Dim ndung As BSNguoiDung = CType(Me.lvListview.SelectedItems(0).Tag, BSNguoiDung).Copy
+                    ' Its password is typed as a new user's, not the original's stored hash.
+                    ndung.Password = ""
                     If ndung.Show(mColNhom, mColRights, "Người dùng") Then
                         ndung.Save()
                         ndung.Password = New BSSymmCrypto().EncryptingMd5(ndung.Password, "<MD5_ENCODE_KEY>", "<MD5_CODE_KEY>")

@@ -11,7 +11,7 @@ Public Class frmMain
     Private mTmpRemoveLockStringValue As String
     ' The key-card encoder on the COM port of txtCOMPort, opened by CheckReader.
     Private mEncoder As New KeyEncoder.Encoder
-    ' The ID the next row of the key-card log gets; the rows from it on are new to the interface.
+    ' The ID of the next key-card log row to work: the first request still waiting at start-up, then each new row.
     Private mMaxID As Integer
 
 
@@ -270,7 +270,7 @@ Public Class frmMain
     ''' Handles the form's own Load, so it runs once, before the form is first shown.
     ''' </summary>
     Private Sub Interface_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim mObj As SyviVex.DATA_FOLogKeyCard_CLS
+        Dim mObj As SyviVex.DATA_FOLogKeyCard_CLS, nWaiting As Integer
         Try
             mHotelINI = New SyviVex.BLHotelINI
             mHotelINI.Load()
@@ -291,16 +291,21 @@ Public Class frmMain
             If Not OpenDatabase(mDatabaseName, mSeverName) Then Exit Sub
             mColAllPhongLock.DBWork = SQLOpen
             mColAllPhongLock.LoadAll()
-            ' The log so far; Timer1_Tick takes the rows from mMaxID on.
+            ' The log so far; Timer1_Tick takes the rows from mMaxID on, the first request still waiting.
             mMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
+            nWaiting = mMaxID
             For nID As Integer = 1 To mMaxID - 1
                 mObj = New SyviVex.DATA_FOLogKeyCard_CLS
                 mObj.DBWork = SQLOpen
                 mObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
                 mObj.Title = Me.Text
                 mObj.ID = nID
-                If mObj.Load() And mObj.SoPhong <> "" Then SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
+                If mObj.Load() And mObj.SoPhong <> "" Then
+                    SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
+                    If nWaiting = mMaxID And (mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKey Or mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKey) Then nWaiting = nID
+                End If
             Next
+            mMaxID = nWaiting
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

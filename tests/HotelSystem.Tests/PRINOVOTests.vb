@@ -121,20 +121,24 @@ Public Class PRINOVOTests
         Assert.True(LogsIn(nd.UserName, "moi"))
     End Sub
 
-    ' P2: a copy is a new user with the original's group; the original keeps its ID.
+    ' P2: a copy is a new user with the original's group, its password boxes empty for the one
+    ' typed; the original keeps its ID.
     <Fact>
     Public Sub CopyingAUserAddsAnotherAndKeepsTheOriginal()
         Assert.True(TestHost.OpenDatabase())
         Dim nd As BSNguoiDung = NewUser("goc", 1)
         Dim sCopy As String = NewName("nd")
+        Dim sBoxes As String = Nothing
         Users().UpdateData(Nothing, Groups())
         Dim lv As ListView = Nothing
         Dim frm As frmListviewBS = ListWindow(lv)
         Try
             Dim itm As ListViewItem = Row(lv, nd.UserName)
-            Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sCopy), Dialogs.Type("txtPassword", "ban"), Dialogs.Type("txtRetypePass", "ban"), Dialogs.Click("cmdOk")))
+            Using d As New Dialogs(Dialogs.Both(Sub(f) sBoxes = f.Controls.Find("txtPassword", True)(0).Text & f.Controls.Find("txtRetypePass", True)(0).Text, _
+                                                Dialogs.Type("txtUserName", sCopy), Dialogs.Type("txtPassword", "ban"), Dialogs.Type("txtRetypePass", "ban"), Dialogs.Click("cmdOk")))
                 lv.ContextMenu.MenuItems(4).PerformClick()
             End Using
+            Assert.Equal("", sBoxes)
             Assert.Equal(nd.ID, CType(itm.Tag, BSNguoiDung).ID)
             Assert.NotNull(Row(lv, sCopy))
         Finally
@@ -144,6 +148,41 @@ Public Class PRINOVOTests
         Assert.NotEqual(nd.ID, Loaded(sCopy).ID)
         Assert.Equal(1, Loaded(sCopy).Nhom.ID)
         Assert.True(LogsIn(sCopy, "ban"))
+    End Sub
+
+    ' P2: the user window lists the user's own rights.
+    <Fact>
+    Public Sub TheUserWindowListsTheUsersRights()
+        Assert.True(TestHost.OpenDatabase())
+        Dim nd As BSNguoiDung = NewUser("quyen")
+        For Each nQuyen As Integer In New Integer() {2, 5}
+            Dim pq As New BSPhanQuyenNguoiDung
+            pq.DBWork = Example.SQLOpen
+            pq.Parent.ID = nd.ID
+            pq.Quyen.ID = nQuyen
+            Assert.True(pq.Save())
+        Next
+        Dim col As New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
+        col.DBWork = Example.SQLOpen
+        col.LoadAll()
+        Dim sRights As New List(Of String)
+        Users().UpdateData(Nothing, Groups())
+        Dim lv As ListView = Nothing
+        Dim frm As frmListviewBS = ListWindow(lv)
+        Try
+            Row(lv, nd.UserName)
+            Using d As New Dialogs(Dialogs.Both(Sub(f) sRights.AddRange(CType(f.Controls.Find("lvQuyen", True)(0), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text)), _
+                                                Dialogs.Click("cmdCancel")))
+                frm.lvListview_DoubleClick(Nothing, EventArgs.Empty)
+            End Using
+        Finally
+            frm.Close()
+        End Try
+        Dim sExpected As New List(Of String)
+        For Each q As BLData60.BLMaTenParent In col
+            If q.ID = 2 Or q.ID = 5 Then sExpected.Add(q.Ma & " " & q.Ten)
+        Next
+        Assert.Equal(sExpected.OrderBy(Function(x) x), sRights.OrderBy(Function(x) x))
     End Sub
 
     ' P2: an edit in the list is saved; a user deleted there can no longer log in.

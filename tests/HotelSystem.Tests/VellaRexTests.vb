@@ -220,6 +220,19 @@ Public Class VellaRexTests
         End Using
     End Sub
 
+    ' V2: a request the front office left while the interface was closed is worked after Start.
+    <Fact>
+    Public Sub ARequestLeftBeforeStartUpIsWorkedAfterStart()
+        Assert.True(TestHost.OpenDatabase())
+        Dim mEarly As DATA_FOLogKeyCard_CLS = FrontOffice(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, "202", "V2 " & Guid.NewGuid.ToString("N"))
+        Using f As VellaRex.frmMain = OpenMain()
+            Click(f, "cmdStart")
+            Assert.True(WaitFor(Function() Stored(mEarly.ID, Example.SQLOpen).Parent = DATA_FOLogKeyCard_CLS.LockStatus.CreateKeySuccess))
+            Assert.True(Stored(mEarly.ID, Example.SQLOpen).CardNo > 0)
+            Click(f, "cmdStop")
+        End Using
+    End Sub
+
     <Fact>
     Public Sub StopAsksThenExitEndsTheInterface()
         Dim f As VellaRex.frmMain = OpenMain()
