@@ -295,10 +295,7 @@ Public Class frmMain
             mMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
             nWaiting = mMaxID
             For nID As Integer = 1 To mMaxID - 1
-                mObj = New SyviVex.DATA_FOLogKeyCard_CLS
-                mObj.DBWork = SQLOpen
-                mObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
-                mObj.Title = Me.Text
+                mObj = NewLog()
                 mObj.ID = nID
                 If mObj.Load() And mObj.SoPhong <> "" Then
                     SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
