@@ -41,14 +41,6 @@ Public Class CustomerTests
         Return mKH
     End Function
 
-    ' Picks the item of a combo box by its text, as a user does.
-    Private Shared Function Pick(ByVal sCombo As String, ByVal sText As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim cbo As ComboBox = f.Controls.Find(sCombo, True)(0)
-                   cbo.SelectedIndex = cbo.FindStringExact(sText)
-               End Sub
-    End Function
-
     Private Shared Function Entry(ByVal sMa As String, ByVal ParamArray steps() As Action(Of Form)) As Action(Of Form)
         Return Dialogs.Both(Dialogs.Both(steps), Dialogs.Type("txtMa", sMa), Dialogs.Type("txtTen", "Khách " & sMa), Dialogs.Click("cmdOk"))
     End Function
@@ -57,9 +49,9 @@ Public Class CustomerTests
     Public Sub InputModeSavesEachEntryAndTheListsFindThem()
         Dim mCol As BLColKhachHang1 = NewCol()
         ' The kind is carried over to the second entry; the address of the first is not.
-        Using d As New Dialogs(Entry(sTag & "A1", Pick("cboFlagType", "Đại lý"), Pick("cboDiaChi", "Hà Nội")),
+        Using d As New Dialogs(Entry(sTag & "A1", Dialogs.Pick("cboFlagType", "Đại lý"), Dialogs.Pick("cboDiaChi", "Hà Nội")),
                                Entry(sTag & "A2"),
-                               Entry(sTag & "C1", Pick("cboFlagType", "Công ty")),
+                               Entry(sTag & "C1", Dialogs.Pick("cboFlagType", "Công ty")),
                                Dialogs.Click("cmdNone"))
             Assert.True(mCol.InputData(mColLoai, mColRate, "Nhập khách hàng"))
             Assert.Equal(New String() {"Nhập khách hàng", "Nhập khách hàng", "Nhập khách hàng", "Nhập khách hàng"}, d.Seen.ToArray)
@@ -100,7 +92,7 @@ Public Class CustomerTests
         Assert.NotEqual(0, nID)
 
         Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNguoiGiaoDich", "Ms Lan"), Dialogs.Type("txtAccCode", "131"),
-                                            Pick("cboFlagType", "Công ty"), Dialogs.Click("cmdOk")))
+                                            Dialogs.Pick("cboFlagType", "Công ty"), Dialogs.Click("cmdOk")))
             Assert.True(mKH.Show(mColLoai, mColRate, "Khách hàng " & sTag))
             Assert.Equal("Khách hàng " & sTag, d.Seen(0))
         End Using

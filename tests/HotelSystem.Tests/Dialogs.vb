@@ -48,6 +48,15 @@ Friend Class Dialogs
         Return Sub(f) CType(f.Controls.Find(sButton, True)(0), Button).PerformClick()
     End Function
 
+    ' Picks the item of a combo box by its text, as a user does.
+    Public Shared Function Pick(ByVal sCombo As String, ByVal sText As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim cbo As ComboBox = f.Controls.Find(sCombo, True)(0)
+                   cbo.SelectedIndex = cbo.FindStringExact(sText)
+                   Assert.NotEqual(-1, cbo.SelectedIndex)
+               End Sub
+    End Function
+
     ' Presses the button once the step is over: for a button whose click shows a message box, which
     ' the next step then answers.
     Public Shared Function ClickLater(ByVal sButton As String) As Action(Of Form)
@@ -84,5 +93,15 @@ Friend Module TestHost
         Finally
             File.Delete(sFile)
         End Try
+    End Function
+
+    ' The first value of a query on the example's connection, its values in @p0, @p1, ...
+    Public Function Scalar(ByVal sSQL As String, ByVal ParamArray args() As Object) As Object
+        Using cmd As New SqlClient.SqlCommand(sSQL, Example.SQLOpen)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
     End Function
 End Module

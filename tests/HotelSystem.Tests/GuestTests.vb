@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Linq
 Imports BFOGuest05
@@ -14,15 +13,6 @@ Public Class GuestTests
     Public Sub New()
         Assert.True(TestHost.OpenDatabase())
     End Sub
-
-    Private Function Scalar(ByVal sSQL As String, ByVal ParamArray args() As Object) As Object
-        Using cmd As New SqlCommand(sSQL, Example.SQLOpen)
-            For i As Integer = 0 To args.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, args(i))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     Private Function NewGuest() As BFOGuest
         Dim g As New BFOGuest
@@ -252,20 +242,13 @@ Public Class GuestTests
         Return r
     End Function
 
-    Private Shared Function Pick(ByVal sCombo As String, ByVal sText As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim cbo As ComboBox = f.Controls.Find(sCombo, True)(0)
-                   cbo.SelectedIndex = cbo.FindStringExact(sText)
-               End Sub
-    End Function
-
     ' G5: a new reservation guest entered in its dialog and saved, then edited again.
     <Fact>
     Public Sub AReservationGuestIsEditedInItsDialogAndSaved()
         Dim r As BFOGuestReservation = NewReservationGuest()
         Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtGuestName", "Res" & sTag), Dialogs.Type("txtFistName", "Binh"),
-                                            Dialogs.Type("txtPhone", "091" & sTag), Pick("cboTitles", "Bà"), Pick("cboCountry", "Nhật Bản"),
-                                            Pick("cboGuestType", "Khách VIP"), Pick("cboSource", "Website"), Dialogs.Type("txtGroupsGuest", "7"),
+                                            Dialogs.Type("txtPhone", "091" & sTag), Dialogs.Pick("cboTitles", "Bà"), Dialogs.Pick("cboCountry", "Nhật Bản"),
+                                            Dialogs.Pick("cboGuestType", "Khách VIP"), Dialogs.Pick("cboSource", "Website"), Dialogs.Type("txtGroupsGuest", "7"),
                                             Dialogs.Click("cmdOK")))
             Assert.True(r.Show())
         End Using

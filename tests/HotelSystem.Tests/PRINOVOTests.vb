@@ -63,13 +63,6 @@ Public Class PRINOVOTests
         Next
     End Function
 
-    Private Shared Function Pick(ByVal sCombo As String, ByVal sText As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim cbo As ComboBox = f.Controls.Find(sCombo, True)(0)
-                   cbo.SelectedIndex = cbo.FindStringExact(sText)
-               End Sub
-    End Function
-
     ' The OK button of a message box that asks OK / Cancel.
     Private Shared ReadOnly ClickOK As Action(Of Form) = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
@@ -87,7 +80,7 @@ Public Class PRINOVOTests
             Row(lv, "<Thêm mới>..")
             Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sUser), Dialogs.Type("txtPassword", "mk1"), Dialogs.Type("txtRetypePass", "mk2"), Dialogs.ClickLater("cmdOk")), _
                                    Dialogs.Close, _
-                                   Dialogs.Both(Dialogs.Type("txtRetypePass", "mk1"), Pick("cboNhom", "Quản trị"), Dialogs.Click("cmdOk")))
+                                   Dialogs.Both(Dialogs.Type("txtRetypePass", "mk1"), Dialogs.Pick("cboNhom", "Quản trị"), Dialogs.Click("cmdOk")))
                 frm.lvListview_DoubleClick(Nothing, EventArgs.Empty)
                 Assert.Equal(New String() {"Người dùng", "Error", "Người dùng"}, d.Seen.ToArray)
             End Using
@@ -218,7 +211,7 @@ Public Class PRINOVOTests
         Dim sUser1 As String = NewName("nd"), sUser2 As String = NewName("nd")
         Dim col As New BSColNguoiDung
         col.DBWork = Example.SQLOpen
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sUser1), Dialogs.Type("txtPassword", "p1"), Dialogs.Type("txtRetypePass", "p1"), Pick("cboNhom", "Quản trị"), Dialogs.Click("cmdOk"), _
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtUserName", sUser1), Dialogs.Type("txtPassword", "p1"), Dialogs.Type("txtRetypePass", "p1"), Dialogs.Pick("cboNhom", "Quản trị"), Dialogs.Click("cmdOk"), _
                                             Dialogs.Type("txtUserName", sUser2), Dialogs.Type("txtPassword", "p2"), Dialogs.Type("txtRetypePass", "p2"), Dialogs.Click("cmdOk"), _
                                             Dialogs.Click("cmdNone")))
             Assert.True(col.InputData("Nhập người dùng"))
@@ -370,7 +363,7 @@ Public Class PRINOVOTests
         Dim sNgay As String = Today.ToString("MM/dd/yyyy")
         Dim col As New BSColThoiGianTruyNhap
         col.DBWork = Example.SQLOpen
-        Using d As New Dialogs(Dialogs.Both(Pick("cboUserName", nd.UserName), Dialogs.Type("txtLogIn", "13/45/2024"), Dialogs.ClickLater("cmdOk")), _
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Pick("cboUserName", nd.UserName), Dialogs.Type("txtLogIn", "13/45/2024"), Dialogs.ClickLater("cmdOk")), _
                                Dialogs.Close, _
                                Dialogs.Both(Dialogs.Type("txtLogIn", sNgay), Dialogs.Type("txtLogOut", sNgay), Dialogs.Click("cmdOk"), Dialogs.Click("cmdNone")))
             Assert.True(col.InputData("Nhập thời gian truy nhập"))

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Linq
 Imports SyviVex
 Imports Xunit
@@ -18,23 +17,6 @@ Public Class SyviVexTests
             Assert.True(Example.LogIn())
         End Using
     End Sub
-
-    Private Shared Function Scalar(ByVal sSql As String, ByVal ParamArray Values() As Object) As Integer
-        Dim cmd As New SqlCommand(sSql, Example.SQLOpen)
-        For i As Integer = 0 To Values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, Values(i))
-        Next
-        Return CInt(cmd.ExecuteScalar())
-    End Function
-
-    ' Picks the item of a combo box by its text, as a user does.
-    Private Shared Function Pick(ByVal sCombo As String, ByVal sText As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim cbo As ComboBox = f.Controls.Find(sCombo, True)(0)
-                   cbo.SelectedIndex = cbo.FindStringExact(sText)
-                   Assert.NotEqual(-1, cbo.SelectedIndex)
-               End Sub
-    End Function
 
     Private Shared Function Currencies() As BLData60.BLColIndex
         Dim mCol As New BLData60.BLColIndex("DMUC_CHDonViTienTe") With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tỷ giá"}
@@ -83,7 +65,7 @@ Public Class SyviVexTests
         Assert.True(mLoaded.Load())
         Assert.Equal("2", mLoaded.GiaTri)
         Assert.Equal("đổi " & sTag, mLoaded.GhiChu)
-        Assert.Equal(1, Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 49 AND ActionID = 73 AND ObjectID = @p0 AND Parent = @p1", CInt(mNew.ID), Example.mUser.ID))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 49 AND ActionID = 73 AND ObjectID = @p0 AND Parent = @p1", CInt(mNew.ID), Example.mUser.ID)))
     End Sub
 
     ' S1: options entered in a row (input mode), each saved on OK.
@@ -95,7 +77,7 @@ Public Class SyviVexTests
             Assert.True(mCol.InputData("Nhập tùy chọn"))
         End Using
         Assert.Equal(2, mCol.Count)
-        Assert.Equal(2, Scalar("SELECT COUNT(*) FROM DMUC_CHTuyChon WHERE GiaTri LIKE @p0", sTag & "_"))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM DMUC_CHTuyChon WHERE GiaTri LIKE @p0", sTag & "_")))
     End Sub
 
     ' S3: two rates of a pair entered in a row; the latest (today's) is the pair's rate, its inverse
@@ -104,7 +86,7 @@ Public Class SyviVexTests
     Public Sub TwoRatesEnteredGiveTheLatestRateOfThePair()
         Dim dRate As Double = New Random().Next(100, 200) + 0.5
         Dim Entry As Func(Of Date, Double, Action(Of Form)) = _
-            Function(dNgay, dGiaTri) Dialogs.Both(Pick("cboCurrency1", "JPY"), Pick("cboCurrency2", "EUR"), _
+            Function(dNgay, dGiaTri) Dialogs.Both(Dialogs.Pick("cboCurrency1", "JPY"), Dialogs.Pick("cboCurrency2", "EUR"), _
                 Dialogs.Type("txtNgayThang", dNgay.ToShortDateString), Dialogs.Type("txtGiaTri", dGiaTri.ToString), _
                 Dialogs.Type("txtNguonGoc", sTag), Dialogs.Click("cmdOk"))
         Dim mCol As New BLColTheoDoiTyGia With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tỷ giá"}
@@ -143,7 +125,7 @@ Public Class SyviVexTests
             Assert.Equal(3, d.Seen.Count)
             Assert.Equal("Tỷ giá " & sTag, d.Seen(1))
         End Using
-        Assert.Equal(1, Scalar("SELECT COUNT(*) FROM DATA_CHTheoDoiTyGia WHERE ID = @p0 AND NgayThang = @p1", mTG.ID, Today))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM DATA_CHTheoDoiTyGia WHERE ID = @p0 AND NgayThang = @p1", mTG.ID, Today)))
     End Sub
 
     ' S4: a deduction account entered with its kind and user, stamped with the server's date, found
@@ -152,7 +134,7 @@ Public Class SyviVexTests
     Public Sub AnAccountEnteredIsFoundByItsCode()
         Dim mCol As New BLHColAccTaiKhoanGiamTru With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tài khoản giảm trừ"}
         Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtMa", sTag), Dialogs.Type("txtTen", "Giảm trừ " & sTag), Dialogs.Type("txtFlagType", "3"), _
-                                            Pick("cboNguoiDung", "admin"), Dialogs.Click("cmdOk")), Dialogs.Click("cmdNone"))
+                                            Dialogs.Pick("cboNguoiDung", "admin"), Dialogs.Click("cmdOk")), Dialogs.Click("cmdNone"))
             Assert.True(mCol.InputData("Nhập tài khoản giảm trừ"))
         End Using
         Assert.Equal(1, mCol.Count)
@@ -172,8 +154,8 @@ Public Class SyviVexTests
         Dim g As New BFOGuest05.BFOGuest With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .GuestName = "Ten" & sTag, .FistName = "Ho" & sTag}
         Assert.True(g.Save())
         Dim mCol As New BLHColDiscountGuest With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Giảm giá khách"}
-        Using d As New Dialogs(Dialogs.Both(Pick("cboGuest", g.FullName), Dialogs.Type("txtDiscountRoom", "15"), Dialogs.Type("txtDiscountFB", "10"), _
-                                            Pick("cboNguoiDung", "admin"), Dialogs.Click("cmdOk")), Dialogs.Click("cmdNone"))
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Pick("cboGuest", g.FullName), Dialogs.Type("txtDiscountRoom", "15"), Dialogs.Type("txtDiscountFB", "10"), _
+                                            Dialogs.Pick("cboNguoiDung", "admin"), Dialogs.Click("cmdOk")), Dialogs.Click("cmdNone"))
             mCol.InputData("Nhập giảm giá khách")
         End Using
         Assert.Equal(1, mCol.Count)
@@ -199,7 +181,7 @@ Public Class SyviVexTests
         Dim mColKH As New BL05KhachHang1.BLColKhachHang1 With {.DBWork = Example.SQLOpen, .DataIOMethod = IO}
         Assert.True(mColKH.LoadByFlagType2(BLHDiscountComAgent.TypeFlagType.Com))
         Dim mCol As New BLHColDiscountComAgent With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Giảm giá công ty"}
-        Using d As New Dialogs(Dialogs.Both(Pick("cboComAgent", mKH.Ten), Dialogs.Type("txtDayFrom", "3"), Dialogs.Type("txtDayTo", "7"), _
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Pick("cboComAgent", mKH.Ten), Dialogs.Type("txtDayFrom", "3"), Dialogs.Type("txtDayTo", "7"), _
                                             Dialogs.Type("txtDiscountRoom", "12"), Dialogs.Type("txtDiscountFB", "8"), _
                                             Dialogs.Type("txtGhiChu", "HĐ " & sTag), Dialogs.Click("cmdOk")), Dialogs.Click("cmdNone"))
             mCol.InputData(mColKH, "Nhập giảm giá công ty", True, Example.mUser)
