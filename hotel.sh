@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Builds the tree, starts what it runs on (MariaDB with Database/ loaded, the SQL Server
 # stand-in on 127.0.0.1:1433), then:
-#   ./hotel.sh test          runs the tests
+#   ./hotel.sh test          runs the tests; one that hangs 2 minutes is stopped and named
 #   ./hotel.sh example JOB   runs the example host on the library job JOB (e.g. login)
 #   ./hotel.sh vellarex      starts the program VellaRex
 set -euo pipefail
@@ -18,7 +18,7 @@ fi
 
 x() { if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a "$@"; fi; }
 case "${1:-test}" in
-  test) x dotnet test HotelSystem.sln --no-build -nologo ;;
+  test) x dotnet test HotelSystem.sln --no-build -nologo --blame-hang-timeout 2min ;;
   example) x mono Example/bin/Debug/net48/Example.exe "${2:-login}" ;;
   vellarex) x mono 005_VellaRex/src/bin/Debug/net48/VellaRex.exe ;;
   *) echo "usage: $0 [test | example JOB | vellarex]" >&2; exit 2 ;;
