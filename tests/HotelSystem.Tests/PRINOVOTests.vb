@@ -21,6 +21,15 @@ Public Class PRINOVOTests
         Return nd
     End Function
 
+    ' The right nQuyen given to the user.
+    Private Shared Sub GiveRight(ByVal nd As BSNguoiDung, ByVal nQuyen As Integer)
+        Dim pq As New BSPhanQuyenNguoiDung
+        pq.DBWork = Example.SQLOpen
+        pq.Parent.ID = nd.ID
+        pq.Quyen.ID = nQuyen
+        Assert.True(pq.Save())
+    End Sub
+
     Private Shared Function Loaded(ByVal sUser As String) As BSNguoiDung
         Loaded = New BSNguoiDung
         Loaded.DBWork = Example.SQLOpen
@@ -148,13 +157,8 @@ Public Class PRINOVOTests
     Public Sub TheUserWindowListsTheUsersRights()
         Assert.True(TestHost.OpenDatabase())
         Dim nd As BSNguoiDung = NewUser("quyen")
-        For Each nQuyen As Integer In New Integer() {2, 5}
-            Dim pq As New BSPhanQuyenNguoiDung
-            pq.DBWork = Example.SQLOpen
-            pq.Parent.ID = nd.ID
-            pq.Quyen.ID = nQuyen
-            Assert.True(pq.Save())
-        Next
+        GiveRight(nd, 2)
+        GiveRight(nd, 5)
         Dim col As New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
         col.DBWork = Example.SQLOpen
         col.LoadAll()
@@ -305,11 +309,7 @@ Public Class PRINOVOTests
     Public Sub ARightGivenToTheUserIsChecked()
         Assert.True(TestHost.OpenDatabase())
         Dim nd As BSNguoiDung = NewUser("quyen")
-        Dim pq As New BSPhanQuyenNguoiDung
-        pq.DBWork = Example.SQLOpen
-        pq.Parent.ID = nd.ID
-        pq.Quyen.ID = 4
-        Assert.True(pq.Save())
+        GiveRight(nd, 4)
         Assert.True(LogsIn(nd.UserName, "quyen"))
         Example.mUser.LoadRight()
         Assert.True(Example.mUser.CheckRight(4, False))
