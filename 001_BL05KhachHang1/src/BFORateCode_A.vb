@@ -274,6 +274,7 @@ Public Class BFORateCode_A : Inherits BNHBaseDataClass
             Return True
         Catch ex As Exception
             ' On error the function falls through and returns False, the Boolean default.
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -289,9 +290,8 @@ Public Class BFORateCode_A : Inherits BNHBaseDataClass
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            ' GetObject's result is not checked, so True is returned once the command runs, even
-            ' when no row matched.
-            Me.GetObject(myReader)
+            ' False is returned when GetObject fails; otherwise True, even when no row matched.
+            If Not Me.GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -315,7 +315,11 @@ Public Class BFORateCode_A : Inherits BNHBaseDataClass
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not myReader.HasRows Then
+                myReader.Close()
+                Return False
+            End If
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
