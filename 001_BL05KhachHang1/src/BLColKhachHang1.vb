@@ -229,7 +229,7 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mRows
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Exit Function
                 Add(mObj)
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
@@ -243,6 +243,9 @@ Public Class BLColKhachHang1
             LoadAll = True
 
         Catch Ex As Exception
+            If Not (mReader Is Nothing) AndAlso Not mReader.IsClosed Then
+                mReader.Close()
+            End If
             MessageBox.Show(Ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -273,7 +276,7 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mRows
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Exit Function
                 Add(mObj)
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
@@ -287,6 +290,9 @@ Public Class BLColKhachHang1
             LoadByMa = True
 
         Catch Ex As Exception
+            If Not (mReader Is Nothing) AndAlso Not mReader.IsClosed Then
+                mReader.Close()
+            End If
             MessageBox.Show(Ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -316,7 +322,7 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mRows
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Exit Function
                 Add(mObj)
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
@@ -329,6 +335,9 @@ Public Class BLColKhachHang1
             mCom = Nothing
             LoadLikeMa = True
         Catch Ex As Exception
+            If Not (mReader Is Nothing) AndAlso Not mReader.IsClosed Then
+                mReader.Close()
+            End If
             MessageBox.Show(Ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -535,6 +544,7 @@ Public Class BLColKhachHang1
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        ShowToListView = True
 
     End Function
 
@@ -656,7 +666,7 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mRows
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Exit Function
                 Add(mObj)
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
@@ -669,6 +679,9 @@ Public Class BLColKhachHang1
             mCom = Nothing
             LoadByFlagType = True
         Catch Ex As Exception
+            If Not (mReader Is Nothing) AndAlso Not mReader.IsClosed Then
+                mReader.Close()
+            End If
             MessageBox.Show(Ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -701,7 +714,7 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mRows
-                GetObject2(mObj, mRow)
+                If Not GetObject2(mObj, mRow) Then Exit Function
                 Add(mObj)
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
@@ -714,6 +727,9 @@ Public Class BLColKhachHang1
             mCom = Nothing
             LoadByFlagType2 = True
         Catch Ex As Exception
+            If Not (mReader Is Nothing) AndAlso Not mReader.IsClosed Then
+                mReader.Close()
+            End If
             MessageBox.Show(Ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
