@@ -566,6 +566,7 @@ Public Class BLKhachHang1
 
     Public Overloads Overrides Function Load() As Boolean
 
+        Dim myReader As SqlDataReader = Nothing
         Try
             Dim cmd As New SqlCommand
             Dim mStrConn As String
@@ -581,7 +582,7 @@ Public Class BLKhachHang1
 
             cmd.CommandType = CommandType.StoredProcedure
 
-            Dim myReader As SqlDataReader = cmd.ExecuteReader
+            myReader = cmd.ExecuteReader
             GetObject(myReader)
 
             myReader = Nothing
@@ -590,6 +591,7 @@ Public Class BLKhachHang1
             Return True
 
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -747,13 +749,14 @@ Public Class BLKhachHang1
 
     Public Function LoadByMa() As Boolean
 
+        Dim myReader As SqlDataReader = Nothing
         Try
             Dim cmd As New SqlCommand
             Dim mStrConn As String
 
             ' Looks the record up by its code in Ma, which must be set before the call. Failures
-            ' are swallowed without a message and give False. A code with no match still returns
-            ' True and leaves the fields unchanged.
+            ' are swallowed without a message and give False. A code with no match also returns
+            ' False and leaves the fields unchanged.
             mStrConn = Me.TableName & "_Load_ByMa"
 
             cmd.CommandText = mStrConn
@@ -763,7 +766,11 @@ Public Class BLKhachHang1
 
             cmd.CommandType = CommandType.StoredProcedure
 
-            Dim myReader As SqlDataReader = cmd.ExecuteReader
+            myReader = cmd.ExecuteReader
+            If Not myReader.HasRows Then
+                myReader.Close()
+                Return False
+            End If
             GetObject(myReader)
 
             myReader = Nothing
@@ -773,6 +780,7 @@ Public Class BLKhachHang1
             Return True
 
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             LoadByMa = False
         End Try
 
@@ -1278,7 +1286,9 @@ Public Class BLKhachHang1
         Dim mObject As BLKhachHang1
         Try
             mObject = New BLKhachHang1
-            mObject = Me
+            Dim nCount As Integer = mObject.Count
+            mObject = CType(Me.MemberwiseClone(), BLKhachHang1)
+            mObject.mvarCountMe = nCount
             mObject.ID = 0
             ' ID was set to 0 just above, so a save here goes down the insert path and a new key
             ' is assigned.
