@@ -249,7 +249,7 @@ Friend Class frmKhachHang1
                 cboDiaChi.SelectedIndex = cboDiaChi.FindStringExact(.DiaChi.Ten)
 
                 ' Rate lookups that fail are ignored so the other fields still show. A code of 0
-                ' or less leaves the combo's previous selection in place.
+                ' or less clears the combo's selection.
                 Try
                     If mvarObjCurrent.RateCode > 0 Then
                         Dim MyRate As New BFORateCode_A
@@ -257,6 +257,8 @@ Friend Class frmKhachHang1
                         MyRate.ID = mvarObjCurrent.RateCode
                         MyRate.Load()
                         cboRateCode.SelectedIndex = cboRateCode.FindStringExact(MyRate.Ten)
+                    Else
+                        cboRateCode.SelectedIndex = -1
                     End If
 
 
@@ -266,6 +268,8 @@ Friend Class frmKhachHang1
                         MyRate2.ID = mvarObjCurrent.RateCode2
                         MyRate2.Load()
                         cboRateCode2.SelectedIndex = cboRateCode2.FindStringExact(MyRate2.Ten)
+                    Else
+                        cboRateCode2.SelectedIndex = -1
                     End If
                 Catch ex As Exception
                 End Try
@@ -295,7 +299,7 @@ Friend Class frmKhachHang1
                 ' CInt throws on text that is not numeric. The catch then shows the error and
                 ' returns False, so cmdOk_Click stops without saving. CInt also rounds halves to
                 ' even, e.g. "2.5" becomes 2.
-                .GeoCode = IIf(txtGeoCode.Text.Trim <> "", CInt(txtGeoCode.Text.Trim), 0)
+                If txtGeoCode.Text.Trim <> "" Then .GeoCode = CInt(txtGeoCode.Text.Trim) Else .GeoCode = 0
                 .Ma = txtMa.Text.Trim
                 .Ten = txtTen.Text.Trim
                 .DiaChiText = txtDiaChiText.Text.Trim
@@ -311,10 +315,10 @@ Friend Class frmKhachHang1
                 .GhiChu = txtGhiChu.Text.Trim
                 .Store1 = txtStore1.Text.Trim
                 .Store2 = txtStore2.Text.Trim
-                .Store3 = IIf(txtStore3.Text.Trim <> "", CInt(txtStore3.Text.Trim), 0)
+                If txtStore3.Text.Trim <> "" Then .Store3 = CInt(txtStore3.Text.Trim) Else .Store3 = 0
                 ' Store4 is read with CDbl, so unlike Store3 it keeps fractions.
-                .Store4 = IIf(txtStore4.Text.Trim <> "", CDbl(txtStore4.Text.Trim), 0)
-                .CapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+                If txtStore4.Text.Trim <> "" Then .Store4 = CDbl(txtStore4.Text.Trim) Else .Store4 = 0
+                If txtCapDo.Text.Trim <> "" Then .CapDo = CInt(txtCapDo.Text.Trim) Else .CapDo = 0
                 ' TGTN is always stamped with the current time, so any edit made in txtTGTN is
                 ' discarded.
                 .TGTN = Date.Now
