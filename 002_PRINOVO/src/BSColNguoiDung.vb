@@ -187,9 +187,9 @@ Public Class BSColNguoiDung
 
             For Each obj In mAr
                 If (bIs1 = 0) Then
-                    GetObject(mObj, obj)
+                    If Not GetObject(mObj, obj) Then Continue For
                 Else
-                    GetObject1(mObj, obj)
+                    If Not GetObject1(mObj, obj) Then Continue For
                 End If
                 Add(mObj)
                 mObj = Nothing
@@ -221,7 +221,7 @@ Public Class BSColNguoiDung
             Dim obj As Object
             Dim mObj As BSNguoiDung
             For Each obj In mAr
-                GetObject(mObj, obj, True)
+                If Not GetObject(mObj, obj, True) Then Continue For
                 Add(mObj)
                 mObj = Nothing
             Next obj
@@ -277,7 +277,7 @@ Public Class BSColNguoiDung
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BSNguoiDung
         Get
             Try
-                Item = mCol.Item(nPos)
+                Item = mCol.GetByIndex(nPos)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -365,6 +365,7 @@ Public Class BSColNguoiDung
         For Each mNhom In Me.mCol.Values
             mNhom.ShowToListView(Lv)
         Next mNhom
+        Return True
     End Function
     Public Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
         Try
@@ -443,7 +444,7 @@ Public Class BSColNguoiDung
             Dim obj As Object
             Dim mObj As BSNguoiDung
             For Each obj In mAr
-                GetObject(mObj, obj)
+                If Not GetObject(mObj, obj, True) Then Continue For
                 Add(mObj)
                 mObj = Nothing
             Next obj
@@ -475,7 +476,7 @@ Public Class BSColNguoiDung
             Dim obj As Object
             Dim mObj As BSNguoiDung
             For Each obj In mAr
-                GetObject(mObj, obj)
+                If Not GetObject(mObj, obj) Then Continue For
                 Add(mObj)
                 mObj = Nothing
             Next obj
