@@ -123,10 +123,10 @@ Public Class BSColNhom
     ''' connection. Existing items are not cleared first. Returns False when an error occurs.
     ''' </summary>
     Public Function LoadAll() As Boolean
+        Dim mr As SqlClient.SqlDataReader = Nothing
         Try
             Dim mSQL As String
             Dim mCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand
-            Dim mr As SqlClient.SqlDataReader
             mSQL = TableName & "_Load_All"
             mCommand.CommandText = mSQL
             mCommand.Connection = DBWork
@@ -148,12 +148,17 @@ Public Class BSColNhom
             Dim mObject As BSNhom
             Dim mRowObject As Object
             For Each mRowObject In mList
-                GetObject(mObject, mRowObject)
+                If Not GetObject(mObject, mRowObject) Then
+                    Return False
+                End If
                 Add(mObject)
                 mObject = Nothing
             Next
             LoadAll = True
         Catch ex As Exception
+            If mr IsNot Nothing AndAlso Not mr.IsClosed Then
+                mr.Close()
+            End If
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -162,10 +167,10 @@ Public Class BSColNhom
     ''' Same as LoadAll(), but runs over the OleDb connection ACCWork.
     ''' </summary>
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
+        Dim myReader As OleDbDataReader = Nothing
         Try
             Dim mSQL As String
             Dim mCommand As OleDbCommand = New OleDbCommand
-            Dim myReader As OleDbDataReader
             mSQL = TableName & "_Load_All"
             mCommand.CommandText = mSQL
             mCommand.Connection = ACCWork
@@ -183,12 +188,15 @@ Public Class BSColNhom
             Dim mObject As BSNhom
             Dim mRowObject As Object
             For Each mRowObject In mList
-                GetObject(mObject, mRowObject, True)
+                If Not GetObject(mObject, mRowObject, True) Then Return False
                 Add(mObject)
                 mObject = Nothing
             Next
             LoadAll = True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
+                myReader.Close()
+            End If
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -250,10 +258,8 @@ Public Class BSColNhom
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BSNhom
         Get
             Try
-                ' An Integer argument binds to this overload, but SortedList.Item takes a key,
-                ' so nPos is looked up as a key, not as a position. A key that is not present
-                ' gives Nothing rather than an error.
-                Item = CType(mCol.Item(nPos), BSNhom)
+                ' An Integer argument binds to this overload; nPos is a position, not a key.
+                Item = CType(mCol.GetByIndex(nPos), BSNhom)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -328,6 +334,9 @@ Public Class BSColNhom
             mFrm.Dispose()
             mFrm = Nothing
         Catch ex As Exception
+            If mFrm IsNot Nothing Then
+                mFrm.Dispose()
+            End If
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -356,6 +365,7 @@ Public Class BSColNhom
         For Each mObject In mCol.Values
             mObject.ShowToListView(Lv)
         Next
+        ShowToListView = True
     End Function
 
     Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
@@ -392,7 +402,7 @@ Public Class BSColNhom
 
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            Dim Enum1 As System.Collections.IEnumerator = GetEnumerator()
+            Dim Enum1 As System.Collections.IEnumerator = New ArrayList(mCol.Values).GetEnumerator()
             While Enum1.MoveNext()
                 Dim obj As BSNhom = CType(Enum1.Current, BSNhom)
                 obj.Delete(IsAccess)
