@@ -77,9 +77,9 @@ Public Class BSColPhanQuyenNguoiDung
 
     ''' <summary>
     ''' Row layout is column 0 ID, column 1 Parent ID, column 2 Quyen ID, and DBNull becomes 0. A
-    ''' row with fewer than three columns throws, is reported, and leaves mObj partly filled.
+    ''' row with fewer than three columns is reported, returns False and leaves mObj partly filled.
     ''' </summary>
-    Private Function GetObject(ByRef mObj As BSPhanQuyenNguoiDung, ByRef mRow As Object)
+    Private Function GetObject(ByRef mObj As BSPhanQuyenNguoiDung, ByRef mRow As Object) As Boolean
         Try
             mObj = New BSPhanQuyenNguoiDung
             mObj.DBWork = DBWork
@@ -101,11 +101,10 @@ Public Class BSColPhanQuyenNguoiDung
             mObj.Quyen.DataIOMethod = DataIOMethod
             If TableNameQuyen IsNot Nothing Then mObj.Quyen.TableName = TableNameQuyen
             mObj.Quyen.Load()
-
-
-
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
     End Function
     ''' <summary>
@@ -162,7 +161,7 @@ Public Class BSColPhanQuyenNguoiDung
             Dim mObj As BSPhanQuyenNguoiDung
             Dim mRow2 As Object
             For Each mRow2 In mObjColl
-                GetObject(mObj, mRow2)
+                If Not GetObject(mObj, mRow2) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -290,9 +289,7 @@ Public Class BSColPhanQuyenNguoiDung
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BSPhanQuyenNguoiDung
         Get
             Try
-                ' SortedList's indexer looks up by key, not by position. A missing key returns
-                ' Nothing.
-                Return CType(mCol(nPos), BSPhanQuyenNguoiDung)
+                Return CType(mCol.GetByIndex(nPos), BSPhanQuyenNguoiDung)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -385,6 +382,7 @@ Public Class BSColPhanQuyenNguoiDung
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        Return True
     End Function
     Public Function ShowToListViewQuyen(ByRef Lv As ListView, Optional ByVal AddItem As Boolean = False) As Boolean
         If Lv IsNot Nothing Then Lv.ListViewItemSorter = Nothing
@@ -402,6 +400,7 @@ Public Class BSColPhanQuyenNguoiDung
         For Each mObj In mCol.Values
             mObj.ShowToListViewQuyen(Lv)
         Next
+        Return True
     End Function
     Public Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
         Try
@@ -438,7 +437,7 @@ Public Class BSColPhanQuyenNguoiDung
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mObj As BSPhanQuyenNguoiDung In Me
+            For Each mObj As BSPhanQuyenNguoiDung In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
                 Remove(mObj)
             Next
@@ -476,7 +475,7 @@ Public Class BSColPhanQuyenNguoiDung
             Dim mObj As BSPhanQuyenNguoiDung
             Dim mRow2 As Object
             For Each mRow2 In mObjColl
-                GetObject(mObj, mRow2)
+                If Not GetObject(mObj, mRow2) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
