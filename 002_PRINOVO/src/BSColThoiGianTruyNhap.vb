@@ -93,12 +93,12 @@ Public Class BSColThoiGianTruyNhap
                 mObj.ReportFileName = ReportFileName
             End If
             ' Columns are read by position: 0 ID, 1 Parent, 2 user ID, 3 LogIn, 4 LogOut. A DBNull
-            ' in any of them becomes 0.
+            ' in any of them becomes 0 (1/1/1900 for the dates).
             mObj.ID = IIf(IsDBNull(mRow(0)) = False, mRow(0), 0)
             mObj.Parent = IIf(IsDBNull(mRow(1)) = False, mRow(1), 0)
             mObj.UserName.ID = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
-            mObj.LogIn = IIf(IsDBNull(mRow(3)) = False, mRow(3), 0)
-            mObj.LogOut = IIf(IsDBNull(mRow(4)) = False, mRow(4), 0)
+            mObj.LogIn = IIf(IsDBNull(mRow(3)) = False, mRow(3), CDate("#1/1/1900#"))
+            mObj.LogOut = IIf(IsDBNull(mRow(4)) = False, mRow(4), CDate("#1/1/1900#"))
             mObj.UserName.ACCWork = Me.ACCWork
             mObj.UserName.DataIOMethod = Me.DataIOMethod
             If TableNameUserName IsNot Nothing Then
@@ -130,8 +130,8 @@ Public Class BSColThoiGianTruyNhap
             mObj.ID = IIf(IsDBNull(mRow(0)) = False, mRow(0), 0)
             mObj.Parent = IIf(IsDBNull(mRow(1)) = False, mRow(1), 0)
             mObj.UserName.ID = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
-            mObj.LogIn = IIf(IsDBNull(mRow(3)) = False, mRow(3), 0)
-            mObj.LogOut = IIf(IsDBNull(mRow(4)) = False, mRow(4), 0)
+            mObj.LogIn = IIf(IsDBNull(mRow(3)) = False, mRow(3), CDate("#1/1/1900#"))
+            mObj.LogOut = IIf(IsDBNull(mRow(4)) = False, mRow(4), CDate("#1/1/1900#"))
             mObj.UserName.DBWork = Me.DBWork
             mObj.UserName.DataIOMethod = Me.DataIOMethod
             If TableNameUserName IsNot Nothing Then
@@ -176,7 +176,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record)
+                If Not GetObject(mObj, Record) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -205,7 +205,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record, True)
+                If Not GetObject(mObj, Record, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -253,7 +253,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record)
+                If Not GetObject(mObj, Record) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -285,7 +285,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record, True)
+                If Not GetObject(mObj, Record, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -316,7 +316,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record)
+                If Not GetObject(mObj, Record) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -349,7 +349,7 @@ Public Class BSColThoiGianTruyNhap
             DataReader.Close()
             Dim mObj As BSThoiGianTruyNhap
             For Each Record As Object In DataList
-                GetObject(mObj, Record, True)
+                If Not GetObject(mObj, Record, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -425,13 +425,12 @@ Public Class BSColThoiGianTruyNhap
     End Property
 
     ''' <summary>
-    ''' An Integer argument binds here. SortedList's indexer treats nPos as a key, not a position,
-    ''' so it finds the entry whose key equals nPos.
+    ''' An Integer argument binds here. nPos is the entry's position in the SortedList, not its key.
     ''' </summary>
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BSThoiGianTruyNhap
         Get
             Try
-                Item = mCol.Item(nPos)
+                Item = mCol.GetByIndex(nPos)
             Catch exp As Exception
                 MessageBox.Show(exp.Message)
             End Try
@@ -580,7 +579,7 @@ Public Class BSColThoiGianTruyNhap
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mObject As BSThoiGianTruyNhap In Me
+            For Each mObject As BSThoiGianTruyNhap In New ArrayList(mCol.Values)
                 mObject.Delete(IsAccess)
                 Remove(mObject)
             Next
