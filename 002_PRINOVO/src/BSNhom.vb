@@ -216,7 +216,7 @@ Public Class BSNhom
 
             mvarDescription = txtDescription.Text.Trim
 
-            mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
 
             Return True
         Catch ex As Exception
@@ -580,7 +580,10 @@ Public Class BSNhom
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSNhom
         Try
             Copy = New BSNhom
-            Copy = Me
+            ' The copy is another object with this one's values and its own key (Count).
+            Dim nCount As Integer = Copy.Count
+            Copy = CType(Me.MemberwiseClone(), BSNhom)
+            Copy.mvarCountMe = nCount
             Copy.ID = 0
             If IsSave = True Then
                 If Not IsAccess Then
@@ -644,12 +647,13 @@ Public Class BSNhom
     ''' </summary>
     Public Function LoadRight() As Boolean
         Try
-            If mvarIsLoadedRights Then Exit Function
+            If mvarIsLoadedRights Then Return True
             ' The rights collection uses the same connection and IO method as this group.
             mvarRights.DBWork = DBWork
             mvarRights.DataIOMethod = DataIOMethod
             mvarRights.LoadByParent(mvarID)
             mvarIsLoadedRights = True
+            LoadRight = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
