@@ -114,6 +114,8 @@ Public Class BSPhanQuyenNguoiDung
             ' A record with ID 0 is not yet stored, so printing is disabled.
             If ID = 0 Then
                 Me.cmdPrint.Enabled = False
+            Else
+                Me.cmdPrint.Enabled = True
             End If
             ShowObject = True
         Catch ex As System.Exception
@@ -469,8 +471,14 @@ Public Class BSPhanQuyenNguoiDung
 
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSPhanQuyenNguoiDung
         Try
-            Copy = New BSPhanQuyenNguoiDung
-            Copy = Me
+            Copy = New BSPhanQuyenNguoiDung(TableName)
+            Copy.Parent = mvarParent
+            Copy.Quyen = mvarQuyen
+            Copy.ReportFileName = mvarReportFileName
+            Copy.Title = Title
+            Copy.DBWork = DBWork
+            Copy.ACCWork = ACCWork
+            Copy.DataIOMethod = DataIOMethod
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -533,9 +541,8 @@ Public Class BSPhanQuyenNguoiDung
     Public Function DeleteByParent() As Boolean
         Dim objCommand As New System.Data.SqlClient.SqlCommand
         Dim objWebCommand As System.Data.SqlClient.SqlCommand
-        ' The early return is keyed on this record's ID, not on the parent's. A record with ID 0
-        ' deletes nothing, even though the procedure removes every link of mvarParent.ID.
-        If mvarID = 0 Then Return True
+        ' A parent with ID 0 has no stored links, so there is nothing to delete.
+        If mvarParent.ID = 0 Then Return True
         objWebCommand = New System.Data.SqlClient.SqlCommand
         objWebCommand.CommandText = TableName & "_Delete_ByParent"
         objWebCommand.Connection = DBWork
@@ -555,8 +562,8 @@ Public Class BSPhanQuyenNguoiDung
         Dim objCommand As New System.Data.SqlClient.SqlCommand
         Dim objWebCommand As System.Data.SqlClient.SqlCommand
         ' This removes only the links that match both the user and the role. As with
-        ' DeleteByParent, a record with ID 0 returns True without running the procedure.
-        If mvarID = 0 Then Return True
+        ' DeleteByParent, a parent with ID 0 returns True without running the procedure.
+        If mvarParent.ID = 0 Then Return True
         objWebCommand = New System.Data.SqlClient.SqlCommand
         objWebCommand.CommandText = TableName & "_Delete_ByParentQuyen"
         objWebCommand.Connection = DBWork
@@ -575,12 +582,12 @@ Public Class BSPhanQuyenNguoiDung
 
     ''' <summary>
     ''' This is the Access variant. It removes every link of mvarParent.ID through ACCWork and
-    ''' returns True early when this record's ID is 0.
+    ''' returns True early when the parent's ID is 0.
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim objCommand As New System.Data.OleDb.OleDbCommand
         Dim objWebCommand As System.Data.OleDb.OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent.ID = 0 Then Return True
         objWebCommand = New System.Data.OleDb.OleDbCommand
         objWebCommand.CommandText = TableName & "_Delete_ByParent"
         objWebCommand.Connection = ACCWork
