@@ -34,18 +34,21 @@ Public Class BSSubFunction
         Dim cryptdata As New BSSymmCrypto
         cryptdata.Provider = BSSymmCrypto.SymmProvEnum.DES
         Value = cryptdata.Decrypting(Value, KEY_CRYT)
+        Decrypting = True
     End Function
 
     Public Shared Function Encrypting(ByRef Value As String) As Boolean
         Dim cryptdata As New BSSymmCrypto
         cryptdata.Provider = BSSymmCrypto.SymmProvEnum.DES
         Value = cryptdata.Encrypting(Value, KEY_CRYT)
+        Encrypting = True
     End Function
     Public Shared Function EncryptingMd5(ByRef Value As String) As Boolean
         Dim cryptdata As New BSSymmCrypto
         Dim pass1 As String = "A63HT1"
         Dim pass2 As String = "UY298D"
         Value = cryptdata.EncryptingMd5(Value, pass1, pass2)
+        EncryptingMd5 = True
     End Function
     Public Shared Function ShowSpyTracerTime(ByRef SQLOpen As SqlConnection, ByRef DataIO As ZENLETECEnumData.ZENLETECDatabeseIOMethod, ByRef NgayDau As Date, ByRef NgayCuoi As Date, Optional ByRef frmMDI As Form = Nothing) As Boolean
         Try
@@ -64,6 +67,7 @@ Public Class BSSubFunction
                 frmListv.ShowCollectionToListview(True)
                 frmListv.Show()
                 frmListv = Nothing
+                ShowSpyTracerTime = True
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mLib.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -82,6 +86,7 @@ Public Class BSSubFunction
             frmListv.ShowCollectionToListview(True)
             frmListv.Show()
             frmListv = Nothing
+            UpdateDataRights = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mLib.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -131,9 +136,11 @@ Public Class BSSubFunction
                     If Not mColEffect Is Nothing Then
                         mColEffect.Remove(mParentObj)
                     End If
-                End If
-                If Not lvShow Is Nothing Then
-                    lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    If Not lvShow Is Nothing Then
+                        lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    End If
+                ElseIf Not lvShow Is Nothing Then
+                    lvShow.SelectedItems.Item(0).Selected = False
                 End If
                 mParentObj = Nothing
             Next
@@ -152,19 +159,25 @@ Public Class BSSubFunction
               MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Cancel Then Exit Function
 
             Dim mGroupObj As BSNhom
+            Dim bDeleted As Boolean = True
             For Each mGroupObj In mColDel
                 If mGroupObj.Delete Then
                     If Not mColEffect Is Nothing Then
                         mColEffect.Remove(mGroupObj)
                     End If
-                End If
-                If Not lvShow Is Nothing Then
-                    lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    If Not lvShow Is Nothing Then
+                        lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    End If
+                Else
+                    bDeleted = False
+                    If Not lvShow Is Nothing Then
+                        lvShow.SelectedItems.Item(0).Selected = False
+                    End If
                 End If
                 mGroupObj = Nothing
             Next
             mColDel.RemoveAll()
-            DeleteGroup = True
+            DeleteGroup = bDeleted
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mLib.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -178,19 +191,25 @@ Public Class BSSubFunction
                 MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Cancel Then Exit Function
 
             Dim mObj As BSNguoiDung
+            Dim bDeleted As Boolean = True
             For Each mObj In mColDel
                 If mObj.Delete Then
                     If Not mColEffect Is Nothing Then
                         mColEffect.Remove(mObj)
                     End If
-                End If
-                If Not lvShow Is Nothing Then
-                    lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    If Not lvShow Is Nothing Then
+                        lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
+                    End If
+                Else
+                    bDeleted = False
+                    If Not lvShow Is Nothing Then
+                        lvShow.SelectedItems.Item(0).Selected = False
+                    End If
                 End If
                 mObj = Nothing
             Next
             mColDel.RemoveAll()
-            DeleteUsers = True
+            DeleteUsers = bDeleted
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mLib.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
