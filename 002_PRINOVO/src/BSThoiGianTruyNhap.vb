@@ -156,10 +156,10 @@ Public Class BSThoiGianTruyNhap
             ' FindStringExact returns -1 when the name is not in the list, which leaves nothing
             ' selected.
             cboUserName.SelectedIndex = cboUserName.FindStringExact(mvarUserName.UserName)
-            ' New records hold 1/1/1900, not Nothing, so they display 01/01/1900. Today's date is
+            ' New records hold 1/1/1900, not Nothing, so they display that date. Today's date is
             ' used only when the value is Nothing.
-            txtLogIn.Text = IIf(mvarLogIn <> Nothing, mvarLogIn.ToString("MM/dd/yyyy"), Date.Today)
-            txtLogOut.Text = IIf(mvarLogOut <> Nothing, mvarLogOut.ToString("MM/dd/yyyy"), Date.Today)
+            txtLogIn.Text = IIf(mvarLogIn <> Nothing, mvarLogIn.ToString(), Date.Today)
+            txtLogOut.Text = IIf(mvarLogOut <> Nothing, mvarLogOut.ToString(), Date.Today)
             ShowCacHanhDong()
             ' Printing is disabled until the record has a database ID.
             If ID = 0 Then cmdPrint.Enabled = False
@@ -261,8 +261,8 @@ Public Class BSThoiGianTruyNhap
                 ' Only the user's ID is read here. The full user record is filled by the child
                 ' Load below.
                 mvarUserName.ID = IIf(mReader.IsDBNull(2), 0, mReader.GetValue(2))
-                mvarLogIn = IIf(mReader.IsDBNull(3), 0, mReader.GetValue(3))
-                mvarLogOut = IIf(mReader.IsDBNull(4), 0, mReader.GetValue(4))
+                mvarLogIn = IIf(mReader.IsDBNull(3), CDate("#1/1/1900#"), mReader.GetValue(3))
+                mvarLogOut = IIf(mReader.IsDBNull(4), CDate("#1/1/1900#"), mReader.GetValue(4))
             End If
             ' The reader must be closed before the user is loaded on the same connection, because
             ' a connection allows only one open reader at a time.
@@ -297,8 +297,8 @@ Public Class BSThoiGianTruyNhap
                 mvarID = IIf(mReader.IsDBNull(0), 0, mReader.GetValue(0))
                 mvarParent = IIf(mReader.IsDBNull(1), 0, mReader.GetValue(1))
                 mvarUserName.ID = IIf(mReader.IsDBNull(2), 0, mReader.GetValue(2))
-                mvarLogIn = IIf(mReader.IsDBNull(3), 0, mReader.GetValue(3))
-                mvarLogOut = IIf(mReader.IsDBNull(4), 0, mReader.GetValue(4))
+                mvarLogIn = IIf(mReader.IsDBNull(3), CDate("#1/1/1900#"), mReader.GetValue(3))
+                mvarLogOut = IIf(mReader.IsDBNull(4), CDate("#1/1/1900#"), mReader.GetValue(4))
             End If
             mReader.Close()
 
@@ -536,8 +536,17 @@ Public Class BSThoiGianTruyNhap
     End Function
     Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSThoiGianTruyNhap
         Try
-            Copy = New BSThoiGianTruyNhap
-            Copy = Me
+            Copy = New BSThoiGianTruyNhap(TableName)
+            Copy.DBWork = DBWork
+            Copy.ACCWork = ACCWork
+            Copy.DataIOMethod = DataIOMethod
+            Copy.Parent = mvarParent
+            Copy.UserName = mvarUserName
+            Copy.LogIn = mvarLogIn
+            Copy.LogOut = mvarLogOut
+            Copy.Title = Title
+            Copy.ReportFileName = mvarReportFileName
+            Copy.TableNameCacHanhDong = mvarTableNameCacHanhDong
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then Copy.Save() Else Copy.Save(True)
@@ -592,7 +601,7 @@ Public Class BSThoiGianTruyNhap
 
     Public Function DeleteByParent() As Boolean
         Dim mCommand As New SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         mCommand = New SqlCommand
         mCommand.CommandText = TableName & "_Delete_ByParent"
         mCommand.Connection = DBWork
@@ -611,7 +620,7 @@ Public Class BSThoiGianTruyNhap
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim mCommand As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         mCommand = New OleDbCommand
         mCommand.CommandText = TableName & "_Delete_ByParent"
         mCommand.Connection = ACCWork

@@ -106,9 +106,9 @@ Partial Class frmThoiGianTruyNhap
         'txtLogIn
         '
         Me.txtLogIn.Location = New System.Drawing.Point(147, 70)
-        Me.txtLogIn.MaxLength = 15
+        Me.txtLogIn.MaxLength = 25
         Me.txtLogIn.Name = "txtLogIn"
-        Me.txtLogIn.Size = New System.Drawing.Size(116, 23)
+        Me.txtLogIn.Size = New System.Drawing.Size(170, 23)
         Me.txtLogIn.TabIndex = 3
         Me.txtLogIn.Text = "txtLogIn"
         '
@@ -123,9 +123,9 @@ Partial Class frmThoiGianTruyNhap
         'txtLogOut
         '
         Me.txtLogOut.Location = New System.Drawing.Point(147, 100)
-        Me.txtLogOut.MaxLength = 15
+        Me.txtLogOut.MaxLength = 25
         Me.txtLogOut.Name = "txtLogOut"
-        Me.txtLogOut.Size = New System.Drawing.Size(116, 23)
+        Me.txtLogOut.Size = New System.Drawing.Size(170, 23)
         Me.txtLogOut.TabIndex = 4
         Me.txtLogOut.Text = "txtLogOut"
         '
