@@ -70,13 +70,14 @@ Friend Class frmNhom
                 ' This runs after Save and Add, so if the server call throws, the group stays
                 ' saved and in the collection.
                 If mvarObjCurrent.AddToSQLServer = True Then
-                    Dim l As New SqlCommand()
-                    l.Connection = mvarObjCurrent.DBWork
-                    l.CommandText = "EXEC sp_addgroup @grpname"
-                    ' The trimmed name goes in as a parameter rather than being joined into the
-                    ' SQL text.
-                    l.Parameters.AddWithValue("@grpname", Trim(mvarObjCurrent.GroupName))
-                    l.ExecuteNonQuery()
+                    Using l As New SqlCommand()
+                        l.Connection = mvarObjCurrent.DBWork
+                        l.CommandText = "EXEC sp_addgroup @grpname"
+                        ' The trimmed name goes in as a parameter rather than being joined into the
+                        ' SQL text.
+                        l.Parameters.AddWithValue("@grpname", Trim(mvarObjCurrent.GroupName))
+                        l.ExecuteNonQuery()
+                    End Using
                 End If
 
                 ' A fresh object is bound to the form, which clears the fields for the next group.
