@@ -220,10 +220,6 @@ Friend Class frmPhanQuyenNguoiDung
             lvQuyen.Columns.Add("Mã", ColHeaderWidth, HorizontalAlignment.Left)
             lvQuyen.Columns.Add("Tên", 3 * ColHeaderWidth - 5, HorizontalAlignment.Left)
 
-            ColHeaderWidth = Me.lvQuyen.Width / 4
-            lvQuyen.Columns.Add("Mã", ColHeaderWidth, HorizontalAlignment.Left)
-            lvQuyen.Columns.Add("Tên", 3 * ColHeaderWidth - 5, HorizontalAlignment.Left)
-
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, _
                            mObject.Title, _
