@@ -371,9 +371,9 @@ Public Class ZENLETECDefineApps
         ZENLETECHangHoaNhaHang8 = 12
         ZENLETECNguyenLieu = 20
     End Enum
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
-    Public Const FORMAT_DATE_VN As String = "dd/mm/yyyy"
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
+    Public Const FORMAT_DATE_VN As String = "dd/MM/yyyy"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' Always prints two decimals. For example, 1234567.5 gives "1,234,567.50" under a culture that
     ''' groups with commas.
@@ -441,6 +441,7 @@ Public Class ZENLETECDefineApps
             objRegistry = Microsoft.Win32.Registry.CurrentUser
             objRegistry = objRegistry.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
             Dim objValueRegistry As Object = objRegistry.GetValue("UILanguage")
+            objRegistry.Close()
             Return objValueRegistry.ToString
 
         Catch ex As Exception
