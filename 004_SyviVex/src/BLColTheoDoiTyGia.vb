@@ -25,10 +25,10 @@ Public Class BLColTheoDoiTyGia
 
     Public Sub Add(ByRef mObj As BLTheoDoiTyGia)
         Try
-            ' The key is the current count, so records loaded into an empty list get keys 0, 1, 2
-            ' in read order. A key already present makes SortedList throw, and the record is then
-            ' shown as an error and not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one past the highest key, so records loaded into an empty list get keys
+            ' 0, 1, 2 in read order. A key already present makes SortedList throw, and the record
+            ' is then shown as an error and not added.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -53,7 +53,8 @@ Public Class BLColTheoDoiTyGia
 
     ''' <summary>
     ''' Builds one record from an Access row: 0 ID, 1 date, 2 and 3 currency IDs, 4 rate, 5 source.
-    ''' DBNull becomes 0, or an empty string for the source. Returns False after showing the error.
+    ''' DBNull becomes 0, 1/1/1900 for the date, or an empty string for the source. Returns False after
+    ''' showing the error.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BLTheoDoiTyGia, ByRef mRow As Object, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -65,7 +66,7 @@ Public Class BLColTheoDoiTyGia
             If ReportFileName IsNot Nothing Then mObj.ReportFileName = ReportFileName
             'Gán Giá trị
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(1)), mRow(1), #1/1/1900#)
             mObj.Currency1.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
             mObj.Currency2.ID = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
             mObj.GiaTri = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -104,7 +105,7 @@ Public Class BLColTheoDoiTyGia
             If ReportFileName IsNot Nothing Then mObj.ReportFileName = ReportFileName
             'Gán Giá trị
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(1)), mRow(1), #1/1/1900#)
             mObj.Currency1.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
             mObj.Currency2.ID = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
             mObj.GiaTri = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -155,7 +156,7 @@ Public Class BLColTheoDoiTyGia
             mreader.Close()
             For Each mRow In mArr
                 Dim mObj As BLTheoDoiTyGia
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -188,7 +189,7 @@ Public Class BLColTheoDoiTyGia
             mreader.Close()
             For Each mRow In mArr
                 Dim mObj As BLTheoDoiTyGia
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -225,7 +226,7 @@ Public Class BLColTheoDoiTyGia
             mreader.Close()
             For Each mRow In mArr
                 Dim mObj As BLTheoDoiTyGia
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -260,7 +261,7 @@ Public Class BLColTheoDoiTyGia
             mreader.Close()
             For Each mRow In mArr
                 Dim mObj As BLTheoDoiTyGia
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -325,9 +326,8 @@ Public Class BLColTheoDoiTyGia
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BLTheoDoiTyGia
         Get
             Try
-                ' nPos is looked up as a key, not a position. It matches position only when keys
-                ' are 0..n-1 from the count-based Add.
-                Item = mCol(nPos)
+                ' nPos is a position in sorted key order, starting at 0.
+                Item = mCol.GetByIndex(nPos)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -426,6 +426,7 @@ Public Class BLColTheoDoiTyGia
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
 
 #End Region
@@ -469,7 +470,7 @@ Public Class BLColTheoDoiTyGia
             ' Walks a copy of the values because Remove changes mCol during the loop.
             For Each mObj As BLTheoDoiTyGia In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
-                Remove(mObj)
+                mCol.RemoveAt(mCol.IndexOfValue(mObj))
             Next
             Return True
         Catch ex As Exception
