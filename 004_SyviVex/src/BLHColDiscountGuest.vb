@@ -58,9 +58,12 @@ Public Class BLHColDiscountGuest
     Public Sub Add(ByRef mObj As BLHDiscountGuest)
         Try
             ' The key is the count before adding, so loading 3 rows into an empty collection gives
-            ' keys 0, 1, 2. If that key is already taken, SortedList throws, the message box is
-            ' shown and the object is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' keys 0, 1, 2. If that key is already taken, the next free number is used instead.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -98,13 +101,13 @@ Public Class BLHColDiscountGuest
 
             ' Columns are read by position, so the stored procedure must return exactly this
             ' order: 0 ID, 1 Parent, 2 Guest ID, 3 NgayThang, 4 to 8 the discounts, 9 NguoiDung
-            ' ID, 10 CapDo, 11 TGTN, 12 FlagType, 13 Status, 14 GhiChu. A DBNull becomes 0, or ""
-            ' for GhiChu.
+            ' ID, 10 CapDo, 11 TGTN, 12 FlagType, 13 Status, 14 GhiChu. A DBNull becomes 0, "" for
+            ' GhiChu, or 1/1/1900 for the two dates.
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
 
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.DiscountFB = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.DiscountRoom = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.DiscountMiniBar = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
@@ -112,7 +115,7 @@ Public Class BLHColDiscountGuest
             mObj.DiscountOtherSerices = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.FlagType = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(13)), mRow(13), 0)
 
@@ -157,7 +160,7 @@ Public Class BLHColDiscountGuest
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
 
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.DiscountFB = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.DiscountRoom = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.DiscountMiniBar = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
@@ -165,7 +168,7 @@ Public Class BLHColDiscountGuest
             mObj.DiscountOtherSerices = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.FlagType = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(13)), mRow(13), 0)
 
@@ -222,8 +225,7 @@ Public Class BLHColDiscountGuest
             ' The collection is not cleared first, so calling a Load method again appends to the
             ' existing entries under new count keys.
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow)
-                Add(NewObj)
+                If GetObject(NewObj, mRow) Then Add(NewObj)
             Next
             LoadAll = True
         Catch ex As System.Exception
@@ -252,8 +254,7 @@ Public Class BLHColDiscountGuest
             DR.Close()
 
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow, True)
-                Add(NewObj)
+                If GetObject(NewObj, mRow, True) Then Add(NewObj)
             Next
             LoadAll = True
         Catch ex As System.Exception
@@ -304,8 +305,7 @@ Public Class BLHColDiscountGuest
             DR.Close()
 
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow)
-                Add(NewObj)
+                If GetObject(NewObj, mRow) Then Add(NewObj)
             Next
             LoadByParent = True
         Catch ex As System.Exception
@@ -335,8 +335,7 @@ Public Class BLHColDiscountGuest
             DR.Close()
 
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow, True)
-                Add(NewObj)
+                If GetObject(NewObj, mRow, True) Then Add(NewObj)
             Next
             LoadByParent = True
         Catch ex As System.Exception
@@ -370,8 +369,7 @@ Public Class BLHColDiscountGuest
             DR.Close()
 
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow)
-                Add(NewObj)
+                If GetObject(NewObj, mRow) Then Add(NewObj)
             Next
             LoadByNgayThang = True
         Catch ex As System.Exception
@@ -402,8 +400,7 @@ Public Class BLHColDiscountGuest
             DR.Close()
 
             For Each mRow In tmpArr
-                GetObject(NewObj, mRow, True)
-                Add(NewObj)
+                If GetObject(NewObj, mRow, True) Then Add(NewObj)
             Next
             LoadByNgayThang = True
         Catch ex As System.Exception
@@ -473,7 +470,7 @@ Public Class BLHColDiscountGuest
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BLHDiscountGuest
         Get
             Try
-                Item = CType(mCol.Item(nPos), BLHDiscountGuest)
+                Item = CType(mCol.GetByIndex(nPos), BLHDiscountGuest)
             Catch ex As System.Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -588,6 +585,7 @@ Public Class BLHColDiscountGuest
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        ShowToListView = True
     End Function
     Public Overridable Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
         Try
@@ -624,9 +622,9 @@ Public Class BLHColDiscountGuest
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
             Dim mObj As BLHDiscountGuest
-            For Each mObj In Me
+            For Each mObj In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
-                Remove(mObj)
+                mCol.RemoveAt(mCol.IndexOfValue(mObj))
             Next
             Delete = True
         Catch ex As System.Exception
