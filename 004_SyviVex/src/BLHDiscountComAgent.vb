@@ -289,7 +289,7 @@ Inherits BLData60.BNHBaseDataClass
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarComAgent.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
                 mvarDiscountFB = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarDiscountRoom = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarDiscountMiniBar = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
@@ -297,7 +297,7 @@ Inherits BLData60.BNHBaseDataClass
                 mvarDiscountOtherSerices = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
                 mvarFlagType = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarStatus = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
                 mvarGhiChu = IIf(myReader.IsDBNull(14), "", myReader.GetValue(14))
@@ -335,7 +335,7 @@ Inherits BLData60.BNHBaseDataClass
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarComAgent.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
                 mvarDiscountFB = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarDiscountRoom = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarDiscountMiniBar = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
@@ -343,7 +343,7 @@ Inherits BLData60.BNHBaseDataClass
                 mvarDiscountOtherSerices = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
                 mvarFlagType = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarStatus = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
                 mvarGhiChu = IIf(myReader.IsDBNull(14), "", myReader.GetValue(14))
@@ -806,8 +806,9 @@ Inherits BLData60.BNHBaseDataClass
 
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLHDiscountComAgent
         Try
-            Copy = New BLHDiscountComAgent()
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLHDiscountComAgent)
+            mintCount += 1
+            Copy.mvarCountMe = mintCount
             Copy.ID = 0
 
             If IsSave = True Then
