@@ -279,20 +279,19 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
         Try
             ' A guest not in the list (a new record) leaves nothing selected.
             cboGuest.SelectedIndex = cboGuest.FindStringExact(mvarGuest.FullName)
-            txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, mvarNgayThang.ToString("MM/dd/yyyy"), Today())
-            ' The "######" format turns zero into an empty string, so a zero rate is written as 0
-            ' instead. Other values are rounded to whole numbers, so 12.6 shows as 13 and 0.4
-            ' shows as an empty box.
-            txtDiscountFB.Text = IIf(mvarDiscountFB <> 0, mvarDiscountFB.ToString("######"), 0)
-            txtDiscountRoom.Text = IIf(mvarDiscountRoom <> 0, mvarDiscountRoom.ToString("######"), 0)
-            txtDiscountMiniBar.Text = IIf(mvarDiscountMiniBar <> 0, mvarDiscountMiniBar.ToString("######"), 0)
-            txtDiscountLaundry.Text = IIf(mvarDiscountLaundry <> 0, mvarDiscountLaundry.ToString("######"), 0)
-            txtDiscountOtherSerices.Text = IIf(mvarDiscountOtherSerices <> 0, mvarDiscountOtherSerices.ToString("######"), 0)
+            txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, mvarNgayThang.ToShortDateString(), Today())
+            ' A zero rate is written as 0. Other values keep their fractional part, so 12.6 shows
+            ' as "12.6" in the current culture's format.
+            txtDiscountFB.Text = IIf(mvarDiscountFB <> 0, mvarDiscountFB.ToString("R"), 0)
+            txtDiscountRoom.Text = IIf(mvarDiscountRoom <> 0, mvarDiscountRoom.ToString("R"), 0)
+            txtDiscountMiniBar.Text = IIf(mvarDiscountMiniBar <> 0, mvarDiscountMiniBar.ToString("R"), 0)
+            txtDiscountLaundry.Text = IIf(mvarDiscountLaundry <> 0, mvarDiscountLaundry.ToString("R"), 0)
+            txtDiscountOtherSerices.Text = IIf(mvarDiscountOtherSerices <> 0, mvarDiscountOtherSerices.ToString("R"), 0)
             ' FindStringExact returns -1 when the user name is not in the list, which leaves
             ' nothing selected.
             cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(mvarNguoiDung.UserName)
             txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString("######"), 0)
-            txtTGTN.Text = IIf(mvarTGTN <> #1/1/1900#, mvarTGTN.ToString("MM/dd/yyyy"), Today())
+            txtTGTN.Text = IIf(mvarTGTN <> #1/1/1900#, mvarTGTN.ToShortDateString(), Today())
             txtFlagType.Text = IIf(mvarFlagType <> 0, mvarFlagType.ToString("######"), 0)
             txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString("######"), 0)
             txtGhiChu.Text = mvarGhiChu
@@ -343,7 +342,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 #Region "Common functions for Object: Load..."
     ''' <summary>
     ''' Reads at most one row. Columns 0 to 14 must come from the _Load procedure in this order, and
-    ''' NULL becomes 0 or an empty string. If there is no row, the fields keep their values and the
+    ''' NULL becomes 0, an empty string or the 1/1/1900 "no date" value. If there is no row, the fields keep their values and the
     ''' related objects are still loaded with their current IDs.
     ''' </summary>
     Private Function GetObject(ByRef myReader As OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
@@ -354,7 +353,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
                 ' Only the IDs of the guest and the user come from this row. Their other data is
                 ' filled by the Load calls below.
                 mvarGuest.ID = CInt(IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2)))
-                mvarNgayThang = CDate(IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3)))
+                mvarNgayThang = CDate(IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3)))
                 mvarDiscountFB = CDbl(IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4)))
                 mvarDiscountRoom = CDbl(IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5)))
                 mvarDiscountMiniBar = CDbl(IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6)))
@@ -362,7 +361,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
                 mvarDiscountOtherSerices = CDbl(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)))
                 mvarNguoiDung.ID = CInt(IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9)))
                 mvarCapDo = CInt(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)))
-                mvarTGTN = CDate(IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11)))
+                mvarTGTN = CDate(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)))
                 mvarFlagType = CInt(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)))
                 mvarStatus = CInt(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)))
                 mvarGhiChu = CStr(IIf(myReader.IsDBNull(14), "", myReader.GetValue(14)))
@@ -382,6 +381,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -392,7 +392,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
                 mvarID = CInt(IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0)))
                 mvarParent = CInt(IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1)))
                 mvarGuest.ID = CInt(IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2)))
-                mvarNgayThang = CDate(IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3)))
+                mvarNgayThang = CDate(IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3)))
                 mvarDiscountFB = CDbl(IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4)))
                 mvarDiscountRoom = CDbl(IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5)))
                 mvarDiscountMiniBar = CDbl(IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6)))
@@ -400,7 +400,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
                 mvarDiscountOtherSerices = CDbl(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)))
                 mvarNguoiDung.ID = CInt(IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9)))
                 mvarCapDo = CInt(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)))
-                mvarTGTN = CDate(IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11)))
+                mvarTGTN = CDate(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)))
                 mvarFlagType = CInt(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)))
                 mvarStatus = CInt(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)))
                 mvarGhiChu = CStr(IIf(myReader.IsDBNull(14), "", myReader.GetValue(14)))
@@ -417,6 +417,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -440,7 +441,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader)
+            If Not Me.GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -468,7 +469,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 
             Dim myReader As OleDbDataReader
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader, True)
+            If Not Me.GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -800,8 +801,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
 
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLHDiscountGuest
         Try
-            Copy = New BLHDiscountGuest
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLHDiscountGuest)
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
