@@ -154,7 +154,7 @@ Public Class BLHotelINI
             PRINTER_CAPTAINORDER_MINS = mvarPRINTER_CAPTAINORDER_MINS
         End Get
         Set(ByVal Value As String)
-            mvarTINH_DISCOUNT_SAU_THUE = Value
+            mvarPRINTER_CAPTAINORDER_MINS = Value
         End Set
     End Property
 
