@@ -239,6 +239,7 @@ Public Class BLHotelOptions
             myReader.Close()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -257,6 +258,7 @@ Public Class BLHotelOptions
             myReader.Close()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -277,7 +279,7 @@ Public Class BLHotelOptions
             cmd.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader
             myReader = cmd.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             cmd = Nothing
             Return True
@@ -302,7 +304,7 @@ Public Class BLHotelOptions
             cmd.CommandType = CommandType.StoredProcedure
             Dim myReader As System.Data.OleDb.OleDbDataReader
             myReader = cmd.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             cmd = Nothing
             Return True
@@ -328,7 +330,7 @@ Public Class BLHotelOptions
             cmd.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader
             myReader = cmd.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             cmd = Nothing
             Return True
         Catch ex As Exception
@@ -351,7 +353,7 @@ Public Class BLHotelOptions
             cmd.CommandType = CommandType.StoredProcedure
             Dim myReader As System.Data.OleDb.OleDbDataReader
             myReader = cmd.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             cmd = Nothing
             Return True
         Catch ex As Exception
@@ -631,7 +633,7 @@ Public Class BLHotelOptions
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLHotelOptions
         Try
             Copy = New BLHotelOptions
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLHotelOptions)
             Copy.ID = 0
             If IsSave = True Then
                 If IsAccess = False Then
