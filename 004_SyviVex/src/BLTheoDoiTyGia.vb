@@ -195,18 +195,17 @@ Public Class BLTheoDoiTyGia
     Friend Function ShowObject() As Boolean
         Try
             ' 1/1/1900 is the "no date" marker used by the constructor and TakeObject. Any other
-            ' date is written month/day/year, for example 11/06/2004. Without a date, today is
+            ' date is written in the current culture's short date format. Without a date, today is
             ' shown. TakeObject reads the text back with CDate, which follows the current culture.
             txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, _
-                                        mvarNgayThang.ToString("MM/dd/yyyy"), _
+                                        mvarNgayThang.ToShortDateString(), _
                                         System.DateTime.Today)
             ' FindStringExact returns -1 when the name is not in the list, and that leaves the
             ' combo with no selection.
             cboCurrency1.SelectedIndex = cboCurrency1.FindStringExact(mvarCurrency1.Ten.Trim)
             cboCurrency2.SelectedIndex = cboCurrency2.FindStringExact(mvarCurrency2.Ten.Trim)
-            ' The "######" format shows a whole number, rounded. For example, 24500.6 shows as
-            ' "24501". A rate of 0 shows as "0".
-            txtGiaTri.Text = IIf(mvarGiaTri <> 0, mvarGiaTri.ToString("######"), 0)
+            ' The rate is shown with all its digits, fraction included. A rate of 0 shows as "0".
+            txtGiaTri.Text = IIf(mvarGiaTri <> 0, mvarGiaTri.ToString("R"), 0)
             txtNguonGoc.Text = mvarNguonGoc
             'cn th tc ny  handles trong form h thng
             If ID = 0 Then cmdPrint.Enabled = False
@@ -253,7 +252,7 @@ Public Class BLTheoDoiTyGia
             ' order. If no row comes back, the fields keep their earlier values.
             If myReader.Read = True Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
-                mvarNgayThang = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
+                mvarNgayThang = IIf(myReader.IsDBNull(1), #1/1/1900#, myReader.GetValue(1))
                 mvarCurrency1.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
                 mvarCurrency2.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarGiaTri = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -272,6 +271,7 @@ Public Class BLTheoDoiTyGia
             mvarCurrency2.Load(True)
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -294,7 +294,7 @@ Public Class BLTheoDoiTyGia
             ' the method still returns True.
             If myReader.Read = True Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
-                mvarNgayThang = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
+                mvarNgayThang = IIf(myReader.IsDBNull(1), #1/1/1900#, myReader.GetValue(1))
                 mvarCurrency1.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
                 mvarCurrency2.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarGiaTri = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -311,6 +311,7 @@ Public Class BLTheoDoiTyGia
             mvarCurrency2.Load()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -334,7 +335,7 @@ Public Class BLTheoDoiTyGia
             mySQL.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = mySQL.ExecuteReader
             '1. c thng tin ca 1 danh mc  vo vng m
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             '4. Cch ng dng
             myReader = Nothing
             mySQL = Nothing
@@ -371,7 +372,7 @@ Public Class BLTheoDoiTyGia
             mySQL.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = mySQL.ExecuteReader
             '1. c thng tin ca 1 danh mc  vo vng m
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             '4. Cch ng dng
             myReader = Nothing
             mySQL = Nothing
@@ -400,7 +401,7 @@ Public Class BLTheoDoiTyGia
             mySQL.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = mySQL.ExecuteReader
             '1. c thng tin ca 1 danh mc  vo vng m
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             '4. Cch ng dng
             myReader = Nothing
             mySQL = Nothing
@@ -432,7 +433,7 @@ Public Class BLTheoDoiTyGia
             mySQL.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader = mySQL.ExecuteReader
             '1. c thng tin ca 1 danh mc  vo vng m
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             '4. Cch ng dng
             myReader = Nothing
             mySQL = Nothing
@@ -718,7 +719,7 @@ Public Class BLTheoDoiTyGia
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLTheoDoiTyGia
         Try
             Copy = New BLTheoDoiTyGia
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLTheoDoiTyGia)
 
             Copy.ID = 0
             If IsSave Then
