@@ -134,6 +134,7 @@ Public Class DATA_FOLogKeyCard_CLS
             mvarNguoiDung.Load(True)
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -173,6 +174,7 @@ Public Class DATA_FOLogKeyCard_CLS
             mvarNguoiDung.Load()
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -185,10 +187,9 @@ Public Class DATA_FOLogKeyCard_CLS
             mycm.Connection = DBWork
             mycm.Parameters.AddWithValue("@mvarID", mvarID)
             mycm.CommandType = CommandType.StoredProcedure
-            ' GetObject's result is not checked. Load returns True even when no row matches
-            ' @mvarID.
+            ' Load returns True even when no row matches @mvarID.
             Dim myReader As SqlDataReader = mycm.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
@@ -209,7 +210,7 @@ Public Class DATA_FOLogKeyCard_CLS
             mycm.Parameters.AddWithValue("@mvarID", mvarID)
             mycm.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader = mycm.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
 
             myReader = Nothing
 
@@ -285,7 +286,9 @@ Public Class DATA_FOLogKeyCard_CLS
             Save = True
 
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing Then
+                myTrans.Rollback()
+            End If
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try
