@@ -298,21 +298,20 @@ ShowMsg:
             ' is shown here as today's date. A blank date that is saved therefore comes back as
             ' today.
             txtNgayThang.Text = CStr(IIf(mvarObjCurrent.NgayThang <> #1/1/1900#, mvarObjCurrent.NgayThang, Today))
-            ' The "######" format turns zero into an empty string, so zero is shown as "0" by the
-            ' other branch. Fractions are rounded to whole numbers, so 12.6 shows as "13".
-            txtDiscountFB.Text = CStr(IIf(mvarObjCurrent.DiscountFB <> 0, mvarObjCurrent.DiscountFB.ToString("######"), 0))
-            txtDiscountRoom.Text = CStr(IIf(mvarObjCurrent.DiscountRoom <> 0, mvarObjCurrent.DiscountRoom.ToString("######"), 0))
-            txtDiscountMiniBar.Text = CStr(IIf(mvarObjCurrent.DiscountMiniBar <> 0, mvarObjCurrent.DiscountMiniBar.ToString("######"), 0))
-            txtDiscountLaundry.Text = CStr(IIf(mvarObjCurrent.DiscountLaundry <> 0, mvarObjCurrent.DiscountLaundry.ToString("######"), 0))
-            txtDiscountOtherSerices.Text = CStr(IIf(mvarObjCurrent.DiscountOtherSerices <> 0, mvarObjCurrent.DiscountOtherSerices.ToString("######"), 0))
+            ' Zero is shown as "0" by the other branch. Discounts keep their fractional part, so
+            ' 12.6 shows as "12.6" in the current culture's format.
+            txtDiscountFB.Text = CStr(IIf(mvarObjCurrent.DiscountFB <> 0, mvarObjCurrent.DiscountFB.ToString("R"), 0))
+            txtDiscountRoom.Text = CStr(IIf(mvarObjCurrent.DiscountRoom <> 0, mvarObjCurrent.DiscountRoom.ToString("R"), 0))
+            txtDiscountMiniBar.Text = CStr(IIf(mvarObjCurrent.DiscountMiniBar <> 0, mvarObjCurrent.DiscountMiniBar.ToString("R"), 0))
+            txtDiscountLaundry.Text = CStr(IIf(mvarObjCurrent.DiscountLaundry <> 0, mvarObjCurrent.DiscountLaundry.ToString("R"), 0))
+            txtDiscountOtherSerices.Text = CStr(IIf(mvarObjCurrent.DiscountOtherSerices <> 0, mvarObjCurrent.DiscountOtherSerices.ToString("R"), 0))
             cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(mvarObjCurrent.NguoiDung.UserName)
             txtCapDo.Text = CStr(IIf(mvarObjCurrent.CapDo <> 0, mvarObjCurrent.CapDo.ToString("######"), 0))
             txtDayFrom.Text = CStr(IIf(mvarObjCurrent.DayFrom <> 0, mvarObjCurrent.DayFrom.ToString("######"), 0))
             txtDayTo.Text = CStr(IIf(mvarObjCurrent.DayTo <> 0, mvarObjCurrent.DayTo.ToString("######"), 0))
             txtGhiChu.Text = mvarObjCurrent.GhiChu
-            ' Print is turned off for a record that has no ID yet, and nothing here turns it back
-            ' on.
-            If mvarObjCurrent.ID = 0 Then cmdPrint.Enabled = False
+            ' Print is turned off for a record that has no ID yet, and on for a stored one.
+            If mvarObjCurrent.ID = 0 Then cmdPrint.Enabled = False Else cmdPrint.Enabled = True
             ShowObject = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
