@@ -6,8 +6,8 @@ Module mLib
     ''' any change takes effect only after rebuilding all of that code.
     ''' </summary>
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
-    Public Const FORMAT_DATE_TIME As String = "MMMddyyyy hh:mm:ss"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
+    Public Const FORMAT_DATE_TIME As String = "MMMddyyyy HH:mm:ss"
     ''' <summary>
     ''' Each "#" prints a digit only when there is one, so zero formats as an empty string, 1234.6
     ''' rounds to "1235", and 1234567 still shows all seven digits.
