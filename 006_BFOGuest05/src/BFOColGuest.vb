@@ -346,17 +346,19 @@ Public Class BFOColGuest
             ' Rows are buffered into extData and the reader is closed before any guest is built.
             ' GetObject runs one Load per lookup on the same DBWork connection, and a connection
             ' cannot run another command while a data reader is still open on it.
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
-                GetObject(Obj1, myRow)
+                If Not GetObject(Obj1, myRow) Then Return False
                 Add(Obj1)
                 Obj1 = Nothing
             Next
@@ -390,17 +392,19 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarParent", Parent)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
-                GetObject(Obj1, myRow)
+                If Not GetObject(Obj1, myRow) Then Return False
                 Add(Obj1)
                 Obj1 = Nothing
             Next
@@ -418,17 +422,19 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarIDFix", IDFix)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
-                GetObject(Obj1, myRow)
+                If Not GetObject(Obj1, myRow) Then Return False
                 Add(Obj1)
                 Obj1 = Nothing
             Next
@@ -451,20 +457,22 @@ Public Class BFOColGuest
             Cmd.Parameters.AddWithValue("@mvarGuestName", GuestName)
             Cmd.Parameters.AddWithValue("@mvarFistName", FirstName)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -486,20 +494,22 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarPhone", sPhone)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -519,20 +529,22 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarPassport", sPassport)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -553,20 +565,22 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarEmail", sEmail)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -586,20 +600,22 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarGuestName", GuestName)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -618,20 +634,22 @@ Public Class BFOColGuest
             Cmd.Connection = DBWork
             Cmd.Parameters.AddWithValue("@mvarFistName", FistName)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim extReader As SqlDataReader = Cmd.ExecuteReader()
             Dim extData As New ArrayList()
-            Do While extReader.Read()
-                Dim obj(extReader.FieldCount - 1) As Object
-                extReader.GetValues(obj)
-                extData.Add(obj)
-            Loop
-            extReader.Close()
+            Using Cmd
+                Using extReader As SqlDataReader = Cmd.ExecuteReader()
+                    Do While extReader.Read()
+                        Dim obj(extReader.FieldCount - 1) As Object
+                        extReader.GetValues(obj)
+                        extData.Add(obj)
+                    Loop
+                End Using
+            End Using
             For Each myRow As Object In extData
                 Dim Obj1 As BFOGuest
                 If bIsMini = True Then
-                    GetObjectMini(Obj1, myRow)
+                    If Not GetObjectMini(Obj1, myRow) Then Return False
                 Else
-                    GetObject(Obj1, myRow)
+                    If Not GetObject(Obj1, myRow) Then Return False
                 End If
                 Add(Obj1)
                 Obj1 = Nothing
@@ -783,6 +801,7 @@ Public Class BFOColGuest
         For Each Fobj As BFOGuest In mCol.Values
             Fobj.ShowToListView(Lv)
         Next
+        Return True
     End Function
 
     Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
@@ -818,7 +837,7 @@ Public Class BFOColGuest
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each FObj As BFOGuest In Me
+            For Each FObj As BFOGuest In New ArrayList(mCol.Values)
                 FObj.Delete(IsAccess)
                 Remove(FObj)
             Next
