@@ -713,8 +713,7 @@ Public Class BFOGuest
             ' Ordinals are fixed: column 0 must be ID, 1 Parent, and so on up to 62, in the order
             ' each Load procedure selects them. IIf evaluates both branches, so GetValue is called
             ' even on NULL, and the chosen value is then converted to the field type. When no row
-            ' is read, every field keeps its value, but the lookups below still load with the IDs
-            ' already held.
+            ' is read, the reader is closed and False is returned.
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
@@ -750,7 +749,7 @@ Public Class BFOGuest
                 mvarFlagType = IIf(myReader.IsDBNull(31), 0, myReader.GetValue(31))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(32), 0, myReader.GetValue(32))
                 mvarCapDo = IIf(myReader.IsDBNull(33), 0, myReader.GetValue(33))
-                mvarTGTN = IIf(myReader.IsDBNull(34), 0, myReader.GetValue(34))
+                mvarTGTN = IIf(myReader.IsDBNull(34), #1/1/1900#, myReader.GetValue(34))
                 mvarGuestType.ID = IIf(myReader.IsDBNull(35), 0, myReader.GetValue(35))
                 mvarBirthDay = IIf(myReader.IsDBNull(36), #1/1/1900#, myReader.GetValue(36))
 #Region "Define khoa lan thu 2 ngay 20/04/2007"
@@ -777,7 +776,7 @@ Public Class BFOGuest
                     mvarHuyen = IIf(myReader.IsDBNull(52), "", myReader.GetValue(52))
                     mvarXa = IIf(myReader.IsDBNull(53), "", myReader.GetValue(53))
                     mvarSoNhaDuong = IIf(myReader.IsDBNull(54), "", myReader.GetValue(54))
-                    mvarHanTamTru = IIf(myReader.IsDBNull(55), 0, myReader.GetValue(55))
+                    mvarHanTamTru = IIf(myReader.IsDBNull(55), #1/1/1900#, myReader.GetValue(55))
                     mvarGhiChu = IIf(myReader.IsDBNull(56), "", myReader.GetValue(56))
                     mvarVietKieu = IIf(myReader.IsDBNull(57), "", myReader.GetValue(57))
                     mvarLoaiThiThuc = IIf(myReader.IsDBNull(58), "", myReader.GetValue(58))
@@ -790,6 +789,9 @@ Public Class BFOGuest
 
                 End Try
 
+            Else
+                myReader.Close()
+                Return False
             End If
             ' The reader is closed before the lookup objects load. They run their own commands on
             ' DBWork, and a SqlConnection without multiple active result sets allows only one open
@@ -830,14 +832,14 @@ Public Class BFOGuest
             mvarGuestType.DBWork = DBWork
             mvarGuestType.DataIOMethod = DataIOMethod
             mvarGuestType.Load()
-
+            Return True
         Catch Exp As System.Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     ''' <summary>
-    ''' mvarID must be set first. Returns True whenever the procedure runs, even if no row matched,
-    ''' because GetObject handles its own errors.
+    ''' mvarID must be set first. Returns False if no row matched or GetObject failed.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim strSQL As String
@@ -849,7 +851,7 @@ Public Class BFOGuest
             cmdTemp.Parameters.AddWithValue("@mvarID", mvarID)
             cmdTemp.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = cmdTemp.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             cmdTemp = Nothing
             Return True
         Catch Exp As System.Exception
@@ -870,7 +872,7 @@ Public Class BFOGuest
             cmdTemp.Parameters.AddWithValue("@mvarGUID", mvarGUID)
             cmdTemp.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = cmdTemp.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             cmdTemp = Nothing
             Return True
         Catch Exp As System.Exception
@@ -891,7 +893,7 @@ Public Class BFOGuest
             cmdTemp.Parameters.AddWithValue("@mvarParentGUID", mvarParentGUID)
             cmdTemp.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = cmdTemp.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             cmdTemp = Nothing
             Return True
         Catch Exp As System.Exception
@@ -1296,7 +1298,7 @@ Public Class BFOGuest
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGuest
         Try
             Copy = New BFOGuest
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOGuest)
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -1363,7 +1365,7 @@ Public Class BFOGuest
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim cmdTemp As New SqlClient.SqlCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
             Exit Function
         End If
@@ -1386,7 +1388,7 @@ Public Class BFOGuest
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmdTemp As New OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
             Exit Function
         End If
