@@ -347,8 +347,8 @@ Public Class BFOGuestReservation
             cmdTmp.CommandType = CommandType.StoredProcedure
             dtrTmp = cmdTmp.ExecuteReader()
             ' Columns are read by position 0 to 14, so the result set of BFOGuestReservation_Load
-            ' must keep this exact column order. If no row comes back, every field keeps its
-            ' current value, and the lookups below still load from those old IDs.
+            ' must keep this exact column order. If no row comes back, the reader is closed and
+            ' Load returns False.
             If dtrTmp.Read() Then
                 mvarID = IIf(dtrTmp.IsDBNull(0), 0, dtrTmp.GetValue(0))
                 mvarParent = IIf(dtrTmp.IsDBNull(1), 0, dtrTmp.GetValue(1))
@@ -365,6 +365,9 @@ Public Class BFOGuestReservation
                 mvarGroupsGuest = IIf(dtrTmp.IsDBNull(12), 0, dtrTmp.GetValue(12))
                 mvarFlagType = IIf(dtrTmp.IsDBNull(13), 0, dtrTmp.GetValue(13))
                 mvarGuestType.ID = IIf(dtrTmp.IsDBNull(14), 0, dtrTmp.GetValue(14))
+            Else
+                dtrTmp.Close()
+                Return False
             End If
             ' The reader is closed before the lookups load because their queries run on the same
             ' DBWork connection, and a SqlConnection without multiple active result sets refuses a
@@ -393,6 +396,7 @@ Public Class BFOGuestReservation
             cmdTmp = Nothing
             Return True
         Catch ex As Exception
+            If dtrTmp IsNot Nothing AndAlso Not dtrTmp.IsClosed Then dtrTmp.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -424,6 +428,9 @@ Public Class BFOGuestReservation
                 mvarGroupsGuest = IIf(dtrTmp.IsDBNull(12), 0, dtrTmp.GetValue(12))
                 mvarFlagType = IIf(dtrTmp.IsDBNull(13), 0, dtrTmp.GetValue(13))
                 mvarGuestType.ID = IIf(dtrTmp.IsDBNull(14), 0, dtrTmp.GetValue(14))
+            Else
+                dtrTmp.Close()
+                Return False
             End If
             dtrTmp.Close()
             ' The Access path loads the lookups through ACCWork and their Load(True) overload.
@@ -448,6 +455,7 @@ Public Class BFOGuestReservation
             cmdTmp = Nothing
             Return True
         Catch ex As Exception
+            If dtrTmp IsNot Nothing AndAlso Not dtrTmp.IsClosed Then dtrTmp.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -716,10 +724,10 @@ Public Class BFOGuestReservation
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGuestReservation
         Try
             Copy = New BFOGuestReservation()
-            ' Copy is set to this same instance, not a separate object. Setting ID to 0 below also
-            ' clears this object's ID, so the Save that follows inserts a new row and this object
-            ' takes the new ID.
-            Copy = Me
+            ' Copy is a shallow copy of this instance, so the lookup objects are shared. Setting ID
+            ' to 0 below clears only the copy's ID, so the Save that follows inserts a new row and
+            ' the copy takes the new ID.
+            Copy = CType(Me.MemberwiseClone(), BFOGuestReservation)
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -774,7 +782,7 @@ Public Class BFOGuestReservation
     Public Function DeleteByParent() As Boolean
         Dim cmdTmp As New SqlCommand()
         'Check ID
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         cmdTmp = New SqlCommand()
         cmdTmp.CommandText = "BFOGuestReservation_Delete_ByParent"
         'Save
@@ -793,7 +801,7 @@ Public Class BFOGuestReservation
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmdTmp As New OleDbCommand()
         'Check ID
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         cmdTmp = New OleDb.OleDbCommand()
         cmdTmp.CommandText = "BFOGuestReservation_Delete_ByParent"
         'Save
