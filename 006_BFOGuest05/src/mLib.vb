@@ -5,11 +5,11 @@ Module mLib
     Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
 
     'Format
-    Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+    Public Const FORMAT_DATE As String = "dd/MM/yyyy"
     ''' <summary>
     ''' MMM prints the month abbreviation of the current culture.
     ''' </summary>
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' No leading zero is forced, so 0.5 shows as ".5" and 1.256 rounds to "1.26".
     ''' </summary>
