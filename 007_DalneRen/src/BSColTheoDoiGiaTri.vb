@@ -73,12 +73,16 @@ Public Class BSColTheoDoiGiaTri
         End Try
     End Sub
     ''' <summary>
-    ''' Keyed by the collection size at the moment of the call: with three items already held,
-    ''' the new key is 3. Remove(mObj, ColCount) takes that number back.
+    ''' Keyed by ColCount, or the next larger integer not already in use. Remove(mObj, ColCount)
+    ''' takes that number back.
     ''' </summary>
     Public Sub Add(ByRef mObj As BSTheoDoiGiaTri, ByRef ColCount As Integer)
         Try
-            mCol.Add(mCol.Count, mObj)
+            Dim nKey As Integer = ColCount
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
         Catch bug As Exception
 
             System.Windows.Forms.MessageBox.Show(bug.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -108,7 +112,8 @@ Public Class BSColTheoDoiGiaTri
     ''' <summary>
     ''' Builds one record from a row read through OleDb. Column positions are fixed: 0 ID, 1
     ''' Parent, 2 NgayThang, 3 OldValue, 4 NewValue, 5 FlagType, 6 Status, 7 user ID, 8 TGTN.
-    ''' The _Load_ procedures must return columns in this order. A DBNull column becomes 0.
+    ''' The _Load_ procedures must return columns in this order. A DBNull column becomes 0,
+    ''' or 1/1/1900 for the two dates.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BSTheoDoiGiaTri, ByRef mRow As Object, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -123,13 +128,13 @@ Public Class BSColTheoDoiGiaTri
             End If
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), CDate("#1/1/1900#"))
             mObj.OldValue = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
             mObj.NewValue = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.FlagType = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(8)), mRow(8), CDate("#1/1/1900#"))
 
             mObj.NguoiDung.ACCWork = Me.ACCWork
             mObj.NguoiDung.DataIOMethod = Me.DataIOMethod
@@ -162,13 +167,13 @@ Public Class BSColTheoDoiGiaTri
             End If
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), CDate("#1/1/1900#"))
             mObj.OldValue = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
             mObj.NewValue = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.FlagType = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(8)), mRow(8), CDate("#1/1/1900#"))
 
             mObj.NguoiDung.DBWork = Me.DBWork
             mObj.NguoiDung.DataIOMethod = Me.DataIOMethod
@@ -217,8 +222,9 @@ Public Class BSColTheoDoiGiaTri
                 prg.Value = 0
             End If
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow)
-                Add(mObj)
+                If GetObject(mObj, nRow) Then
+                    Add(mObj)
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value = prg.Value + 1
                 End If
@@ -260,8 +266,9 @@ Public Class BSColTheoDoiGiaTri
             mDataReader.Close()
 
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow, True)
-                Add(mObj)
+                If GetObject(mObj, nRow, True) Then
+                    Add(mObj)
+                End If
                 mObj = Nothing
             Next
             LoadAll = True
@@ -318,8 +325,9 @@ Public Class BSColTheoDoiGiaTri
                 prg.Value = 0
             End If
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow)
-                Add(mObj)
+                If GetObject(mObj, nRow) Then
+                    Add(mObj)
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value = prg.Value + 1
                 End If
@@ -361,8 +369,9 @@ Public Class BSColTheoDoiGiaTri
             mDataReader.Close()
 
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow, True)
-                Add(mObj)
+                If GetObject(mObj, nRow, True) Then
+                    Add(mObj)
+                End If
                 mObj = Nothing
             Next
             LoadByParent = True
@@ -405,8 +414,9 @@ Public Class BSColTheoDoiGiaTri
                 prg.Value = 0
             End If
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow)
-                Add(mObj)
+                If GetObject(mObj, nRow) Then
+                    Add(mObj)
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value = prg.Value + 1
                 End If
@@ -448,8 +458,9 @@ Public Class BSColTheoDoiGiaTri
             mDataReader.Close()
 
             For Each nRow In mArrList
-                Call GetObject(mObj, nRow, True)
-                Add(mObj)
+                If GetObject(mObj, nRow, True) Then
+                    Add(mObj)
+                End If
                 mObj = Nothing
             Next
             LoadByNgayThang = True
@@ -719,7 +730,7 @@ Public Class BSColTheoDoiGiaTri
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mItem As BSTheoDoiGiaTri In Me
+            For Each mItem As BSTheoDoiGiaTri In New System.Collections.ArrayList(mCol.Values)
                 mItem.Delete(IsAccess)
                 Me.Remove(mItem)
             Next
