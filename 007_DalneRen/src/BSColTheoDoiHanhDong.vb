@@ -49,10 +49,13 @@ Public Class BSColTheoDoiHanhDong
 
     Public Sub Add(ByRef mObj As BSTheoDoiHanhDong)
         Try
-            ' The key is the current count, so keys run 0, 1, 2, and so on. After a Remove, the
-            ' next count can equal a key still present. That Add then raises an error, which is
-            ' only shown in a message box, and the entry is not stored.
-            mCol.Add(mCol.Count, mObj)
+            ' The key starts at the current count, so keys run 0, 1, 2, and so on. After a Remove,
+            ' the next count can equal a key still present, so the next unused number is taken.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
@@ -86,7 +89,7 @@ Public Class BSColTheoDoiHanhDong
     ''' <summary>
     ''' Access overload. IsAccess is never read; it only picks this overload. The row must hold ID,
     ''' parent ID, TableID, ActionID, ObjectID and NgayThang in columns 0 to 5, in that order. A
-    ''' DBNull in any column becomes 0.
+    ''' DBNull becomes 0, or 1/1/1900 for NgayThang.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BSTheoDoiHanhDong, ByRef mRow As Object, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -107,7 +110,7 @@ Public Class BSColTheoDoiHanhDong
             mObj.TableID = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
             mObj.ActionID = IIf(IsDBNull(mRow(3)) = False, mRow(3), 0)
             mObj.ObjectID = IIf(IsDBNull(mRow(4)) = False, mRow(4), 0)
-            mObj.NgayThang = IIf(IsDBNull(mRow(5)) = False, mRow(5), 0)
+            mObj.NgayThang = IIf(IsDBNull(mRow(5)) = False, mRow(5), #1/1/1900#)
 
 
             'Phần đối tượng cha 
@@ -129,7 +132,7 @@ Public Class BSColTheoDoiHanhDong
 
     ''' <summary>
     ''' SQL Server counterpart of the Access overload above, with the same column order and the same
-    ''' DBNull-to-0 rule.
+    ''' DBNull rule.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BSTheoDoiHanhDong, ByRef mRow As Object) As Boolean
         Try
@@ -147,7 +150,7 @@ Public Class BSColTheoDoiHanhDong
             mObj.TableID = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
             mObj.ActionID = IIf(IsDBNull(mRow(3)) = False, mRow(3), 0)
             mObj.ObjectID = IIf(IsDBNull(mRow(4)) = False, mRow(4), 0)
-            mObj.NgayThang = IIf(IsDBNull(mRow(5)) = False, mRow(5), 0)
+            mObj.NgayThang = IIf(IsDBNull(mRow(5)) = False, mRow(5), #1/1/1900#)
 
             'Phần đối tượng cha 
             mObj.Parent.DBWork = DBWork
@@ -194,10 +197,11 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                ' The result of GetObject is not checked. A row whose conversion fails has its
-                ' error shown, and the loop goes on with the next row.
-                GetObject(mChild, mRow)
-                Add(mChild)
+                ' A row whose conversion fails has its error shown, is not added, and the loop
+                ' goes on with the next row.
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -234,8 +238,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow, True)
-                Add(mChild)
+                If GetObject(mChild, mRow, True) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -273,8 +278,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -311,8 +317,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow, True)
-                Add(mChild)
+                If GetObject(mChild, mRow, True) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -565,9 +572,11 @@ Public Class BSColTheoDoiHanhDong
         Try
             Dim mChild As BSTheoDoiHanhDong
 
-            For Each mChild In Me
+            Dim mKey As Object
+            For Each mKey In New ArrayList(mCol.Keys)
+                mChild = mCol.Item(mKey)
                 mChild.Delete(IsAccess)
-                Remove(mChild)
+                mCol.Remove(mKey)
             Next
             Return True
 
@@ -605,8 +614,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -647,8 +657,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -685,8 +696,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -724,8 +736,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -763,8 +776,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
@@ -804,8 +818,9 @@ Public Class BSColTheoDoiHanhDong
             mReader.Close()
 
             For Each mRow In ArrList
-                GetObject(mChild, mRow)
-                Add(mChild)
+                If GetObject(mChild, mRow) Then
+                    Add(mChild)
+                End If
                 mChild = Nothing
             Next
 
