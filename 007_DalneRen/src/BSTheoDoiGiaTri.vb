@@ -265,16 +265,17 @@ Public Class BSTheoDoiGiaTri
     Private Function GetObject(ByRef myReader As OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
         Try
             If myReader.Read Then
-                ' Null columns load as 0. IIf evaluates GetValue even for null columns.
+                ' Null columns load as 0, or 1/1/1900 for dates. IIf evaluates GetValue even for null
+                ' columns.
                 mvarID = IIf(myReader.IsDBNull(0) = True, 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1) = True, 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2) = True, 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2) = True, CDate("#1/1/1900#"), myReader.GetValue(2))
                 mvarOldValue = IIf(myReader.IsDBNull(3) = True, 0, myReader.GetValue(3))
                 mvarNewValue = IIf(myReader.IsDBNull(4) = True, 0, myReader.GetValue(4))
                 mvarFlagType = IIf(myReader.IsDBNull(5) = True, 0, myReader.GetValue(5))
                 mvarStatus = IIf(myReader.IsDBNull(6) = True, 0, myReader.GetValue(6))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(7) = True, 0, myReader.GetValue(7))
-                mvarTGTN = IIf(myReader.IsDBNull(8) = True, 0, myReader.GetValue(8))
+                mvarTGTN = IIf(myReader.IsDBNull(8) = True, CDate("#1/1/1900#"), myReader.GetValue(8))
 
             End If
             ' The reader is closed before the user is loaded through the same Access connection.
@@ -288,6 +289,7 @@ Public Class BSTheoDoiGiaTri
             mvarNguoiDung.Load(True)
             GetObject = True
         Catch e As System.Exception
+            If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(e.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
         End Try
@@ -298,13 +300,13 @@ Public Class BSTheoDoiGiaTri
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0) = True, 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1) = True, 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2) = True, 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2) = True, CDate("#1/1/1900#"), myReader.GetValue(2))
                 mvarOldValue = IIf(myReader.IsDBNull(3) = True, 0, myReader.GetValue(3))
                 mvarNewValue = IIf(myReader.IsDBNull(4) = True, 0, myReader.GetValue(4))
                 mvarFlagType = IIf(myReader.IsDBNull(5) = True, 0, myReader.GetValue(5))
                 mvarStatus = IIf(myReader.IsDBNull(6) = True, 0, myReader.GetValue(6))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(7) = True, 0, myReader.GetValue(7))
-                mvarTGTN = IIf(myReader.IsDBNull(8) = True, 0, myReader.GetValue(8))
+                mvarTGTN = IIf(myReader.IsDBNull(8) = True, CDate("#1/1/1900#"), myReader.GetValue(8))
             End If
             ' The reader is closed before the user is loaded, because that load uses the same
             ' connection and a SqlConnection allows only one open reader by default.
@@ -316,6 +318,7 @@ Public Class BSTheoDoiGiaTri
             mvarNguoiDung.Load()
             GetObject = True
         Catch e As System.Exception
+            If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(e.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
         End Try
@@ -602,7 +605,25 @@ Public Class BSTheoDoiGiaTri
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSTheoDoiGiaTri
         Try
             Copy = New BSTheoDoiGiaTri
-            Copy = Me
+            Copy.TableName = Me.TableName
+            Copy.DBWork = Me.DBWork
+            Copy.ACCWork = Me.ACCWork
+            Copy.DataIOMethod = Me.DataIOMethod
+            Copy.Title = Me.Title
+            Copy.IsSpyAction = mvarIsSpyAction
+            Copy.ReportFileName = mvarReportFileName
+            Copy.Parent = mvarParent
+            Copy.NgayThang = mvarNgayThang
+            Copy.OldValue = mvarOldValue
+            Copy.NewValue = mvarNewValue
+            Copy.FlagType = mvarFlagType
+            Copy.Status = mvarStatus
+            Copy.NguoiDung = mvarNguoiDung
+            Copy.TGTN = mvarTGTN
+            Copy.OldString = mvarOldString
+            Copy.NewString = mvarNewString
+            Copy.OldDate = mvarOldDate
+            Copy.NewDate = mvarNewDate
             Copy.ID = 0
             ' With ID 0, Save takes the insert path. IsAccess chooses between the SQL Server and
             ' the Access save.
