@@ -785,9 +785,9 @@ Public Class BSTheoDoiHanhDong
         ' Return false if data is not validated. 
         '-----------------------------------------------------
         Try
-            mvarTableID = IIf(txtTableID.Text.Trim <> "", CInt(txtTableID.Text.Trim), 0)
-            mvarActionID = IIf(txtActionID.Text.Trim <> "", CInt(txtActionID.Text.Trim), 0)
-            mvarObjectID = IIf(txtObjectID.Text.Trim <> "", CInt(txtObjectID.Text.Trim), 0)
+            mvarTableID = CInt(IIf(txtTableID.Text.Trim <> "", txtTableID.Text.Trim, "0"))
+            mvarActionID = CInt(IIf(txtActionID.Text.Trim <> "", txtActionID.Text.Trim, "0"))
+            mvarObjectID = CInt(IIf(txtObjectID.Text.Trim <> "", txtObjectID.Text.Trim, "0"))
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -817,7 +817,7 @@ Public Class BSTheoDoiHanhDong
                 mvarTableID = IIf(dbReader.IsDBNull(2), 0, dbReader.GetValue(2))
                 mvarActionID = IIf(dbReader.IsDBNull(3), 0, dbReader.GetValue(3))
                 mvarObjectID = IIf(dbReader.IsDBNull(4), 0, dbReader.GetValue(4))
-                mvarNgayThang = IIf(dbReader.IsDBNull(5), 0, dbReader.GetValue(5))
+                mvarNgayThang = IIf(dbReader.IsDBNull(5), #1/1/1900#, dbReader.GetValue(5))
             End If
             ' The reader is closed before the parent loads, because the parent is given the same
             ' connection, and a SqlConnection without multiple active result sets allows only one
@@ -831,6 +831,7 @@ Public Class BSTheoDoiHanhDong
             dbCmd = Nothing
             Return True
         Catch ex As Exception
+            If Not dbReader Is Nothing AndAlso Not dbReader.IsClosed Then dbReader.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -853,7 +854,7 @@ Public Class BSTheoDoiHanhDong
                 mvarTableID = IIf(dbReader.IsDBNull(2), 0, dbReader.GetValue(2))
                 mvarActionID = IIf(dbReader.IsDBNull(3), 0, dbReader.GetValue(3))
                 mvarObjectID = IIf(dbReader.IsDBNull(4), 0, dbReader.GetValue(4))
-                mvarNgayThang = IIf(dbReader.IsDBNull(5), 0, dbReader.GetValue(5))
+                mvarNgayThang = IIf(dbReader.IsDBNull(5), #1/1/1900#, dbReader.GetValue(5))
             End If
             ' The parent reuses ACCWork, so the reader is closed first.
             Call dbReader.Close()
@@ -863,6 +864,7 @@ Public Class BSTheoDoiHanhDong
             dbCmd = Nothing
             Return True
         Catch ex As Exception
+            If Not dbReader Is Nothing AndAlso Not dbReader.IsClosed Then dbReader.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -945,13 +947,14 @@ Public Class BSTheoDoiHanhDong
                 ' here.
                 cmd.CommandText = "SELECT @@IDENTITY "
                 Try
-                    ' If this read fails, the message is shown but Save still returns True and ID
-                    ' stays 0.
+                    ' If this read fails, the message is shown and Save returns False with ID
+                    ' still 0.
                     mvarID = cmd.ExecuteScalar
                     cmd = Nothing
                 Catch ex As Exception
                     cmd = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
@@ -1048,6 +1051,7 @@ Public Class BSTheoDoiHanhDong
                 Next
             Else
                 item = CType(Lv, ListViewItem)
+                List = item.ListView
             End If
             With item
                 ' Tag holds this object, so a selected row leads back to its record.
@@ -1107,6 +1111,7 @@ Public Class BSTheoDoiHanhDong
                 item = List.Items.Item(nPos)
             Else
                 item = CType(Lv, ListViewItem)
+                List = item.ListView
             End If
             With item
                 .Tag = Me
@@ -1146,7 +1151,7 @@ Public Class BSTheoDoiHanhDong
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSTheoDoiHanhDong
         Try
             Copy = New BSTheoDoiHanhDong
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BSTheoDoiHanhDong)
             Copy.ID = 0
             ' The record is saved through the backend chosen by IsAccess; with ID at 0 the save
             ' takes the insert branch.
@@ -1215,7 +1220,7 @@ Public Class BSTheoDoiHanhDong
         dbCmd.CommandText = TableName & "_Delete_ByParent"
         dbCmd.Connection = DBWork
         dbCmd.CommandType = CommandType.StoredProcedure
-        dbCmd.Parameters.Add("@mvarParent", mvarParent)
+        dbCmd.Parameters.Add("@mvarParent", mvarParent.ID)
         Try
             dbCmd.ExecuteNonQuery()
             Return True
@@ -1231,7 +1236,7 @@ Public Class BSTheoDoiHanhDong
         dbCmd.CommandText = TableName & "_Delete_ByParent"
         dbCmd.Connection = ACCWork
         dbCmd.CommandType = CommandType.StoredProcedure
-        dbCmd.Parameters.Add("@mvarParent", mvarParent)
+        dbCmd.Parameters.Add("@mvarParent", mvarParent.ID)
         Try
             dbCmd.ExecuteNonQuery()
             Return True
