@@ -167,11 +167,11 @@ Public Class BS_DATA_TraceShift
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarShiftCode = IIf(myReader.IsDBNull(2), "", myReader.GetValue(2))
 
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
                 mvarUserName = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarUserNameLogin = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
-                mvarOpenTime = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
-                mvarCloseTime = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
+                mvarOpenTime = IIf(myReader.IsDBNull(6), #1/1/1900#, myReader.GetValue(6))
+                mvarCloseTime = IIf(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
                 ' Null status maps to 0, which is TypeStatus.Opened.
                 mvarStatus = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarFlagType = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
@@ -186,6 +186,7 @@ Public Class BS_DATA_TraceShift
             myReader.Close()            'clean up
             GetObject = True
         Catch ex As Exception
+            If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -200,12 +201,12 @@ Public Class BS_DATA_TraceShift
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarShiftCode = IIf(myReader.IsDBNull(2), "", myReader.GetValue(2))
 
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
                 mvarUserName = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarUserNameLogin = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
 
-                mvarOpenTime = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
-                mvarCloseTime = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
+                mvarOpenTime = IIf(myReader.IsDBNull(6), #1/1/1900#, myReader.GetValue(6))
+                mvarCloseTime = IIf(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
                 mvarStatus = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarFlagType = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCloseBy = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
@@ -216,6 +217,7 @@ Public Class BS_DATA_TraceShift
             myReader.Close()            'clean up
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -390,7 +392,7 @@ Public Class BS_DATA_TraceShift
             tnx.Commit()
             Save = True
         Catch ex As Exception
-            tnx.Rollback()
+            If tnx IsNot Nothing Then tnx.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try
@@ -476,8 +478,9 @@ Public Class BS_DATA_TraceShift
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BS_DATA_TraceShift
         Dim CopyObj As BS_DATA_TraceShift
         Try
-            CopyObj = New BS_DATA_TraceShift
-            CopyObj = Me
+            CopyObj = CType(Me.MemberwiseClone(), BS_DATA_TraceShift)
+            mvarCount = mvarCount + 1
+            CopyObj.mvarCountMe = mvarCount
             ' Clearing the ID makes the next Save take the insert path, so a new row is written
             ' rather than updating the old one.
             CopyObj.ID = 0
