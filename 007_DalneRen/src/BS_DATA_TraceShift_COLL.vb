@@ -41,9 +41,13 @@ Public Class BS_DATA_TraceShift_COLL
     End Sub
     Public Sub Add(ByRef mObj As BS_DATA_TraceShift, ByRef ColCount As Integer)
         Try
-            ' The key is the list's size at the moment of the call, so successive adds to an empty
-            ' list get keys 0, 1, 2.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is ColCount, or the next larger integer not already in use, so successive
+            ' adds to an empty list with ColCount 0 get keys 0, 1, 2.
+            Dim nKey As Integer = ColCount
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -80,15 +84,16 @@ Public Class BS_DATA_TraceShift_COLL
             mObj.Title = Title
             If Not ReportFileName Is Nothing Then mObj.ReportFileName = ReportFileName
             ' Columns are read by position 0 to 11, so the stored procedure must return them in
-            ' this order. A null number becomes 0 and a null text becomes an empty string.
+            ' this order. A null number becomes 0, a null date 1/1/1900 and a null text becomes an
+            ' empty string.
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.ShiftCode = IIf(Not IsDBNull(mRow(2)), mRow(2), "")
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.UserName = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.UserNameLogin = IIf(Not IsDBNull(mRow(5)), mRow(5), "")
-            mObj.OpenTime = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
-            mObj.CloseTime = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
+            mObj.OpenTime = IIf(Not IsDBNull(mRow(6)), mRow(6), #1/1/1900#)
+            mObj.CloseTime = IIf(Not IsDBNull(mRow(7)), mRow(7), #1/1/1900#)
             mObj.Status = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.FlagType = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CloseBy = IIf(Not IsDBNull(mRow(10)), mRow(10), "")
@@ -114,11 +119,11 @@ Public Class BS_DATA_TraceShift_COLL
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.ShiftCode = IIf(Not IsDBNull(mRow(2)), mRow(2), "")
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.UserName = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.UserNameLogin = IIf(Not IsDBNull(mRow(5)), mRow(5), "")
-            mObj.OpenTime = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
-            mObj.CloseTime = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
+            mObj.OpenTime = IIf(Not IsDBNull(mRow(6)), mRow(6), #1/1/1900#)
+            mObj.CloseTime = IIf(Not IsDBNull(mRow(7)), mRow(7), #1/1/1900#)
             mObj.Status = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.FlagType = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CloseBy = IIf(Not IsDBNull(mRow(10)), mRow(10), "")
@@ -158,7 +163,7 @@ Public Class BS_DATA_TraceShift_COLL
             End If
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item)
+                If Not GetObject(vMenuItem, Item) Then Return False
                 ' Each item is keyed by its own Count, so the rows must give distinct keys or the
                 ' later ones are dropped with an error box.
                 Add(vMenuItem)
@@ -197,7 +202,7 @@ Public Class BS_DATA_TraceShift_COLL
             End If
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item)
+                If Not GetObject(vMenuItem, Item) Then Return False
                 Add(vMenuItem)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -233,7 +238,7 @@ Public Class BS_DATA_TraceShift_COLL
             DBReader.Close()
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item, True)
+                If Not GetObject(vMenuItem, Item, True) Then Return False
                 Me.Add(vMenuItem)
             Next
             Return True
@@ -285,7 +290,7 @@ Public Class BS_DATA_TraceShift_COLL
             End If
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item)
+                If Not GetObject(vMenuItem, Item) Then Return False
                 Add(vMenuItem)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -318,7 +323,7 @@ Public Class BS_DATA_TraceShift_COLL
             DBReader.Close()
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item, True)
+                If Not GetObject(vMenuItem, Item, True) Then Return False
                 Me.Add(vMenuItem)
             Next
             Return True
@@ -354,7 +359,7 @@ Public Class BS_DATA_TraceShift_COLL
             End If
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item)
+                If Not GetObject(vMenuItem, Item) Then Return False
                 Add(vMenuItem)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -390,7 +395,7 @@ Public Class BS_DATA_TraceShift_COLL
             DBReader.Close()
             For Each Item As Object In AllRows
                 Dim vMenuItem As BS_DATA_TraceShift = Nothing
-                GetObject(vMenuItem, Item, True)
+                If Not GetObject(vMenuItem, Item, True) Then Return False
                 Me.Add(vMenuItem)
             Next
             Return True
@@ -582,7 +587,7 @@ Public Class BS_DATA_TraceShift_COLL
     ''' </summary>
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each I As BS_DATA_TraceShift In Me
+            For Each I As BS_DATA_TraceShift In New ArrayList(mCol.Values)
                 I.Delete(IsAccess)
                 Me.Remove(I)
             Next
