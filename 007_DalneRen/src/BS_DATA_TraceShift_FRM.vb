@@ -303,7 +303,11 @@ TheExit:
                     .NgayThang = "#1/1/1900#"
                 End If
                 ' An empty numeric box is stored as 0.
-                .UserName = IIf(txtUserName.Text.Trim <> "", CInt(txtUserName.Text.Trim), 0)
+                If (txtUserName.Text.Trim <> "") Then
+                    .UserName = CInt(txtUserName.Text.Trim)
+                Else
+                    .UserName = 0
+                End If
                 .UserNameLogin = txtUserNameLogin.Text.Trim
                 If (txtOpenTime.Text.Trim <> "") Then
                     .OpenTime = CDate(txtOpenTime.Text.Trim)
@@ -315,8 +319,16 @@ TheExit:
                 Else
                     .CloseTime = "#1/1/1900#"
                 End If
-                .Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-                .FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+                If (txtStatus.Text.Trim <> "") Then
+                    .Status = CInt(txtStatus.Text.Trim)
+                Else
+                    .Status = 0
+                End If
+                If (txtFlagType.Text.Trim <> "") Then
+                    .FlagType = CInt(txtFlagType.Text.Trim)
+                Else
+                    .FlagType = 0
+                End If
                 .CloseBy = txtCloseBy.Text.Trim
                 .GhiChu = txtGhiChu.Text.Trim
             End With
