@@ -71,7 +71,6 @@ Public Class frmListviewBS
                     lvListview.Columns.Add("Mã", CInt(nInformationWith / 4), HorizontalAlignment.Left)
                     lvListview.Columns.Add("Tên", CInt(2 * nInformationWith / 4 - 5), HorizontalAlignment.Left)
                 Case mvarTypeClass = TypePhanLoaiObejctBS.QuanTriVien
-                    lvListview.Columns.Add("Tên", CInt(2 * nInformationWith / 4 - 5), HorizontalAlignment.Left)
                     lvListview.Columns.Add("Mã", CInt(nInformationWith / 4), HorizontalAlignment.Left)
                     lvListview.Columns.Add("Tên", CInt(2 * nInformationWith / 4 - 5), HorizontalAlignment.Left)
                 Case mvarTypeClass = TypePhanLoaiObejctBS.AccessFactor
@@ -160,7 +159,7 @@ Public Class frmListviewBS
     Public Sub mnuGroupDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGroupDelete.Click
         Try
             If lvListview.SelectedItems.Count = 0 OrElse TypeOf lvListview.SelectedItems(0).Tag Is String Then Exit Sub
-            Select Case mvarTypeClass
+            Select Case True
                 Case Me.TypeClass = TypePhanLoaiObejctBS.CongTy
                 Case mvarTypeClass = TypePhanLoaiObejctBS.Quyen
                 Case mvarTypeClass = TypePhanLoaiObejctBS.NhanVien
