@@ -160,13 +160,19 @@ Friend Class frmPhanQuyenNguoiDung
                 Next
             End If
             Dim objTheoDoiHanhDong As New BSTheoDoiHanhDong
-            objTheoDoiHanhDong.DBWork = mvarUserCurrent.DBWork
-            objTheoDoiHanhDong.DataIOMethod = mvarUserCurrent.DataIOMethod
+            If mvarIsNhom Then
+                objTheoDoiHanhDong.DBWork = mvarGroupCurrent.DBWork
+                objTheoDoiHanhDong.DataIOMethod = mvarGroupCurrent.DataIOMethod
+                objTheoDoiHanhDong.ObjectID = mvarGroupCurrent.ID
+            Else
+                objTheoDoiHanhDong.DBWork = mvarUserCurrent.DBWork
+                objTheoDoiHanhDong.DataIOMethod = mvarUserCurrent.DataIOMethod
+                objTheoDoiHanhDong.ObjectID = mvarUserCurrent.ID
+            End If
             objTheoDoiHanhDong.Parent = mvarUserLogin
             objTheoDoiHanhDong.ActionID = 50
             objTheoDoiHanhDong.TableID = 43
             objTheoDoiHanhDong.NgayThang = Now
-            objTheoDoiHanhDong.ObjectID = mvarUserCurrent.ID
             objTheoDoiHanhDong.Save()
             ' Disabled after a full save so the same list is not saved twice. Any later add,
             ' remove or selection change enables it again.
@@ -268,13 +274,16 @@ Friend Class frmPhanQuyenNguoiDung
                 Dim objMaTenParent As BLMaTenParent = objListViewItem.Tag
                 If CheckRightExist(objMaTenParent.ID) = False Then
                     Dim objRight As New BSPhanQuyenNguoiDung
-                    objRight.DBWork = mvarUserCurrent.DBWork
-                    objRight.DataIOMethod = mvarUserCurrent.DataIOMethod
                     objRight.Quyen = objMaTenParent
                     If mvarIsNhom Then
-                        objRight.Parent = mvarUserCurrent
+                        objRight.TableName = "BS_DMUC_QuyenNhom"
+                        objRight.DBWork = mvarGroupCurrent.DBWork
+                        objRight.DataIOMethod = mvarGroupCurrent.DataIOMethod
+                        objRight.Parent.ID = mvarGroupCurrent.ID
                         mvarGroupCurrent.Rights.Add(objRight)
                     Else
+                        objRight.DBWork = mvarUserCurrent.DBWork
+                        objRight.DataIOMethod = mvarUserCurrent.DataIOMethod
                         objRight.Parent = mvarUserCurrent
                         mvarUserCurrent.Rights.Add(objRight)
                     End If
@@ -292,18 +301,26 @@ Friend Class frmPhanQuyenNguoiDung
     End Sub
 
     ''' <summary>
-    ''' Returns True when a right with this ID is already in mvarUserCurrent.Rights. Returns False
+    ''' Returns True when a right with this ID is already in the current user's or group's Rights. Returns False
     ''' on no match and also after an error, since the function then ends without a Return.
     ''' </summary>
     Private Function CheckRightExist(ByRef mRightID As Integer) As Boolean
 
         Try
 
-            For Each objRight As BSPhanQuyenNguoiDung In mvarUserCurrent.Rights
-                If objRight.Quyen.ID = mRightID Then
-                    Return True
-                End If
-            Next
+            If mvarIsNhom Then
+                For Each objRight As BSPhanQuyenNguoiDung In mvarGroupCurrent.Rights
+                    If objRight.Quyen.ID = mRightID Then
+                        Return True
+                    End If
+                Next
+            Else
+                For Each objRight As BSPhanQuyenNguoiDung In mvarUserCurrent.Rights
+                    If objRight.Quyen.ID = mRightID Then
+                        Return True
+                    End If
+                Next
+            End If
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.mObject.Title, _
@@ -400,13 +417,17 @@ Friend Class frmPhanQuyenNguoiDung
                 Dim objMaTenParent As BLMaTenParent = objListViewItem.Tag
                 If CheckRightExist(objMaTenParent.ID) = False Then
                     Dim objRight As New BSPhanQuyenNguoiDung
-                    objRight.DBWork = mvarUserCurrent.DBWork
-                    objRight.DataIOMethod = mvarUserCurrent.DataIOMethod
-                    objRight.Parent = mvarUserCurrent
                     objRight.Quyen = objMaTenParent
                     If mvarIsNhom Then
+                        objRight.TableName = "BS_DMUC_QuyenNhom"
+                        objRight.DBWork = mvarGroupCurrent.DBWork
+                        objRight.DataIOMethod = mvarGroupCurrent.DataIOMethod
+                        objRight.Parent.ID = mvarGroupCurrent.ID
                         mvarGroupCurrent.Rights.Add(objRight)
                     Else
+                        objRight.DBWork = mvarUserCurrent.DBWork
+                        objRight.DataIOMethod = mvarUserCurrent.DataIOMethod
+                        objRight.Parent = mvarUserCurrent
                         mvarUserCurrent.Rights.Add(objRight)
                     End If
                     objRight.ShowToListViewQuyen(Me.lvQuyen)
@@ -497,7 +518,7 @@ Friend Class frmPhanQuyenNguoiDung
             objGroup.DBWork = mvarUserCurrent.DBWork
             If mvarUserCurrent.Nhom.ID <= 0 Then
                 MessageBox.Show("Người dùng này không nằm trong nhóm nào!", "Phân quyền người dùng", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Dim frmSelect1Combo As New frmInputData1Combo
+                Using frmSelect1Combo As New frmInputData1Combo
                 With frmSelect1Combo
                     .Text = "Chọn nhóm"
                     .lblCombo1.Text = "Nhóm"
@@ -508,6 +529,7 @@ Friend Class frmPhanQuyenNguoiDung
                     ' Changes the group ID only on the in-memory user object.
                     mvarUserCurrent.Nhom.ID = .cboCombo1.SelectedItem.id
                 End With
+                End Using
             Else
                 Dim Answer As DialogResult
                 Answer = MessageBox.Show("Bạn có muốn gán tất cả quyền của nhóm cho người dùng này không?", "Phân quyền người dùng", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
