@@ -107,15 +107,17 @@ Friend Class frmPhanQuyenNhom
             End If
             ' The log is written only after every right has saved; if any Save throws, no log is
             ' written and cmdOk stays enabled so the operator can retry.
-            Dim mObjlog As New BSTheoDoiHanhDong 'ghi log nhóm user
-            mObjlog.DBWork = mvarGroupCurrent.DBWork
-            mObjlog.DataIOMethod = mvarGroupCurrent.DataIOMethod
-            mObjlog.Parent = mvarUserLogin
-            mObjlog.ActionID = 50
-            mObjlog.TableID = 43
-            mObjlog.NgayThang = Now
-            mObjlog.ObjectID = mvarGroupCurrent.ID
-            mObjlog.Save()
+            If mvarIsNhom Then
+                Dim mObjlog As New BSTheoDoiHanhDong 'ghi log nhóm user
+                mObjlog.DBWork = mvarGroupCurrent.DBWork
+                mObjlog.DataIOMethod = mvarGroupCurrent.DataIOMethod
+                mObjlog.Parent = mvarUserLogin
+                mObjlog.ActionID = 50
+                mObjlog.TableID = 43
+                mObjlog.NgayThang = Now
+                mObjlog.ObjectID = mvarGroupCurrent.ID
+                mObjlog.Save()
+            End If
             ' Stays disabled until the next add, remove or selection change re-enables it.
             Me.cmdOk.Enabled = False
         Catch ex As Exception
@@ -299,7 +301,8 @@ Friend Class frmPhanQuyenNhom
             Dim mSelect As ListViewItem
             Dim mQuyen As BLMaTenParent
             ' Adds every available right to the current group, whether or not it is selected, and
-            ' uses mvarGroupCurrent without checking mvarIsNhom.
+            ' does nothing unless mvarIsNhom is set.
+            If Not mvarIsNhom Then Exit Sub
             For Each mSelect In Me.lvRightsAvaible.Items
                 mQuyen = mSelect.Tag
                 If CheckRightExist(mQuyen.ID) = False Then
