@@ -210,10 +210,10 @@ ErrorHandler:
             Else
                 mvarObjCurrent.NgayThang = CType("#1/1/1900#", Date)
             End If
-            mvarObjCurrent.OldValue = IIf(txtOldValue.Text.Trim <> "", CType(txtOldValue.Text.Trim, Double), 0)
-            mvarObjCurrent.NewValue = IIf(txtNewValue.Text.Trim <> "", CType(txtNewValue.Text.Trim, Double), 0)
-            mvarObjCurrent.FlagType = IIf(txtFlagType.Text.Trim <> "", CType(txtFlagType.Text.Trim, Integer), 0)
-            mvarObjCurrent.Status = IIf(txtStatus.Text.Trim <> "", CType(txtStatus.Text.Trim, Integer), 0)
+            mvarObjCurrent.OldValue = CType(IIf(txtOldValue.Text.Trim <> "", txtOldValue.Text.Trim, "0"), Double)
+            mvarObjCurrent.NewValue = CType(IIf(txtNewValue.Text.Trim <> "", txtNewValue.Text.Trim, "0"), Double)
+            mvarObjCurrent.FlagType = CType(IIf(txtFlagType.Text.Trim <> "", txtFlagType.Text.Trim, "0"), Integer)
+            mvarObjCurrent.Status = CType(IIf(txtStatus.Text.Trim <> "", txtStatus.Text.Trim, "0"), Integer)
             ' The entry time always comes from the clock; txtTGTN is only checked by CheckValid
             ' and never copied.
             mvarObjCurrent.TGTN = CType(System.DateTime.Now, Date)
