@@ -68,12 +68,13 @@ Public Class BSNguoiDung
     Public Function LoadRight() As Boolean
         Try
             If mvarIsLoadedRights Then
-                Exit Function
+                Return True
             End If
             mvarRights.DBWork = Me.DBWork
             mvarRights.DataIOMethod = Me.DataIOMethod
             mvarRights.LoadByParent(mvarID)
             mvarIsLoadedRights = True
+            LoadRight = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -84,12 +85,13 @@ Public Class BSNguoiDung
     Public Function LoadRight2() As Boolean
         Try
             If mvarIsLoadedRights Then
-                Exit Function
+                Return True
             End If
             mvarRights.DBWork = Me.DBWork
             mvarRights.DataIOMethod = Me.DataIOMethod
             mvarRights.LoadByParent2(mvarID)
             mvarIsLoadedRights = True
+            LoadRight2 = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
