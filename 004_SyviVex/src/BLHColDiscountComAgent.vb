@@ -31,7 +31,7 @@ Public Class BLHColDiscountComAgent
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.ComAgent.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.DiscountFB = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.DiscountRoom = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.DiscountMiniBar = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
@@ -39,7 +39,7 @@ Public Class BLHColDiscountComAgent
             mObj.DiscountOtherSerices = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.FlagType = CType(IIf(Not IsDBNull(mRow(12)), mRow(12), 0), BLHDiscountComAgent.TypeFlagType)
             mObj.Status = IIf(Not IsDBNull(mRow(13)), mRow(13), 0)
             mObj.GhiChu = IIf(Not IsDBNull(mRow(14)), mRow(14), "")
@@ -83,7 +83,7 @@ Public Class BLHColDiscountComAgent
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.ComAgent.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
             mObj.DiscountFB = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
             mObj.DiscountRoom = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.DiscountMiniBar = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
@@ -91,7 +91,7 @@ Public Class BLHColDiscountComAgent
             mObj.DiscountOtherSerices = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.FlagType = CType(IIf(Not IsDBNull(mRow(12)), mRow(12), 0), BLHDiscountComAgent.TypeFlagType)
             mObj.Status = IIf(Not IsDBNull(mRow(13)), mRow(13), 0)
             mObj.GhiChu = IIf(Not IsDBNull(mRow(14)), mRow(14), "")
@@ -202,7 +202,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row)
+                If Not GetObject(mObj, row) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -240,7 +240,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row, True)
+                If Not GetObject(mObj, row, True) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -299,7 +299,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row)
+                If Not GetObject(mObj, row) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -334,7 +334,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row, True)
+                If Not GetObject(mObj, row, True) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -372,7 +372,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row)
+                If Not GetObject(mObj, row) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -413,7 +413,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row)
+                If Not GetObject(mObj, row) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -450,7 +450,7 @@ Public Class BLHColDiscountComAgent
 
 
             For Each row As Object In ArrRows
-                GetObject(mObj, row, True)
+                If Not GetObject(mObj, row, True) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -617,9 +617,9 @@ Public Class BLHColDiscountComAgent
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
             Dim mObj As BLHDiscountComAgent
-            For Each mObj In Me
+            For Each mObj In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
-                Me.Remove(mObj)
+                mCol.RemoveAt(mCol.IndexOfValue(mObj))
             Next
             Delete = True
         Catch ex As Exception
@@ -679,7 +679,7 @@ Public Class BLHColDiscountComAgent
             Loop
             dr.Close()
             For Each row As Object In ArrRows
-                GetObject(mObj, row)
+                If Not GetObject(mObj, row) Then Return False
                 Me.Add(mObj)
                 mObj = Nothing
             Next
@@ -766,6 +766,7 @@ Public Class BLHColDiscountComAgent
         For Each mObj As BLHDiscountComAgent In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        ShowToListView = True
     End Function
     Public Overridable Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
         Try
