@@ -343,7 +343,7 @@ Public Class BLHAccTaiKhoanGiamTru
                 mvarStatus = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarCapDo = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarTGTN = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
             End If
 
             ' Closing first matters because the user record is loaded next through this same
@@ -380,7 +380,7 @@ Public Class BLHAccTaiKhoanGiamTru
                 mvarStatus = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarCapDo = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarTGTN = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
 
             End If
 
@@ -834,8 +834,7 @@ Public Class BLHAccTaiKhoanGiamTru
 
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLHAccTaiKhoanGiamTru
         Try
-            Copy = New BLHAccTaiKhoanGiamTru
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLHAccTaiKhoanGiamTru)
             Copy.ID = 0
 
             If IsSave Then
