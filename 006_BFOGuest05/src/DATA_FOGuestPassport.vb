@@ -160,8 +160,7 @@ Public Class DATA_FOGuestPassport
     End Property
     Private Function GetObject(ByRef myReader As SqlDataReader) As Boolean
         Try
-            ' When the procedure returns no row, every field keeps its previous value, the two
-            ' users are still loaded by their current IDs, and the function still returns True.
+            ' When the procedure returns no row, the reader is closed and False is returned.
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarGUID = IIf(myReader.IsDBNull(1), System.Guid.Empty, myReader.GetValue(1))
@@ -172,9 +171,12 @@ Public Class DATA_FOGuestPassport
                 mvarGhiChu = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
                 mvarPathOfImage = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
-                mvarTGTN = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
+                mvarTGTN = IIf(myReader.IsDBNull(8), #1/1/1900#, myReader.GetValue(8))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN2 = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarTGTN2 = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+            Else
+                myReader.Close()
+                Return False
             End If
             ' The reader must be closed before the two user records load, because they run their
             ' own commands on the same connection, and SqlClient allows only one open reader per
@@ -193,7 +195,7 @@ Public Class DATA_FOGuestPassport
         End Try
     End Function
     ''' <summary>
-    ''' Returns True even when reading the row fails, since the result of GetObject is not checked.
+    ''' Returns False when no row matched or reading the row fails.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim mySQL As SqlCommand
@@ -210,7 +212,7 @@ Public Class DATA_FOGuestPassport
             mySQL.CommandType = CommandType.StoredProcedure
 
             Dim _Reader As SqlDataReader = mySQL.ExecuteReader()
-            GetObject(_Reader)
+            If Not GetObject(_Reader) Then Return False
             _Reader = Nothing
             mySQL = Nothing
             Load = True
