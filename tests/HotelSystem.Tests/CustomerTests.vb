@@ -115,7 +115,7 @@ Public Class CustomerTests
     End Sub
 
     <Fact>
-    Public Sub ANumberFieldWithLettersIsRefusedAndNothingIsSaved()
+    Public Sub ANumberFieldWithLettersIsRefusedAndAClearedOneSavesZero()
         Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "N", 1)
         Assert.True(mKH.Save())
         Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtTen", "Đổi tên"), Dialogs.Type("txtCapDo", "abc"), Dialogs.ClickLater("cmdOk")),
@@ -128,6 +128,15 @@ Public Class CustomerTests
         mLoaded.ID = mKH.ID
         Assert.True(mLoaded.Load())
         Assert.Equal("Khách " & sTag & "N", mLoaded.Ten)
+        Assert.Equal(0, mLoaded.CapDo)
+
+        mKH.CapDo = 5
+        Assert.True(mKH.Save())
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtTen", "Tên mới"), Dialogs.Type("txtCapDo", ""), Dialogs.ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
+            Assert.True(mKH.Show(mColLoai, mColRate))
+        End Using
+        Assert.True(mKH.Save())
+        Assert.True(mLoaded.Load())
         Assert.Equal(0, mLoaded.CapDo)
     End Sub
 

@@ -302,7 +302,8 @@ Public Class DalneRenTests
         mGT.DBWork = Example.SQLOpen
         mGT.ID = nID
         Assert.True(mGT.Load())
-        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNewValue", "125000"), Dialogs.Click("cmdOk")))
+        ' A cleared number box saves 0.
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNewValue", "125000"), Dialogs.Type("txtFlagType", ""), Dialogs.ClickLater("cmdOk")), Dialogs.Close, Dialogs.Click("cmdCancel"))
             Assert.True(mGT.Show("", Example.mUser))
         End Using
         Assert.True(mGT.Save())
@@ -312,6 +313,7 @@ Public Class DalneRenTests
         mGT.ID = nID
         Assert.True(mGT.Load())
         Assert.Equal(125000.0, mGT.NewValue)
+        Assert.Equal(0, mGT.FlagType)
     End Sub
 
     ' D5, D6: a date that is no date is refused and nothing is entered.

@@ -409,5 +409,11 @@ Public Class PRINOVOTests
             Assert.Equal(3, d.Seen.Count)
         End Using
         Assert.Equal(1, nActions)
+        ' OK with nothing typed keeps the times of day.
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Pick("cboUserName", "admin"), Dialogs.Pick("cboUserName", nd.UserName), Dialogs.Click("cmdOk")))
+            Assert.True(tg.Show("Thời gian truy nhập"))
+        End Using
+        Assert.Equal(Today.AddHours(8), tg.LogIn)
+        Assert.Equal(Today.AddHours(17), tg.LogOut)
     End Sub
 End Class

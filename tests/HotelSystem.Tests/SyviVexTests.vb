@@ -128,6 +128,19 @@ Public Class SyviVexTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM DATA_CHTheoDoiTyGia WHERE ID = @p0 AND NgayThang = @p1", mTG.ID, Today)))
     End Sub
 
+    ' S3: a rate with a fraction opened and saved keeps its fraction.
+    <Fact>
+    Public Sub AnEditedRateKeepsItsFraction()
+        Dim mTG As BLTheoDoiTyGia = Rate(Today, 123.25)
+        Dim mEdit As New BLTheoDoiTyGia With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tỷ giá", .ID = mTG.ID}
+        Assert.True(mEdit.Load())
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtNguonGoc", sTag), Dialogs.Click("cmdOk")))
+            Assert.True(mEdit.Show(Currencies()))
+        End Using
+        Assert.True(mEdit.Save())
+        Assert.Equal(123.25, CDbl(Scalar("SELECT GiaTri FROM DATA_CHTheoDoiTyGia WHERE ID = @p0", mTG.ID)))
+    End Sub
+
     ' S4: a deduction account entered with its kind and user, stamped with the server's date, found
     ' by its code.
     <Fact>
@@ -199,6 +212,14 @@ Public Class SyviVexTests
         Dim mNone As New BLHDiscountComAgent With {.DBWork = Example.SQLOpen, .DataIOMethod = IO}
         Assert.True(mNone.LoadByComAgentAndDayTrongKhoang(mKH.ID, 8))
         Assert.Equal(0, mNone.ID)
+
+        ' A discount with a fraction opened and saved keeps its fraction.
+        Dim mGC As BLHDiscountComAgent = ComDiscount(mKH.ID, Today, 12.5)
+        Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtGhiChu", sTag), Dialogs.Click("cmdOk")))
+            Assert.True(mGC.Show(mColKH))
+        End Using
+        Assert.True(mGC.Save())
+        Assert.Equal(12.5, CDbl(Scalar("SELECT DiscountRoom FROM DATA_CHDiscountComAgent WHERE ID = @p0", mGC.ID)))
     End Sub
 
     ' S6: the discount in force on a day is the latest set on or before it (the record and the list
