@@ -47,7 +47,7 @@ Public Module Example
                     Console.WriteLine("Logged in: " & mUser.UserName)
                     MessageBox.Show("Đã đăng nhập: " & mUser.UserName, "Example", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Case "khachhang", "nhapkhachhang", "dskhachhang"
-                    ' K1-K4: the customer kinds and rate codes the customer dialog lists, and the customers.
+                    ' The customer kinds and rate codes the customer dialog lists, and the customers.
                     Dim mColLoai As New BLData60.BLColIndex("DMUC_CHPhanLoaiKhachHang")
                     Dim mColRate As New BLData60.BLColIndex("DMUC_FORateCode")
                     Dim mColKH As New BL05KhachHang1.BLColKhachHang1
@@ -59,11 +59,11 @@ Public Module Example
                     mColLoai.LoadAll()
                     mColRate.LoadAll()
                     If LCase(sJob) = "nhapkhachhang" Then
-                        ' K2: new customers in a row, each saved on OK.
+                        ' New customers in a row, each saved on OK.
                         mColKH.InputData(mColLoai, mColRate, "Nhập khách hàng")
                         Console.WriteLine("Entered: " & mColKH.Count)
                     ElseIf LCase(sJob) = "khachhang" Then
-                        ' K1: the customer whose code follows the job name (or a new one), saved on OK.
+                        ' The customer whose code follows the job name (or a new one), saved on OK.
                         Dim mKH As New BL05KhachHang1.BLKhachHang1
                         mKH.DBWork = SQLOpen
                         mKH.DataIOMethod = mColKH.DataIOMethod
@@ -71,7 +71,7 @@ Public Module Example
                         If args.Length > 1 Then mKH.Ma = args(1) : mKH.LoadByMa()
                         If mKH.Show(mColLoai, mColRate) AndAlso mKH.Save() Then Console.WriteLine("Saved: " & mKH.ID)
                     Else
-                        ' K3: the lists (all, by code, like code, by kind); double-click edits or adds,
+                        ' The lists (all, by code, like code, by kind); double-click edits or adds,
                         ' Delete deletes, a selected row shows its account code and address.
                         Dim frmDS As New Form With {.Text = "Danh sách khách hàng", .ClientSize = New Size(760, 420), .StartPosition = FormStartPosition.CenterScreen}
                         Dim txtMa As New TextBox With {.Name = "txtMa", .Location = New Point(8, 8), .Width = 120}
@@ -132,36 +132,36 @@ Public Module Example
                         frmDS.ShowDialog()
                     End If
                 Case "nhatky", "phanquyen", "phanquyennhom", "theodoigiatri", "giaoca"
-                    ' DalneRen (D1-D3, D5, D6), all over SQL Server.
+                    ' DalneRen, all over SQL Server.
                     Dim mIO As BLData60.BNHEnumData.BNHDatabeseIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
                     Dim dNgay As Date = Today
                     Dim sKind As String = If(args.Length > 1, LCase(args(1)), "")
                     Dim nID As Integer = If(args.Length > 2, CInt(Val(args(2))), CInt(Val(sKind)))
                     Select Case LCase(sJob) & " " & sKind
                         Case "nhatky "
-                            ' D1: every action of today.
+                            ' Every action of today.
                             DalneRen.BSHSubFunctions.ShowSpyTracerAction(SQLOpen, mIO, dNgay, dNgay)
                         Case "nhatky user"
-                            ' D1: the logged-in user's actions of today.
+                            ' The logged-in user's actions of today.
                             DalneRen.BSHSubFunctions.ShowSpyTracerAction(mUser, SQLOpen, mIO, dNgay, dNgay)
                         Case "nhatky action"
-                            ' D1: action N of today ("nhatky action N").
+                            ' Action N of today ("nhatky action N").
                             DalneRen.BSHSubFunctions.ShowSpyTracerAction(nID, SQLOpen, mIO, dNgay, dNgay)
                         Case "nhatky object", "nhatky objectall"
-                            ' D1: the actions on object N of today, or of every day ("objectall").
+                            ' The actions on object N of today, or of every day ("objectall").
                             If sKind = "object" Then
                                 DalneRen.BSHSubFunctions.ShowSpyTracerObjectID(nID, SQLOpen, mIO, dNgay, dNgay)
                             Else
                                 DalneRen.BSHSubFunctions.ShowSpyTracerObjectID(nID, SQLOpen, mIO)
                             End If
                         Case "phanquyen "
-                            ' D2: a user's rights.
+                            ' A user's rights.
                             DalneRen.BSHSubFunctions.SetPermissionUser(mUser, SQLOpen, mIO)
                         Case "phanquyennhom "
-                            ' D3: a group's rights.
+                            ' A group's rights.
                             DalneRen.BSHSubFunctions.SetPermissionGroup(mUser, SQLOpen, mIO)
                         Case "theodoigiatri "
-                            ' D5: value changes entered in a row, each saved (and logged) on OK.
+                            ' Value changes entered in a row, each saved (and logged) on OK.
                             Dim mColGT As New DalneRen.BSColTheoDoiGiaTri
                             mColGT.DBWork = SQLOpen
                             mColGT.DataIOMethod = mIO
@@ -170,10 +170,10 @@ Public Module Example
                             mColGT.InputData("Nhập thay đổi giá trị", True, mUser)
                             Console.WriteLine("Entered: " & mColGT.Count)
                         Case "giaoca dem"
-                            ' D6: every open shift closed by night.
+                            ' Every open shift closed by night.
                             If DalneRen.BS_DATA_TraceShift.CloseShiftByNight(SQLOpen, mUser.UserName) Then Console.WriteLine("Shifts closed")
                         Case "giaoca "
-                            ' D6: the shift the user has open, shown to be closed (saved on OK); with
+                            ' The shift the user has open, shown to be closed (saved on OK); with
                             ' none open, new shifts are entered.
                             Dim mCa As New DalneRen.BS_DATA_TraceShift
                             mCa.DBWork = SQLOpen
@@ -191,7 +191,7 @@ Public Module Example
                                 Console.WriteLine("Entered: " & mColCa.Count)
                             End If
                         Case Else
-                            ' D5 with a record ID: that value change, saved on OK.
+                            ' With a record ID: that value change, saved on OK.
                             If LCase(sJob) <> "theodoigiatri" Then Throw New ArgumentException("Không có việc: " & sJob & " " & sKind)
                             Dim mGT As New DalneRen.BSTheoDoiGiaTri
                             mGT.DBWork = SQLOpen
@@ -203,7 +203,7 @@ Public Module Example
                     ' The audit-trail window opens modeless; the example runs until it is closed.
                     If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Case "nguoidung", "nhapnguoidung", "nhom", "nhapnhom"
-                    ' PRINOVO P2-P4: the users and the groups, over SQL Server.
+                    ' PRINOVO: the users and the groups, over SQL Server.
                     Dim mColNhom As New PRINOVO.BSColNhom
                     Dim mColND As New PRINOVO.BSColNguoiDung
                     For Each mData As BLData60.BNHBaseDataClass In New BLData60.BNHBaseDataClass() {mColNhom, mColND}
@@ -214,29 +214,29 @@ Public Module Example
                     mColND.Title = "Người dùng"
                     Select Case LCase(sJob)
                         Case "nguoidung"
-                            ' P2: the user manager (create, edit, delete, reset password, copy).
+                            ' The user manager (create, edit, delete, reset password, copy).
                             mColNhom.LoadAll()
                             mColND.LoadAll()
                             mColND.UpdateData(mUser, mColNhom)
                         Case "nhapnguoidung"
-                            ' P3: new users in a row, each saved on OK.
+                            ' New users in a row, each saved on OK.
                             mColND.InputData("Nhập người dùng")
                             Console.WriteLine("Entered: " & mColND.Count)
                         Case "nhom"
-                            ' P4: the group manager (create, edit, delete).
+                            ' The group manager (create, edit, delete).
                             mColNhom.LoadAll()
                             mColNhom.UpdateData()
                         Case "nhapnhom"
-                            ' P4: new groups in a row, each saved on OK.
+                            ' New groups in a row, each saved on OK.
                             mColNhom.InputData("Nhập nhóm người dùng")
                             Console.WriteLine("Entered: " & mColNhom.Count)
                     End Select
                     If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Case "doimatkhau"
-                    ' P5: the logged-in user's password, the old one checked and the new one typed twice.
+                    ' The logged-in user's password, the old one checked and the new one typed twice.
                     If mUser.ChangePassword() Then Console.WriteLine("Password changed: " & mUser.UserName)
                 Case "kiemtraquyen"
-                    ' P6: each right of the catalogue checked for the logged-in user.
+                    ' Each right of the catalogue checked for the logged-in user.
                     Dim mColQuyen As New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
                     mColQuyen.DBWork = SQLOpen
                     mColQuyen.LoadAll()
@@ -249,34 +249,34 @@ Public Module Example
                     MessageBox.Show(sQuyen, "Quyền của " & mUser.UserName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Case "cacquyen", "truynhap"
                     If LCase(sJob) = "cacquyen" Then
-                        ' P7: the rights catalogue (list, create, delete).
+                        ' The rights catalogue (list, create, delete).
                         Dim mColCacQuyen As New BLData60.BLColMaTenParent("BS_DMUC_Quyen")
                         mColCacQuyen.DBWork = SQLOpen
                         mColCacQuyen.Title = "Các quyền"
                         mColCacQuyen.LoadAll()
                         PRINOVO.BSSubFunction.UpdateDataRights(mColCacQuyen, Nothing)
                     Else
-                        ' P8: the logins of the last 30 days (dates passed ByRef, so not Today itself).
+                        ' The logins of the last 30 days (dates passed ByRef, so not Today itself).
                         Dim dDen As Date = Today
                         PRINOVO.BSSubFunction.ShowSpyTracerTime(SQLOpen, BLData60.ZENLETECEnumData.ZENLETECDatabeseIOMethod.EntityFramework, dDen.AddDays(-30), dDen)
                     End If
                     If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Case "nhaptruynhap"
-                    ' P8: login/logout times entered in a row, each saved on OK.
+                    ' Login/logout times entered in a row, each saved on OK.
                     Dim mColTG As New PRINOVO.BSColThoiGianTruyNhap
                     mColTG.DBWork = SQLOpen
                     mColTG.Title = "Thời gian truy nhập"
                     mColTG.InputData("Nhập thời gian truy nhập")
                     Console.WriteLine("Entered: " & mColTG.Count)
                 Case "timkhach"
-                    ' G3: the guest search; the guest chosen is shown.
+                    ' The guest search; the guest chosen is shown.
                     Dim mGuest As BFOGuest05.BFOGuest = BFOGuest05.BFOColGuest.SearchGuest1(SQLOpen, BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity, "", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
                     If mGuest IsNot Nothing Then
                         Console.WriteLine("Guest: " & mGuest.ID & " " & mGuest.FullName)
                         MessageBox.Show("Đã chọn khách: " & mGuest.FullName & " (" & mGuest.Passport & ")", "Tìm khách", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 Case "khachdatphong"
-                    ' G5: a new reservation guest (or the ID given) edited in its dialog, saved on OK.
+                    ' A new reservation guest (or the ID given) edited in its dialog, saved on OK.
                     Dim mGR As New BFOGuest05.BFOGuestReservation
                     mGR.DBWork = SQLOpen
                     mGR.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
@@ -284,24 +284,24 @@ Public Module Example
                     If args.Length > 1 Then mGR.ID = CInt(Val(args(1))) : mGR.Load()
                     If mGR.Show() AndAlso mGR.Save() Then Console.WriteLine("Saved: " & mGR.ID)
                 Case "tuychon", "nhaptuychon", "tygia", "taikhoangiamtru", "giamgiakhach", "giamgiacongty"
-                    ' SyviVex (S1, S3-S6): with a code or ID after the job name, that record is shown and
+                    ' SyviVex: with a code or ID after the job name, that record is shown and
                     ' saved on OK; without, new records are entered in a row, each saved on OK, then looked up.
                     Dim mIO As BLData60.BNHEnumData.BNHDatabeseIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
                     Dim sKey As String = If(args.Length > 1, args(1), "")
                     Dim sMsg As String = ""
                     Select Case LCase(sJob)
                         Case "tuychon"
-                            ' S1: the option of that code (VATChargeFactor by default), saved and logged.
+                            ' The option of that code (VATChargeFactor by default), saved and logged.
                             Dim mOpt As New SyviVex.BLHotelOptions With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Tùy chọn hệ thống"}
                             mOpt.Ma = If(sKey = "", "VATChargeFactor", sKey)
                             If mOpt.LoadByMa() AndAlso mOpt.ID <> 0 AndAlso mOpt.Show() AndAlso mOpt.Save(mUser) Then Console.WriteLine("Saved: " & mOpt.Ma & " = " & mOpt.GiaTri)
                         Case "nhaptuychon"
-                            ' S1: options entered in a row (input mode).
+                            ' Options entered in a row (input mode).
                             Dim mColOpt As New SyviVex.BLColHotelOptions With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Tùy chọn hệ thống"}
                             mColOpt.InputData("Nhập tùy chọn")
                             Console.WriteLine("Entered: " & mColOpt.Count)
                         Case "tygia"
-                            ' S3: the rates of the currencies.
+                            ' The rates of the currencies.
                             Dim mColDVTT As New BLData60.BLColIndex("DMUC_CHDonViTienTe") With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Tỷ giá"}
                             mColDVTT.LoadAll()
                             If sKey <> "" Then
@@ -316,7 +316,7 @@ Public Module Example
                                 Next
                             End If
                         Case "taikhoangiamtru"
-                            ' S4: deduction accounts, looked up by code.
+                            ' Deduction accounts, looked up by code.
                             Dim mTK As New SyviVex.BLHAccTaiKhoanGiamTru With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Tài khoản giảm trừ", .Ma = sKey}
                             If sKey <> "" Then
                                 If mTK.LoadByMa() AndAlso mTK.ID <> 0 AndAlso mTK.Show() AndAlso mTK.Save() Then Console.WriteLine("Saved: " & mTK.ID)
@@ -329,7 +329,7 @@ Public Module Example
                                 Next
                             End If
                         Case "giamgiakhach"
-                            ' S5: per-guest discounts, then every guest's discount listed (and the grid tried).
+                            ' Per-guest discounts, then every guest's discount listed (and the grid tried).
                             Dim mColGG As New SyviVex.BLHColDiscountGuest With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Giảm giá khách"}
                             If sKey <> "" Then
                                 Dim mGG As New SyviVex.BLHDiscountGuest With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = mColGG.Title, .ID = CInt(Val(sKey))}
@@ -354,7 +354,7 @@ Public Module Example
                                 sMsg = ex.Message
                             End Try
                         Case "giamgiacongty"
-                            ' S6: discounts of the companies and agents by length of stay, looked up for
+                            ' Discounts of the companies and agents by length of stay, looked up for
                             ' a stay of DayFrom nights.
                             Dim mColKH As New BL05KhachHang1.BLColKhachHang1 With {.DBWork = SQLOpen, .DataIOMethod = mIO, .Title = "Giảm giá công ty"}
                             mColKH.LoadByFlagType2(SyviVex.BLHDiscountComAgent.TypeFlagType.Com)

@@ -2,8 +2,8 @@ Imports System.Linq
 Imports BL05KhachHang1
 Imports Xunit
 
-' K1-K4: customers through BLKhachHang1/BLColKhachHang1 and their dialog frmKhachHang1, with the
-' lists the example's host part hands them (the kinds and the rate codes); I1: IxdaLio's UI language.
+' Customers through BLKhachHang1/BLColKhachHang1 and their dialog frmKhachHang1, with the
+' lists the example's host part hands them (the kinds and the rate codes); IxdaLio's UI language.
 Public Class CustomerTests
     Private mColLoai As BLData60.BLColIndex
     Private mColRate As BLData60.BLColIndex
@@ -175,7 +175,7 @@ Public Class CustomerTests
         Assert.Equal("admin", mAgent.NguoiDung.UserName)
     End Sub
 
-    ' I1: the UI language is read from HKCU\Software\ZennoLix\FOManagment\UILanguage (Mono's own
+    ' The UI language is read from HKCU\Software\ZennoLix\FOManagment\UILanguage (Mono's own
     ' registry); without the key it is Nothing.
     <Fact>
     Public Sub TheUILanguageComesFromTheRegistry()

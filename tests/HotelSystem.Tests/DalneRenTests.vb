@@ -1,7 +1,7 @@
 Imports Xunit
 Imports DalneRen
 
-' DalneRen (D1-D6): the audit-trail windows, the user and group permission editors, the server
+' DalneRen: the audit-trail windows, the user and group permission editors, the server
 ' clock and action-log records, the value-change log and the shifts, as the example opens them
 ' after the log in (admin), over the SQL Server stand-in.
 Public Class DalneRenTests
@@ -91,7 +91,7 @@ Public Class DalneRenTests
         Return l
     End Function
 
-    ' D1: the actions of a day, of one user and of one object (with and without dates, and of one
+    ' The actions of a day, of one user and of one object (with and without dates, and of one
     ' action) in the audit-trail window.
     <Fact>
     Public Sub TheAuditWindowShowsTheActionsOfADayAUserAndAnObject()
@@ -115,7 +115,7 @@ Public Class DalneRenTests
         Assert.Empty(WindowRows(BSHSubFunctions.ShowSpyTracerObjectID(nObj, Example.SQLOpen, IO, dHomQua, dHomQua)))
     End Sub
 
-    ' D2: rights given to a user are saved with their log row on OK, a right given twice is kept
+    ' Rights given to a user are saved with their log row on OK, a right given twice is kept
     ' once, a right taken is deleted at once.
     <Fact>
     Public Sub TheUserEditorGivesAndTakesRights()
@@ -151,7 +151,7 @@ Public Class DalneRenTests
         Assert.Equal(nLogged + 1, RightsLogged(mUser.ID))
     End Sub
 
-    ' D2: a user of no group picks one (frmInputData1Combo) and takes its rights.
+    ' A user of no group picks one (frmInputData1Combo) and takes its rights.
     <Fact>
     Public Sub AUserOfNoGroupTakesTheRightsOfTheGroupPicked()
         Dim mUser As PRINOVO.BSNguoiDung = NewUser()
@@ -187,7 +187,7 @@ Public Class DalneRenTests
         Assert.True(mLoaded.CheckRight(6, False))
     End Sub
 
-    ' D3: rights given to a group are saved with their log row on OK (one given twice is kept
+    ' Rights given to a group are saved with their log row on OK (one given twice is kept
     ' once); Remove all takes them out of the database.
     <Fact>
     Public Sub TheGroupEditorGivesRightsAndRemoveAllTakesThem()
@@ -229,7 +229,7 @@ Public Class DalneRenTests
         Return mObj.Rights.Count
     End Function
 
-    ' D4: the server clock, and on a closed connection the 1/1/1900 failure.
+    ' The server clock, and on a closed connection the 1/1/1900 failure.
     <Fact>
     Public Sub TheServerClockIsReadOnlyOnAnOpenConnection()
         Dim dServer As Date
@@ -240,7 +240,7 @@ Public Class DalneRenTests
         Assert.Equal(#1/1/1900#, dServer)
     End Sub
 
-    ' D4: an action-log record saved, loaded back, listed by its user, and the list deleted.
+    ' An action-log record saved, loaded back, listed by its user, and the list deleted.
     <Fact>
     Public Sub AnActionLogRecordIsSavedLoadedListedAndDeleted()
         Dim mUser As PRINOVO.BSNguoiDung = NewUser()
@@ -264,7 +264,7 @@ Public Class DalneRenTests
         Assert.Equal(0, mCol.Count)
     End Sub
 
-    ' D5: value changes entered (the user combo lists the users), saved with an Add log row,
+    ' Value changes entered (the user combo lists the users), saved with an Add log row,
     ' listed; one opened, changed and saved with an Edit log row.
     <Fact>
     Public Sub AValueChangeIsEnteredListedAndEdited()
@@ -316,7 +316,7 @@ Public Class DalneRenTests
         Assert.Equal(0, mGT.FlagType)
     End Sub
 
-    ' D5, D6: a date that is no date is refused and nothing is entered.
+    ' A date that is no date is refused and nothing is entered.
     <Fact>
     Public Sub AWrongDateIsRefused()
         Dim mGT As New BSColTheoDoiGiaTri
@@ -336,7 +336,7 @@ Public Class DalneRenTests
         Assert.Equal(0, mCa.Count)
     End Sub
 
-    ' D6: a shift opened (entered), found as the user's open shift and first login of the day,
+    ' A shift opened (entered), found as the user's open shift and first login of the day,
     ' closed in its dialog and saved; listed by date.
     <Fact>
     Public Sub AShiftIsOpenedAndClosed()
@@ -385,7 +385,7 @@ Public Class DalneRenTests
         Assert.NotNull(mDay.FindByID(nID))
     End Sub
 
-    ' D6: closing by night closes every open shift; one begun the day before is marked over night.
+    ' Closing by night closes every open shift; one begun the day before is marked over night.
     <Fact>
     Public Sub ClosingByNightClosesTheOpenShifts()
         Dim mUser As PRINOVO.BSNguoiDung = NewUser()

@@ -3,7 +3,7 @@ Imports System.Linq
 Imports BFOGuest05
 Imports Xunit
 
-' G1-G5: BFOGuest05's guests, their lists and search dialog, passports and the reservation guest,
+' BFOGuest05's guests, their lists and search dialog, passports and the reservation guest,
 ' set up as the example's host part sets them up.
 Public Class GuestTests
     Private ReadOnly mIO As BLData60.BNHEnumData.BNHDatabeseIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNHEntity
@@ -45,7 +45,7 @@ Public Class GuestTests
         Return Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ObjectID = @p0 AND TableID = 40 AND ActionID = @p1 AND Parent = 1", nID, nAction)
     End Function
 
-    ' G1: insert (action 1), load with the look-ups, update (action 4), delete.
+    ' Insert (action 1), load with the look-ups, update (action 4), delete.
     <Fact>
     Public Sub AGuestIsSavedWithItsActionLogLoadedAndDeleted()
         Dim g As BFOGuest = SavedGuest()
@@ -79,7 +79,7 @@ Public Class GuestTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE ID = @p0", g.ID)))
     End Sub
 
-    ' G1: the fields written one by one: group number, balance, IDFix, last name; the e-mail in Zip.
+    ' The fields written one by one: group number, balance, IDFix, last name; the e-mail in Zip.
     <Fact>
     Public Sub GroupBalanceIDFixAndLastNameAreWrittenAlone()
         Dim g As BFOGuest = SavedGuest()
@@ -112,7 +112,7 @@ Public Class GuestTests
         Return mCol
     End Function
 
-    ' G2: every list and search finds the guests saved and shows them; a list saves and deletes them.
+    ' Every list and search finds the guests saved and shows them; a list saves and deletes them.
     <Fact>
     Public Sub TheListsAndSearchesFindTheSavedGuests()
         Dim g As BFOGuest = SavedGuest()
@@ -162,7 +162,7 @@ Public Class GuestTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE Parent = @p0", g.ID)))
     End Sub
 
-    ' G3: the search dialog as the example opens it; OK returns the guest chosen.
+    ' The search dialog as the example opens it; OK returns the guest chosen.
     <Fact>
     Public Sub TheSearchDialogReturnsTheGuestChosen()
         Dim g As BFOGuest = SavedGuest()
@@ -176,7 +176,7 @@ Public Class GuestTests
         Assert.Equal("Việt Nam", mGuest.Country.Ten)
     End Sub
 
-    ' G3: searching with no box filled and OK with no guest chosen are refused; Cancel gives Nothing.
+    ' Searching with no box filled and OK with no guest chosen are refused; Cancel gives Nothing.
     <Fact>
     Public Sub TheSearchDialogRefusesOKWithoutAGuestAndCancelGivesNothing()
         Using d As New Dialogs(Dialogs.ClickLater("cmdSearch"), Dialogs.Close, Dialogs.ClickLater("cmdOK"), Dialogs.Close,
@@ -187,7 +187,7 @@ Public Class GuestTests
         End Using
     End Sub
 
-    ' G4: the scanned passport fields and the passport image record.
+    ' The scanned passport fields and the passport image record.
     <Fact>
     Public Sub APassportScanAndItsImageAreSavedAndReadBack()
         Dim g As BFOGuest = SavedGuest()
@@ -223,7 +223,7 @@ Public Class GuestTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DATA_FOGuestPassport WHERE ID = @p0", p.ID)))
     End Sub
 
-    ' G4: a scan without its birthday (an unset date) is refused and nothing is written.
+    ' A scan without its birthday (an unset date) is refused and nothing is written.
     <Fact>
     Public Sub APassportScanWithoutADateIsRefused()
         Dim g As BFOGuest = SavedGuest()
@@ -242,7 +242,7 @@ Public Class GuestTests
         Return r
     End Function
 
-    ' G5: a new reservation guest entered in its dialog and saved, then edited again.
+    ' A new reservation guest entered in its dialog and saved, then edited again.
     <Fact>
     Public Sub AReservationGuestIsEditedInItsDialogAndSaved()
         Dim r As BFOGuestReservation = NewReservationGuest()
@@ -276,7 +276,7 @@ Public Class GuestTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE ID = @p0", r.ID)))
     End Sub
 
-    ' G5: a number that is not one keeps the dialog open, and Cancel then ends it.
+    ' A number that is not one keeps the dialog open, and Cancel then ends it.
     <Fact>
     Public Sub ABadNumberKeepsTheReservationDialogOpen()
         Dim r As BFOGuestReservation = NewReservationGuest()

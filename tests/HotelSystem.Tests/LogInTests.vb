@@ -1,6 +1,6 @@
 Imports Xunit
 
-' P1: the example's log in, through PRINOVO.BSNguoiDung.LogIn and its dialog, over the SQL Server
+' The example's log in, through PRINOVO.BSNguoiDung.LogIn and its dialog, over the SQL Server
 ' stand-in; the administrator the database seeds is admin / admin.
 Public Class LogInTests
     <Fact>

@@ -1,7 +1,7 @@
 Imports Xunit
 Imports PRINOVO
 
-' PRINOVO P2-P8: the host's part as the example does it (collections and objects over
+' PRINOVO: the host's part as the example does it (collections and objects over
 ' Example.SQLOpen), the forms filled in as a user does through Dialogs. Every test makes its own
 ' users, groups and rights under new names.
 Public Class PRINOVOTests
@@ -75,7 +75,7 @@ Public Class PRINOVOTests
     ' The OK button of a message box that asks OK / Cancel.
     Private Shared ReadOnly ClickOK As Action(Of Form) = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
-    ' P2: a user created in the user manager (after a retyped password that differs is refused) is
+    ' A user created in the user manager (after a retyped password that differs is refused) is
     ' stored with its group and logs in; the list holds the hash that is stored.
     <Fact>
     Public Sub UserManagerCreatesAUserWhoLogsIn()
@@ -102,7 +102,7 @@ Public Class PRINOVOTests
         End Try
     End Sub
 
-    ' P2: a password reset in the list lets the new password in and refuses the old one.
+    ' A password reset in the list lets the new password in and refuses the old one.
     <Fact>
     Public Sub ResettingAPasswordInTheListRefusesTheOldOne()
         Assert.True(TestHost.OpenDatabase())
@@ -123,7 +123,7 @@ Public Class PRINOVOTests
         Assert.True(LogsIn(nd.UserName, "moi"))
     End Sub
 
-    ' P2: a copy is a new user with the original's group, its password boxes empty for the one
+    ' A copy is a new user with the original's group, its password boxes empty for the one
     ' typed; the original keeps its ID.
     <Fact>
     Public Sub CopyingAUserAddsAnotherAndKeepsTheOriginal()
@@ -152,7 +152,7 @@ Public Class PRINOVOTests
         Assert.True(LogsIn(sCopy, "ban"))
     End Sub
 
-    ' P2: the user window lists the user's own rights.
+    ' The user window lists the user's own rights.
     <Fact>
     Public Sub TheUserWindowListsTheUsersRights()
         Assert.True(TestHost.OpenDatabase())
@@ -182,7 +182,7 @@ Public Class PRINOVOTests
         Assert.Equal(sExpected.OrderBy(Function(x) x), sRights.OrderBy(Function(x) x))
     End Sub
 
-    ' P2: an edit in the list is saved; a user deleted there can no longer log in.
+    ' An edit in the list is saved; a user deleted there can no longer log in.
     <Fact>
     Public Sub EditingAndDeletingAUserInTheList()
         Assert.True(TestHost.OpenDatabase())
@@ -207,7 +207,7 @@ Public Class PRINOVOTests
         Assert.False(LogsIn(nd.UserName, "xoa"))
     End Sub
 
-    ' P3: users entered in a row are each saved, with the group picked in the filled combo
+    ' Users entered in a row are each saved, with the group picked in the filled combo
     ' (the second, with none picked, without a group).
     <Fact>
     Public Sub EnteringUsersInARowSavesEach()
@@ -226,7 +226,7 @@ Public Class PRINOVOTests
         Assert.True(LogsIn(sUser2, "p2"))
     End Sub
 
-    ' P4: a group created, edited and deleted in the group manager; its users go with it.
+    ' A group created, edited and deleted in the group manager; its users go with it.
     <Fact>
     Public Sub GroupManagerCreatesEditsAndDeletesAGroup()
         Assert.True(TestHost.OpenDatabase())
@@ -261,7 +261,7 @@ Public Class PRINOVOTests
         End Try
     End Sub
 
-    ' P4: groups entered in a row are each saved.
+    ' Groups entered in a row are each saved.
     <Fact>
     Public Sub EnteringGroupsInARowSavesEach()
         Assert.True(TestHost.OpenDatabase())
@@ -281,7 +281,7 @@ Public Class PRINOVOTests
         Next
     End Sub
 
-    ' P5: a wrong old password, a new one typed differently twice and an empty new one are
+    ' A wrong old password, a new one typed differently twice and an empty new one are
     ' refused; after the change the old password no longer logs in.
     <Fact>
     Public Sub ChangingThePasswordRefusesTheOldOne()
@@ -304,7 +304,7 @@ Public Class PRINOVOTests
         Assert.True(LogsIn(nd.UserName, "moi"))
     End Sub
 
-    ' P6: a right given to the user is allowed by the check, another is refused with a message.
+    ' A right given to the user is allowed by the check, another is refused with a message.
     <Fact>
     Public Sub ARightGivenToTheUserIsChecked()
         Assert.True(TestHost.OpenDatabase())
@@ -319,7 +319,7 @@ Public Class PRINOVOTests
         End Using
     End Sub
 
-    ' P7: a right entered from the catalogue's list is stored and listed; deleted there, it is gone.
+    ' A right entered from the catalogue's list is stored and listed; deleted there, it is gone.
     <Fact>
     Public Sub RightsCatalogueCreatesAndDeletesARight()
         Assert.True(TestHost.OpenDatabase())
@@ -354,7 +354,7 @@ Public Class PRINOVOTests
         End Try
     End Sub
 
-    ' P8: a login entered in the record dialog (a wrong date refused first) is listed by the
+    ' A login entered in the record dialog (a wrong date refused first) is listed by the
     ' access-time report with the user's group.
     <Fact>
     Public Sub AccessTimesEnteredAreListedInTheReport()
@@ -382,7 +382,7 @@ Public Class PRINOVOTests
         End Try
     End Sub
 
-    ' P8: the record dialog of a login lists the user's actions of that day and refuses a wrong date.
+    ' The record dialog of a login lists the user's actions of that day and refuses a wrong date.
     <Fact>
     Public Sub TheRecordDialogListsTheSessionsActions()
         Assert.True(TestHost.OpenDatabase())

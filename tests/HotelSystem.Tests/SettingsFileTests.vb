@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-' S2: SyviVex.BLHotelINI reads SOLVIZA05.INI from the program's folder and writes it back.
+' SyviVex.BLHotelINI reads SOLVIZA05.INI from the program's folder and writes it back.
 Public Class SettingsFileTests
     <Fact>
     Public Sub LoadsTheValuesAndSavesThemBack()

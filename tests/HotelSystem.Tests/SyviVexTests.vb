@@ -2,7 +2,7 @@ Imports System.Linq
 Imports SyviVex
 Imports Xunit
 
-' SyviVex (S1, S3-S6): system options, exchange rates, deduction accounts, per-guest and
+' SyviVex: system options, exchange rates, deduction accounts, per-guest and
 ' company/agent discounts, through their dialogs as the example opens them after the log in
 ' (admin), over the SQL Server stand-in.
 Public Class SyviVexTests
@@ -47,7 +47,7 @@ Public Class SyviVexTests
         Return mGC
     End Function
 
-    ' S1: an option found by its code, changed in its dialog, saved with its action-log row
+    ' An option found by its code, changed in its dialog, saved with its action-log row
     ' (table 49 DMUC_CHTuyChon, action 73 ChangeSystemOption) by the logged-in user.
     <Fact>
     Public Sub AnOptionChangedInItsDialogIsSavedAndLogged()
@@ -68,7 +68,7 @@ Public Class SyviVexTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 49 AND ActionID = 73 AND ObjectID = @p0 AND Parent = @p1", CInt(mNew.ID), Example.mUser.ID)))
     End Sub
 
-    ' S1: options entered in a row (input mode), each saved on OK.
+    ' Options entered in a row (input mode), each saved on OK.
     <Fact>
     Public Sub OptionsEnteredInARowAreSaved()
         Dim mCol As New BLColHotelOptions With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tùy chọn hệ thống"}
@@ -80,7 +80,7 @@ Public Class SyviVexTests
         Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM DMUC_CHTuyChon WHERE GiaTri LIKE @p0", sTag & "_")))
     End Sub
 
-    ' S3: two rates of a pair entered in a row; the latest (today's) is the pair's rate, its inverse
+    ' Two rates of a pair entered in a row; the latest (today's) is the pair's rate, its inverse
     ' the rate of the reverse pair; a pair with no rate gives none.
     <Fact>
     Public Sub TwoRatesEnteredGiveTheLatestRateOfThePair()
@@ -113,7 +113,7 @@ Public Class SyviVexTests
         Assert.Equal(2, mDays.Cast(Of BLTheoDoiTyGia).Where(Function(t) t.NguonGoc = sTag).Count)
     End Sub
 
-    ' S3: a date that is no date is refused in the edit dialog (the message is captioned with the
+    ' A date that is no date is refused in the edit dialog (the message is captioned with the
     ' record's Title); the rate stays as it was.
     <Fact>
     Public Sub AWrongDateIsRefused()
@@ -128,7 +128,7 @@ Public Class SyviVexTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM DATA_CHTheoDoiTyGia WHERE ID = @p0 AND NgayThang = @p1", mTG.ID, Today)))
     End Sub
 
-    ' S3: a rate with a fraction opened and saved keeps its fraction.
+    ' A rate with a fraction opened and saved keeps its fraction.
     <Fact>
     Public Sub AnEditedRateKeepsItsFraction()
         Dim mTG As BLTheoDoiTyGia = Rate(Today, 123.25)
@@ -141,7 +141,7 @@ Public Class SyviVexTests
         Assert.Equal(123.25, CDbl(Scalar("SELECT GiaTri FROM DATA_CHTheoDoiTyGia WHERE ID = @p0", mTG.ID)))
     End Sub
 
-    ' S4: a deduction account entered with its kind and user, stamped with the server's date, found
+    ' A deduction account entered with its kind and user, stamped with the server's date, found
     ' by its code.
     <Fact>
     Public Sub AnAccountEnteredIsFoundByItsCode()
@@ -161,7 +161,7 @@ Public Class SyviVexTests
         Assert.Equal(Today, mTK.TGTN.Date)
     End Sub
 
-    ' S5: a guest's discount entered for the guest and user picked, then listed with the guest's name.
+    ' A guest's discount entered for the guest and user picked, then listed with the guest's name.
     <Fact>
     Public Sub AGuestDiscountEnteredIsListed()
         Dim g As New BFOGuest05.BFOGuest With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .GuestName = "Ten" & sTag, .FistName = "Ho" & sTag}
@@ -186,7 +186,7 @@ Public Class SyviVexTests
         Assert.Equal("admin", CType(itm.Tag, BLHDiscountGuest).NguoiDung.UserName)
     End Sub
 
-    ' S6: a company's discount for stays of 3 to 7 nights, entered by the logged-in user, found for a
+    ' A company's discount for stays of 3 to 7 nights, entered by the logged-in user, found for a
     ' stay of 5 nights and not for 8, by the record look-up and by the posting look-ups.
     <Fact>
     Public Sub ACompanyDiscountIsFoundForAStayInItsRange()
@@ -222,7 +222,7 @@ Public Class SyviVexTests
         Assert.Equal(12.5, CDbl(Scalar("SELECT DiscountRoom FROM DATA_CHDiscountComAgent WHERE ID = @p0", mGC.ID)))
     End Sub
 
-    ' S6: the discount in force on a day is the latest set on or before it (the record and the list
+    ' The discount in force on a day is the latest set on or before it (the record and the list
     ' look-ups with an applied date).
     <Fact>
     Public Sub TheDiscountInForceOnADayIsTheLatestSetBeforeIt()

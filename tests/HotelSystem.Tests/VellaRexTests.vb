@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports SyviVex
 Imports Xunit
 
-' V1-V6: the program VellaRex, its frmMain created and shown as the program does, over the SQL Server
+' The program VellaRex, its frmMain created and shown as the program does, over the SQL Server
 ' stand-in (rooms 101-202 with locks are seeded) and the key-card encoder stand-in.
 Public Class VellaRexTests
     ' frmMain reads SOLVIZA05.INI from the program's folder while it loads: this build's file, or sIni.
@@ -123,7 +123,7 @@ Public Class VellaRexTests
             Assert.Equal(Today, mRow.DateIn)
             Assert.Equal(Today.AddDays(3), mRow.DateOut)
             Assert.True(mRow.CardNo > 0)
-            ' S7: the save is written to the action log as a key card made.
+            ' The save is written to the action log as a key card made.
             Dim cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ActionID = 173 AND ObjectID = @id", f.SQLOpen)
             cmd.Parameters.AddWithValue("@id", mRow.ID)
             Assert.Equal(1, CInt(cmd.ExecuteScalar()))
@@ -162,7 +162,7 @@ Public Class VellaRexTests
             Dim mKey As DATA_FOLogKeyCard_CLS = LastRow(f)
             Dim nKeyID As Integer = mKey.ID
 
-            ' V6: a click on the row fills the fields from it.
+            ' A click on the row fills the fields from it.
             SetKey(f, "", "", Today.AddDays(-5), Today.AddDays(-5))
             lv.Items(lv.Items.Count - 1).Selected = True
             GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
@@ -220,7 +220,7 @@ Public Class VellaRexTests
         End Using
     End Sub
 
-    ' V2: a request the front office left while the interface was closed is worked after Start.
+    ' A request the front office left while the interface was closed is worked after Start.
     <Fact>
     Public Sub ARequestLeftBeforeStartUpIsWorkedAfterStart()
         Assert.True(TestHost.OpenDatabase())
