@@ -184,9 +184,9 @@ Public Class Session
 
     ''' <summary>A MariaDB error (or any other) as a TDS error, so SqlClient raises SqlException.</summary>
     Private Sub Fail(w As TdsWriter, ex As Exception, doneToken As Byte)
-        Dim my = TryCast(ex, MySqlException)
+        Dim mariaEx = TryCast(ex, MySqlException)
         Console.Error.WriteLine("spid " & mvarSpid & ": " & ex.Message)
-        w.ErrorToken(If(my IsNot Nothing AndAlso my.Number > 0, my.Number, 50000), 16, ex.Message)
+        w.ErrorToken(If(mariaEx IsNot Nothing AndAlso mariaEx.Number > 0, mariaEx.Number, 50000), 16, ex.Message)
         w.Done(doneToken, TdsWriter.DONE_ERROR, 0, 0)
     End Sub
 #End Region
@@ -313,8 +313,8 @@ Public Class Session
         Using cmd As New MySqlCommand("", mvarDb)
             For i = 0 To procParams.Count - 1
                 Dim pname = procParams(i)(0)
-                Dim client = params.Find(Function(p) p.Name.TrimStart("@"c).Equals(pname, StringComparison.OrdinalIgnoreCase))
-                cmd.Parameters.AddWithValue("@p" & i, If(client Is Nothing, DBNull.Value, client.Value))
+                Dim sentParam = params.Find(Function(p) p.Name.TrimStart("@"c).Equals(pname, StringComparison.OrdinalIgnoreCase))
+                cmd.Parameters.AddWithValue("@p" & i, If(sentParam Is Nothing, DBNull.Value, sentParam.Value))
                 If procParams(i)(1) = "IN" Then
                     args.Add("@p" & i)
                 Else

@@ -63,7 +63,7 @@ Public Class TdsColumn
             Case DECIMALN, &H6C : Return New TdsColumn(DECIMALN, 17, scale)
             Case GUIDN : Return New TdsColumn(GUIDN, 16)
             Case NVARCHAR, &HEF : Return New TdsColumn(NVARCHAR, size)
-            Case &HA5, &HAD, &H22 : Return New TdsColumn(VARBINARY, MAX)
+            Case VARBINARY, &HAD, &H22 : Return New TdsColumn(VARBINARY, MAX)
             Case Else : Return New TdsColumn(NVARCHAR, MAX)
         End Select
     End Function
@@ -169,7 +169,7 @@ Public Class TdsReader
                 Dim m = Bytes(n - 1)
                 ReDim Preserve m(11)
                 Return New Decimal(BitConverter.ToInt32(m, 0), BitConverter.ToInt32(m, 4), BitConverter.ToInt32(m, 8), Not positive, col.Scale)
-            Case &HA5, &HA7, &HAD, &HAF, TdsColumn.NVARCHAR, &HEF
+            Case TdsColumn.VARBINARY, &HA7, &HAD, &HAF, TdsColumn.NVARCHAR, &HEF
                 col.Size = U16()
                 If t = &HA7 OrElse t = &HAF OrElse t = TdsColumn.NVARCHAR OrElse t = &HEF Then Pos += 5 ' collation
                 Dim b As Byte()
@@ -205,12 +205,12 @@ Public Class TdsReader
             Case &H3C, &H7A, &H6E ' money
                 If n = 4 Then Return I32() / 10000D
                 Dim hi As Long = I32()
-                Dim lo As Long = CUInt(BitConverter.ToUInt32(Bytes(4), 0))
+                Dim lo As Long = BitConverter.ToUInt32(Bytes(4), 0)
                 Return ((hi << 32) Or lo) / 10000D
             Case Else ' datetime, smalldatetime
                 If n = 4 Then Return New DateTime(1900, 1, 1).AddDays(U16()).AddMinutes(U16())
                 Dim days = I32()
-                Return New DateTime(1900, 1, 1).AddDays(days).AddTicks(CLng(CUInt(BitConverter.ToUInt32(Bytes(4), 0))) * TimeSpan.TicksPerSecond \ 300)
+                Return New DateTime(1900, 1, 1).AddDays(days).AddTicks(CLng(BitConverter.ToUInt32(Bytes(4), 0)) * TimeSpan.TicksPerSecond \ 300)
         End Select
     End Function
 
