@@ -12,7 +12,7 @@ Public Class frmMain
     ' The key-card encoder on the COM port of txtCOMPort, opened by CheckReader.
     Private mEncoder As New KeyEncoder.Encoder
     ' The ID of the next key-card log row to work: the first request still waiting at start-up, then each new row.
-    Private mMaxID As Integer
+    Private mNextID As Integer
 
 
     ''' <summary>
@@ -189,10 +189,10 @@ Public Class frmMain
         Timer1.Enabled = False
         Try
             nMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
-            Do While mMaxID < nMaxID
+            Do While mNextID < nMaxID
                 mObj = NewLog()
-                mObj.ID = mMaxID
-                mMaxID += 1
+                mObj.ID = mNextID
+                mNextID += 1
                 ' A missing ID leaves the room empty.
                 If mObj.Load() And mObj.SoPhong <> "" Then
                     Select Case mObj.Parent
@@ -270,7 +270,7 @@ Public Class frmMain
     ''' Handles the form's own Load, so it runs once, before the form is first shown.
     ''' </summary>
     Private Sub Interface_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim mObj As SyviVex.DATA_FOLogKeyCard_CLS, nWaiting As Integer
+        Dim mObj As SyviVex.DATA_FOLogKeyCard_CLS, nWaiting As Integer, nMaxID As Integer
         Try
             mHotelINI = New SyviVex.BLHotelINI
             mHotelINI.Load()
@@ -291,18 +291,18 @@ Public Class frmMain
             If Not OpenDatabase(mDatabaseName, mSeverName) Then Exit Sub
             mColAllPhongLock.DBWork = SQLOpen
             mColAllPhongLock.LoadAll()
-            ' The log so far; Timer1_Tick takes the rows from mMaxID on, the first request still waiting.
-            mMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
-            nWaiting = mMaxID
-            For nID As Integer = 1 To mMaxID - 1
+            ' The log so far; Timer1_Tick takes the rows from mNextID on, the first request still waiting.
+            nMaxID = SyviVex.DATA_FOLogKeyCard_CLS.GetMaxID(SQLOpen)
+            nWaiting = nMaxID
+            For nID As Integer = 1 To nMaxID - 1
                 mObj = NewLog()
                 mObj.ID = nID
                 If mObj.Load() And mObj.SoPhong <> "" Then
                     SyviVex.DATA_FOLogKeyCard_CLS.ShowToListView(mObj, lvList)
-                    If nWaiting = mMaxID And (mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKey Or mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKey) Then nWaiting = nID
+                    If nWaiting = nMaxID And (mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CreateKey Or mObj.Parent = SyviVex.DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKey) Then nWaiting = nID
                 End If
             Next
-            mMaxID = nWaiting
+            mNextID = nWaiting
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
