@@ -168,9 +168,9 @@ Public Class frmListviewBS
                             ndung.Save()
                             Dim mSymmcrypto As New BSSymmCrypto
                             ' The pair Save stored the hash with.
-                            Dim mSalt As String = "<MD5_ENCODE_KEY>"
-                            Dim mHashRounds As String = "<MD5_CODE_KEY>"
-                            ndung.Password = mSymmcrypto.EncryptingMd5(ndung.Password, mSalt, mHashRounds)
+                            Dim mEncodeKey As String = "<MD5_ENCODE_KEY>"
+                            Dim mCodeKey As String = "<MD5_CODE_KEY>"
+                            ndung.Password = mSymmcrypto.EncryptingMd5(ndung.Password, mEncodeKey, mCodeKey)
                             mColNguoiDung.Add(ndung)
                             ndung.ShowToListView(Me.lvListview)
                         End If

@@ -325,8 +325,8 @@ Friend Class frmPhanQuyenNhom
         Try
             ' Each listed right is deleted at once, as Remove does.
             For Each mSelect As ListViewItem In Me.lvQuyen.Items
-                Dim mUser As BSPhanQuyenNguoiDung = mSelect.Tag
-                mUser.Delete()
+                Dim mRight As BSPhanQuyenNguoiDung = mSelect.Tag
+                mRight.Delete()
             Next
             ' This single-line If also ends at Else, so the list is cleared and cmdOk is enabled
             ' in both modes, but group rights are emptied only when mvarIsNhom is set.
@@ -343,13 +343,13 @@ Friend Class frmPhanQuyenNhom
             If Me.lvQuyen.SelectedItems Is Nothing Then Exit Sub
             If Me.lvQuyen.SelectedItems.Count <= 0 Then Exit Sub
             Dim mSelect As ListViewItem
-            Dim mUser As BSPhanQuyenNguoiDung
+            Dim mRight As BSPhanQuyenNguoiDung
             For Each mSelect In Me.lvQuyen.SelectedItems
-                mUser = mSelect.Tag
-                ' The single-line If ends at Else, so mUser.Delete() on the next line runs for
+                mRight = mSelect.Tag
+                ' The single-line If ends at Else, so mRight.Delete() on the next line runs for
                 ' every selected item whether or not mvarIsNhom is set.
-                If mvarIsNhom Then mvarGroupCurrent.Rights.Remove(mUser) Else
-                mUser.Delete()
+                If mvarIsNhom Then mvarGroupCurrent.Rights.Remove(mRight) Else
+                mRight.Delete()
                 Me.lvQuyen.Items.Remove(mSelect)
                 Me.cmdOk.Enabled = True
             Next
