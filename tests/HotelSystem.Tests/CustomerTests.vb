@@ -76,17 +76,17 @@ Public Class CustomerTests
         mCol = NewCol()
         Assert.True(mCol.LoadByMa(sTag & "A2"))
         Assert.Equal(1, mCol.Count)
-        Assert.Equal(5, mCol(0).FlagType.ID)
+        Assert.Equal(CInt(IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECAgent), mCol(0).FlagType.ID)
 
         mCol = NewCol()
-        Assert.True(mCol.LoadByFlagType(6))
+        Assert.True(mCol.LoadByFlagType(IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECCompany))
         Assert.Contains(sTag & "C1", From k As BLKhachHang1 In mCol Select k.Ma)
         Assert.DoesNotContain(sTag & "A1", From k As BLKhachHang1 In mCol Select k.Ma)
     End Sub
 
     <Fact>
     Public Sub TheDialogEditsACustomerThatIsThenSavedAndDeleted()
-        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "E", 1)
+        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "E", IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECKhachHang)
         Assert.True(mKH.Save())
         Dim nID As Integer = mKH.ID
         Assert.NotEqual(0, nID)
@@ -116,7 +116,7 @@ Public Class CustomerTests
 
     <Fact>
     Public Sub ANumberFieldWithLettersIsRefusedAndAClearedOneSavesZero()
-        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "N", 1)
+        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "N", IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECKhachHang)
         Assert.True(mKH.Save())
         Using d As New Dialogs(Dialogs.Both(Dialogs.Type("txtTen", "Đổi tên"), Dialogs.Type("txtCapDo", "abc"), Dialogs.ClickLater("cmdOk")),
                                Dialogs.Close, Dialogs.Click("cmdCancel"))
@@ -142,7 +142,7 @@ Public Class CustomerTests
 
     <Fact>
     Public Sub TheDialogShowsTheCustomersRateCodesAndAddress()
-        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "R", 6)
+        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "R", IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECCompany)
         mKH.RateCode = 2
         mKH.RateCode2 = 1
         mKH.DiaChi.ID = 3
@@ -165,11 +165,11 @@ Public Class CustomerTests
 
     <Fact>
     Public Sub TheAgentListOfDiscountsCarriesKindAndUser()
-        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "G", 5)
+        Dim mKH As BLKhachHang1 = NewKhachHang(sTag & "G", IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECAgent)
         mKH.NguoiDung.ID = 1
         Assert.True(mKH.Save())
         Dim mCol As BLColKhachHang1 = NewCol()
-        Assert.True(mCol.LoadByFlagType2(5))
+        Assert.True(mCol.LoadByFlagType2(IxdaLio.ZENLETECDefineApps.TypePhanLoaiKhachHang.ZENLETECAgent))
         Dim mAgent As BLKhachHang1 = mCol.FindByID(mKH.ID)
         Assert.Equal("Đại lý", mAgent.FlagType.Ten)
         Assert.Equal("admin", mAgent.NguoiDung.UserName)

@@ -42,7 +42,7 @@ Public Class DalneRenTests
         mObj.DBWork = Example.SQLOpen
         mObj.Parent.ID = nUser
         mObj.ActionID = nAction
-        mObj.TableID = 43
+        mObj.TableID = LanbeRexEnumConst.SystemTableID.BS_DMUC_NguoiDung
         mObj.ObjectID = nObject
         Assert.True(BSHSubFunctions.GetServeDate(mObj.NgayThang, Example.SQLOpen))
         Assert.True(mObj.Save())
@@ -97,8 +97,8 @@ Public Class DalneRenTests
     Public Sub TheAuditWindowShowsTheActionsOfADayAUserAndAnObject()
         Dim mUser As PRINOVO.BSNguoiDung = NewUser()
         Dim nObj As Integer = New Random().Next(100000000, 2000000000)
-        Logged(mUser.ID, 50, nObj)
-        Logged(mUser.ID, 1, nObj + 1)
+        Logged(mUser.ID, LanbeRexEnumConst.SystemActionID.SetRights, nObj)
+        Logged(mUser.ID, LanbeRexEnumConst.SystemActionID.InsertData, nObj + 1)
         Dim dNgay As Date = Today
         Dim sSet As String = mUser.UserName & "/Set Right/" & nObj
         Dim sAdd As String = mUser.UserName & "/Insert Data/" & (nObj + 1)
@@ -109,7 +109,7 @@ Public Class DalneRenTests
         Assert.Equal(New String() {sSet, sAdd}, WindowRows(BSHSubFunctions.ShowSpyTracerAction(mUser, Example.SQLOpen, IO, dNgay, dNgay)).ToArray)
         Assert.Equal(New String() {sSet}, WindowRows(BSHSubFunctions.ShowSpyTracerObjectID(nObj, Example.SQLOpen, IO, dNgay, dNgay)).ToArray)
         Assert.Equal(New String() {sAdd}, WindowRows(BSHSubFunctions.ShowSpyTracerObjectID(nObj + 1, Example.SQLOpen, IO)).ToArray)
-        Assert.Contains(sSet, WindowRows(BSHSubFunctions.ShowSpyTracerAction(50, Example.SQLOpen, IO, dNgay, dNgay)))
+        Assert.Contains(sSet, WindowRows(BSHSubFunctions.ShowSpyTracerAction(LanbeRexEnumConst.SystemActionID.SetRights, Example.SQLOpen, IO, dNgay, dNgay)))
         ' Another day has none of them.
         Dim dHomQua As Date = dNgay.AddDays(-1)
         Assert.Empty(WindowRows(BSHSubFunctions.ShowSpyTracerObjectID(nObj, Example.SQLOpen, IO, dHomQua, dHomQua)))

@@ -42,7 +42,7 @@ Public Class GuestTests
     End Function
 
     Private Function ActionCount(ByVal nID As Integer, ByVal nAction As Integer) As Integer
-        Return Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ObjectID = @p0 AND TableID = 40 AND ActionID = @p1 AND Parent = 1", nID, nAction)
+        Return Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ObjectID = @p0 AND TableID = @p2 AND ActionID = @p1 AND Parent = 1", nID, nAction, PRINOVO.BS_TABLE_INDEX.ConstHoanGuest)
     End Function
 
     ' Insert (action 1), load with the look-ups, update (action 4), delete.
@@ -50,7 +50,7 @@ Public Class GuestTests
     Public Sub AGuestIsSavedWithItsActionLogLoadedAndDeleted()
         Dim g As BFOGuest = SavedGuest()
         Assert.True(g.ID > 0)
-        Assert.Equal(1, ActionCount(g.ID, 1))
+        Assert.Equal(1, ActionCount(g.ID, PRINOVO.BSDMUC_HanhDong.enmInsert))
 
         Dim h As BFOGuest = NewGuest()
         h.ID = g.ID
@@ -72,7 +72,7 @@ Public Class GuestTests
 
         h.City = "Huế"
         Assert.True(h.Save())
-        Assert.Equal(1, ActionCount(g.ID, 4))
+        Assert.Equal(1, ActionCount(g.ID, PRINOVO.BSDMUC_HanhDong.enmUpdate))
         Assert.Equal("Huế", Scalar("SELECT City FROM DATA_FOGuest WHERE ID = @p0", g.ID))
 
         Assert.True(h.Delete())

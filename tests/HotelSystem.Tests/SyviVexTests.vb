@@ -65,7 +65,7 @@ Public Class SyviVexTests
         Assert.True(mLoaded.Load())
         Assert.Equal("2", mLoaded.GiaTri)
         Assert.Equal("đổi " & sTag, mLoaded.GhiChu)
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 49 AND ActionID = 73 AND ObjectID = @p0 AND Parent = @p1", CInt(mNew.ID), Example.mUser.ID)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = @p2 AND ActionID = @p3 AND ObjectID = @p0 AND Parent = @p1", CInt(mNew.ID), Example.mUser.ID, DalneRen.LanbeRexEnumConst.SystemTableID.DMUC_CHTuyChon, DalneRen.LanbeRexEnumConst.SystemActionID.ChangeSystemOption)))
     End Sub
 
     ' Options entered in a row (input mode), each saved on OK.

@@ -124,7 +124,8 @@ Public Class VellaRexTests
             Assert.Equal(Today.AddDays(3), mRow.DateOut)
             Assert.True(mRow.CardNo > 0)
             ' The save is written to the action log as a key card made.
-            Dim cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ActionID = 173 AND ObjectID = @id", f.SQLOpen)
+            Dim cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ActionID = @action AND ObjectID = @id", f.SQLOpen)
+            cmd.Parameters.AddWithValue("@action", DalneRen.LanbeRexEnumConst.SystemActionID.CreateKeyCard)
             cmd.Parameters.AddWithValue("@id", mRow.ID)
             Assert.Equal(1, CInt(cmd.ExecuteScalar()))
 
