@@ -19,7 +19,7 @@ fi
 x() { if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a "$@"; fi; }
 case "${1:-test}" in
   test) x dotnet test HotelSystem.sln --no-build -nologo --blame-hang-timeout 2min ;;
-  example) x mono Example/bin/Debug/net48/Example.exe "${2:-login}" ;;
+  example) shift; x mono Example/bin/Debug/net48/Example.exe "${@:-login}" ;;
   vellarex) x mono VellaRex/bin/Debug/net48/VellaRex.exe ;;
   *) echo "usage: $0 [test | example JOB | vellarex]" >&2; exit 2 ;;
 esac
