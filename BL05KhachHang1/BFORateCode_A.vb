@@ -350,9 +350,8 @@ Public Class BFORateCode_A : Inherits BNHBaseDataClass
 #Region "Protected"
     Public Overloads Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
-        ' ID 0 returns True without touching the database. The procedure itself is passed Parrent,
-        ' not ID.
-        If mvarID = 0 Then Return True
+        ' Parrent 0 returns True without touching the database.
+        If mvarParrent = 0 Then Return True
         myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = Me.DBWork
@@ -373,7 +372,7 @@ Public Class BFORateCode_A : Inherits BNHBaseDataClass
     ''' </summary>
     Public Overloads Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParrent = 0 Then Return True
         myCommand = New OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = Me.ACCWork

@@ -692,7 +692,7 @@ Public Class BSTheoDoiGiaTri
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
 
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             myCommand = New SqlCommand
@@ -714,7 +714,7 @@ Public Class BSTheoDoiGiaTri
 
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             myCommand = New OleDbCommand

@@ -1213,9 +1213,8 @@ Public Class BSTheoDoiHanhDong
 
     Public Function DeleteByParent() As Boolean
         Dim dbCmd As New System.Data.SqlClient.SqlCommand
-        ' Returns True without a call when this record's own ID is 0, even though rows are deleted
-        ' by parent.
-        If mvarID = 0 Then Return True
+        ' Returns True without a call when the parent's ID is 0.
+        If mvarParent.ID = 0 Then Return True
         dbCmd = New System.Data.SqlClient.SqlCommand
         dbCmd.CommandText = TableName & "_Delete_ByParent"
         dbCmd.Connection = DBWork
@@ -1231,7 +1230,7 @@ Public Class BSTheoDoiHanhDong
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim dbCmd As New System.Data.OleDb.OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent.ID = 0 Then Return True
         dbCmd = New System.Data.OleDb.OleDbCommand
         dbCmd.CommandText = TableName & "_Delete_ByParent"
         dbCmd.Connection = ACCWork

@@ -547,9 +547,9 @@ Public Class BS_DATA_TraceShift
     End Function
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
-        ' The guard checks ID, but the procedure receives only Parent. Every row sharing this
-        ' Parent value is targeted, not just this record.
-        If mvarID = 0 Then
+        ' The procedure receives only Parent. Every row sharing this Parent value is targeted, not
+        ' just this record.
+        If mvarParent = 0 Then
             Return True
         Else
             myCommand = New SqlCommand
@@ -571,7 +571,7 @@ Public Class BS_DATA_TraceShift
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDb.OleDbCommand
         ' Same rule as the SQL Server overload. Parent is the only positional parameter passed.
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         Else
             myCommand = New OleDb.OleDbCommand

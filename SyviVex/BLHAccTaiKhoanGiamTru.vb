@@ -895,7 +895,7 @@ Public Class BLHAccTaiKhoanGiamTru
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
 
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = Me.DBWork
@@ -915,7 +915,7 @@ Public Class BLHAccTaiKhoanGiamTru
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDb.OleDbCommand
 
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New OleDb.OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = Me.ACCWork

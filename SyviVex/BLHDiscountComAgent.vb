@@ -884,12 +884,12 @@ Inherits BLData60.BNHBaseDataClass
 
     ''' <summary>
     ''' Deletes every row that shares this record's Parent through
-    ''' "&lt;TableName&gt;_Delete_ByParent". The guard tests mvarID, so an object with ID 0 deletes
-    ''' nothing and returns True whatever its Parent is. On failure it returns False.
+    ''' "&lt;TableName&gt;_Delete_ByParent". An object with Parent 0 deletes nothing and returns
+    ''' True. On failure it returns False.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim oSQLQuery As New SqlClient.SqlCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         Else
             oSQLQuery = New SqlClient.SqlCommand
@@ -910,11 +910,11 @@ Inherits BLData60.BNHBaseDataClass
     End Function
 
     ''' <summary>
-    ''' Access counterpart of DeleteByParent, with the same guard on mvarID.
+    ''' Access counterpart of DeleteByParent, with the same guard on mvarParent.
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim oSQLQuery As New OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         Else
             oSQLQuery = New OleDb.OleDbCommand

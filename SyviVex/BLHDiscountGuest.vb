@@ -856,13 +856,13 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
     End Function
 
     ''' <summary>
-    ''' Deletes every row that shares this record's Parent. It runs only when this record itself has
-    ''' an ID.
+    ''' Deletes every row that shares this record's Parent. It runs only when this record has a
+    ''' Parent.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
 
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New SqlCommand
         ' The procedure takes only the parent key, so the record's own ID is not sent.
         myCommand.CommandText = Me.TableName & "_Delete_ByParent"
@@ -881,7 +881,7 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
 
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New OleDbCommand
         myCommand.CommandText = Me.TableName & "_Delete_ByParent"
         myCommand.Connection = Me.ACCWork

@@ -692,12 +692,12 @@ Public Class BLHotelOptions
     End Function
 
     ''' <summary>
-    ''' Removes every row whose parent equals mvarParent through TableName_Delete_ByParent. When ID
-    ''' is 0, it returns True without calling the database.
+    ''' Removes every row whose parent equals mvarParent through TableName_Delete_ByParent. When
+    ''' mvarParent is 0, it returns True without calling the database.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim cmd As New System.Data.SqlClient.SqlCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         End If
         cmd = New SqlClient.SqlCommand
@@ -715,7 +715,7 @@ Public Class BLHotelOptions
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New System.Data.OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         End If
         cmd = New OleDb.OleDbCommand

@@ -450,10 +450,9 @@ Public Class DATA_FOLogKeyCard_CLS
     Public Function DeleteByParent() As Boolean
 #Region "overrides function Delete for Sql Server Data"
         Dim mycm As New System.Data.SqlClient.SqlCommand
-        ' The guard tests this record's own ID, but rows are removed by Parent. All rows
-        ' sharing mvarParent go, including other records' rows, and nothing runs while this
-        ' record is unsaved.
-        If mvarID = 0 Then
+        ' Rows are removed by Parent: all rows sharing mvarParent go, including other records'
+        ' rows. Nothing runs while mvarParent is 0.
+        If mvarParent = 0 Then
             Return True
         End If
         mycm = New System.Data.SqlClient.SqlCommand
@@ -474,7 +473,7 @@ Public Class DATA_FOLogKeyCard_CLS
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
 #Region "overrides function Delete for Ms Access data"
         Dim mycm As New System.Data.OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         End If
         mycm = New System.Data.OleDb.OleDbCommand
