@@ -306,13 +306,13 @@ Public Class BLHAccTaiKhoanGiamTru
     ''' </summary>
     Friend Function TakeObject() As Boolean
         Try
-            mvarParentOwners = IIf(txtParentOwners.Text.Trim <> "", CInt(txtParentOwners.Text.Trim), 0)
-            mvarFlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            mvarParentOwners = If(txtParentOwners.Text.Trim <> "", CInt(txtParentOwners.Text.Trim), 0)
+            mvarFlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
             mvarMa = txtMa.Text.Trim
             mvarTen = txtTen.Text.Trim
             mvarGhiChu = txtGhiChu.Text.Trim
-            mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-            mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarStatus = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             ' TGTN is not taken from the box: Save stamps it with the server's clock.
             Return True
         Catch ex As Exception

@@ -320,17 +320,17 @@ Public Class BLHDiscountGuest : Inherits BLData60.BNHBaseDataClass
             Else
                 mvarNgayThang = #1/1/1900#
             End If
-            mvarDiscountFB = IIf(txtDiscountFB.Text.Trim <> "", CDbl(txtDiscountFB.Text.Trim), 0)
-            mvarDiscountRoom = IIf(txtDiscountRoom.Text.Trim <> "", CDbl(txtDiscountRoom.Text.Trim), 0)
-            mvarDiscountMiniBar = IIf(txtDiscountMiniBar.Text.Trim <> "", CDbl(txtDiscountMiniBar.Text.Trim), 0)
-            mvarDiscountLaundry = IIf(txtDiscountLaundry.Text.Trim <> "", CDbl(txtDiscountLaundry.Text.Trim), 0)
-            mvarDiscountOtherSerices = IIf(txtDiscountOtherSerices.Text.Trim <> "", CDbl(txtDiscountOtherSerices.Text.Trim), 0)
-            mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarDiscountFB = If(txtDiscountFB.Text.Trim <> "", CDbl(txtDiscountFB.Text.Trim), 0)
+            mvarDiscountRoom = If(txtDiscountRoom.Text.Trim <> "", CDbl(txtDiscountRoom.Text.Trim), 0)
+            mvarDiscountMiniBar = If(txtDiscountMiniBar.Text.Trim <> "", CDbl(txtDiscountMiniBar.Text.Trim), 0)
+            mvarDiscountLaundry = If(txtDiscountLaundry.Text.Trim <> "", CDbl(txtDiscountLaundry.Text.Trim), 0)
+            mvarDiscountOtherSerices = If(txtDiscountOtherSerices.Text.Trim <> "", CDbl(txtDiscountOtherSerices.Text.Trim), 0)
+            mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             ' The entry time is always the local clock at the moment of taking, not the text in
             ' txtTGTN.
             mvarTGTN = Date.Now
-            mvarFlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-            mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarFlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            mvarStatus = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
             mvarGhiChu = txtGhiChu.Text.Trim
 
             Return True

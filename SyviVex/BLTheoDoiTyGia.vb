@@ -226,7 +226,7 @@ Public Class BLTheoDoiTyGia
                 mvarNgayThang = #1/1/1900#
             End If
 
-            mvarGiaTri = IIf(txtGiaTri.Text.Trim <> "", CDbl(txtGiaTri.Text.Trim), 0)
+            mvarGiaTri = If(txtGiaTri.Text.Trim <> "", CDbl(txtGiaTri.Text.Trim), 0)
             mvarNguonGoc = txtNguonGoc.Text.Trim
 
             Return True

@@ -329,15 +329,15 @@ ShowMsg:
                 End If
                 ' ComAgent and NguoiDung are not read here; the combo handler sets them when the
                 ' selection changes.
-                .DiscountFB = CDbl(IIf(txtDiscountFB.Text.Trim <> "", CDbl(txtDiscountFB.Text.Trim), 0))
-                .DiscountRoom = CDbl(IIf(txtDiscountRoom.Text.Trim <> "", CDbl(txtDiscountRoom.Text.Trim), 0))
-                .DiscountMiniBar = CDbl(IIf(txtDiscountMiniBar.Text.Trim <> "", CDbl(txtDiscountMiniBar.Text.Trim), 0))
-                .DiscountLaundry = CDbl(IIf(txtDiscountLaundry.Text.Trim <> "", CDbl(txtDiscountLaundry.Text.Trim), 0))
-                .DiscountOtherSerices = CDbl(IIf(txtDiscountOtherSerices.Text.Trim <> "", CDbl(txtDiscountOtherSerices.Text.Trim), 0))
-                .CapDo = CInt(IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
+                .DiscountFB = CDbl(If(txtDiscountFB.Text.Trim <> "", CDbl(txtDiscountFB.Text.Trim), 0))
+                .DiscountRoom = CDbl(If(txtDiscountRoom.Text.Trim <> "", CDbl(txtDiscountRoom.Text.Trim), 0))
+                .DiscountMiniBar = CDbl(If(txtDiscountMiniBar.Text.Trim <> "", CDbl(txtDiscountMiniBar.Text.Trim), 0))
+                .DiscountLaundry = CDbl(If(txtDiscountLaundry.Text.Trim <> "", CDbl(txtDiscountLaundry.Text.Trim), 0))
+                .DiscountOtherSerices = CDbl(If(txtDiscountOtherSerices.Text.Trim <> "", CDbl(txtDiscountOtherSerices.Text.Trim), 0))
+                .CapDo = CInt(If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
 				.GhiChu = txtGhiChu.Text.Trim
-				.DayFrom = CInt(IIf(txtDayFrom.Text.Trim <> "", CInt(txtDayFrom.Text.Trim), 0))
-				.DayTo = CInt(IIf(txtDayTo.Text.Trim <> "", CInt(txtDayTo.Text.Trim), 0))
+				.DayFrom = CInt(If(txtDayFrom.Text.Trim <> "", CInt(txtDayFrom.Text.Trim), 0))
+				.DayTo = CInt(If(txtDayTo.Text.Trim <> "", CInt(txtDayTo.Text.Trim), 0))
             End With
             TakeObject = True
         Catch ex As Exception
