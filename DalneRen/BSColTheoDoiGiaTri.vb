@@ -673,6 +673,7 @@ Public Class BSColTheoDoiGiaTri
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        ShowToListView = True
     End Function
     Public Overridable Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
         Try

@@ -526,6 +526,7 @@ Public Class BSColTheoDoiHanhDong
             mChild.ShowToListView(Lv)
             mChild = Nothing
         Next
+        ShowToListView = True
     End Function
 
     ''' <summary>

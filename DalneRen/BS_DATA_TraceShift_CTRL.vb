@@ -126,6 +126,7 @@ Public Class BS_DATA_TraceShift_CTRL
             mObj = Nothing
         Next
 
+        ShowToListView = True
     End Function
 
     Public Shared Function Show(ByRef mObj As BS_DATA_TraceShift, Optional ByRef frmCaption As String = "") As Boolean

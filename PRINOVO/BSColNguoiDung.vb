@@ -417,6 +417,7 @@ Public Class BSColNguoiDung
             frm.ShowCollectionToListview(True)
             frm.Show()
             frm = Nothing
+            UpdateData = True
         Catch exp As Exception
             MessageBox.Show(exp.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

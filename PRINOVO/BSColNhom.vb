@@ -430,6 +430,7 @@ Public Class BSColNhom
             frm.Show()
             ' Only the local reference is dropped; the modeless form stays open.
             frm = Nothing
+            UpdateData = True
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -534,6 +534,7 @@ Public Class BSColThoiGianTruyNhap
         For Each mObject As BSThoiGianTruyNhap In mCol.Values
             mObject.ShowToListView(Lv)
         Next
+        Return True
     End Function
 #End Region
 #Region "Connection to combobox control"
