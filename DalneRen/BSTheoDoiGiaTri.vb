@@ -340,7 +340,7 @@ Public Class BSTheoDoiGiaTri
             myCommand.CommandType = CommandType.StoredProcedure
 
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -366,7 +366,7 @@ Public Class BSTheoDoiGiaTri
             myCommand.CommandType = CommandType.StoredProcedure
 
             myReader = myCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True

@@ -224,8 +224,8 @@ Public Class BS_DATA_TraceShift
 #End Region
 #Region "Public"
     ''' <summary>
-    ''' Returns True whenever the procedure ran, even if no row matched the ID. The result of
-    ''' GetObject is not checked.
+    ''' Returns True whenever the procedure ran, even if no row matched the ID; False when GetObject
+    ''' fails.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim myCommand As New SqlCommand
@@ -239,7 +239,7 @@ Public Class BS_DATA_TraceShift
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader()
             '--Call the Private Function which is used to populate the object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -264,7 +264,7 @@ Public Class BS_DATA_TraceShift
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader()
             '--Call the Private Function which is used to populate the object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             LoadFirstLogin = True
@@ -287,7 +287,7 @@ Public Class BS_DATA_TraceShift
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader()
             '--Call the Private Function which is used to populate the object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             LoadByUserStatus = True
@@ -315,7 +315,7 @@ Public Class BS_DATA_TraceShift
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader()
             '--Call the Private Function which is used to populate the object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             LoadByUserStatus = True
@@ -337,7 +337,7 @@ Public Class BS_DATA_TraceShift
             Dim myReader As OleDb.OleDbDataReader
             myReader = myCommand.ExecuteReader()
             '--Call the Private Function which is used to populate the object
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True

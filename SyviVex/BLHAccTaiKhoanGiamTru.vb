@@ -415,7 +415,7 @@ Public Class BLHAccTaiKhoanGiamTru
 
             myCommand.CommandType = CommandType.StoredProcedure
             myDataReader = myCommand.ExecuteReader
-            GetObject(myDataReader)
+            If Not GetObject(myDataReader) Then Return False
             myDataReader = Nothing
             myCommand = Nothing
 
@@ -440,7 +440,7 @@ Public Class BLHAccTaiKhoanGiamTru
 
             myCommand.CommandType = CommandType.StoredProcedure
             myDataReader = myCommand.ExecuteReader
-            GetObject(myDataReader, True)
+            If Not GetObject(myDataReader, True) Then Return False
             myDataReader = Nothing
             myCommand = Nothing
             Load = True
@@ -467,7 +467,7 @@ Public Class BLHAccTaiKhoanGiamTru
 
             myCommand.CommandType = CommandType.StoredProcedure
             myDataReader = myCommand.ExecuteReader
-            GetObject(myDataReader)
+            If Not GetObject(myDataReader) Then Return False
             myCommand = Nothing
 
             LoadByMa = True
@@ -492,7 +492,7 @@ Public Class BLHAccTaiKhoanGiamTru
 
             myCommand.CommandType = CommandType.StoredProcedure
             myDataReader = myCommand.ExecuteReader
-            GetObject(myDataReader, True)
+            If Not GetObject(myDataReader, True) Then Return False
             myCommand = Nothing
 
             LoadByMa = True

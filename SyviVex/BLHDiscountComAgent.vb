@@ -386,7 +386,7 @@ Inherits BLData60.BNHBaseDataClass
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
 
-            GetObject(myCommand.ExecuteReader())
+            If Not GetObject(myCommand.ExecuteReader()) Then Return False
             myCommand = Nothing
             Load = True
         Catch ex As Exception
@@ -414,7 +414,7 @@ Inherits BLData60.BNHBaseDataClass
             myCommand.Parameters.AddWithValue("@mvarDayTo", dDayTo)
             myCommand.CommandType = CommandType.StoredProcedure
 
-            GetObject(myCommand.ExecuteReader())
+            If Not GetObject(myCommand.ExecuteReader()) Then Return False
             myCommand = Nothing
             LoadByComAgentAndDay = True
         Catch ex As Exception
@@ -441,7 +441,7 @@ Inherits BLData60.BNHBaseDataClass
             myCommand.Parameters.AddWithValue("@mvarDay", dDay)
             myCommand.CommandType = CommandType.StoredProcedure
 
-            GetObject(myCommand.ExecuteReader())
+            If Not GetObject(myCommand.ExecuteReader()) Then Return False
             myCommand = Nothing
             LoadByComAgentAndDayTrongKhoang = True
         Catch ex As Exception
@@ -467,7 +467,7 @@ Inherits BLData60.BNHBaseDataClass
             myCommand.Parameters.AddWithValue("@mvarNgayApDung", dDateAplied)
             myCommand.CommandType = CommandType.StoredProcedure
 
-            GetObject(myCommand.ExecuteReader())
+            If Not GetObject(myCommand.ExecuteReader()) Then Return False
             myCommand = Nothing
             LoadByComAgentAndDayTrongKhoang = True
 
