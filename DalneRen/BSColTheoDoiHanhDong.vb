@@ -393,13 +393,12 @@ Public Class BSColTheoDoiHanhDong
     End Property
 
     ''' <summary>
-    ''' nPos is passed to SortedList as a key, not as a position. It matches the n-th entry only
-    ''' while the keys are the 0-based counts from Add(mObj).
+    ''' The entry at position nPos, 0-based, in key order.
     ''' </summary>
     Default Public Overloads ReadOnly Property Item(ByVal nPos As Integer) As BSTheoDoiHanhDong
         Get
             Try
-                Item = mCol.Item(nPos)
+                Item = mCol.GetByIndex(nPos)
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
