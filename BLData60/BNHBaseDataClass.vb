@@ -118,6 +118,16 @@ Public MustInherit Class BNHBaseDataClass
         cmd.Parameters.Add(p)
         Return p
     End Function
+
+    ''' <summary>
+    ''' The first key from nKey on that mCol does not hold yet, for the collections keyed by count.
+    ''' </summary>
+    Protected Shared Function FreeKey(ByVal mCol As SortedList, ByVal nKey As Integer) As Integer
+        Do While mCol.ContainsKey(nKey)
+            nKey += 1
+        Loop
+        Return nKey
+    End Function
 End Class
 
 ''' <summary>

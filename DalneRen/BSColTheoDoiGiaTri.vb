@@ -78,11 +78,7 @@ Public Class BSColTheoDoiGiaTri
     ''' </summary>
     Public Sub Add(ByRef mObj As BSTheoDoiGiaTri, ByRef ColCount As Integer)
         Try
-            Dim nKey As Integer = ColCount
-            Do While mCol.ContainsKey(nKey)
-                nKey += 1
-            Loop
-            mCol.Add(nKey, mObj)
+            mCol.Add(FreeKey(mCol, ColCount), mObj)
         Catch bug As Exception
 
             System.Windows.Forms.MessageBox.Show(bug.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -51,11 +51,7 @@ Public Class BSColTheoDoiHanhDong
         Try
             ' The key starts at the current count, so keys run 0, 1, 2, and so on. After a Remove,
             ' the next count can equal a key still present, so the next unused number is taken.
-            Dim nKey As Integer = mCol.Count
-            While mCol.ContainsKey(nKey)
-                nKey += 1
-            End While
-            mCol.Add(nKey, mObj)
+            mCol.Add(FreeKey(mCol, mCol.Count), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try

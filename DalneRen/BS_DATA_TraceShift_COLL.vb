@@ -43,11 +43,7 @@ Public Class BS_DATA_TraceShift_COLL
         Try
             ' The key is ColCount, or the next larger integer not already in use, so successive
             ' adds to an empty list with ColCount 0 get keys 0, 1, 2.
-            Dim nKey As Integer = ColCount
-            Do While mCol.ContainsKey(nKey)
-                nKey += 1
-            Loop
-            mCol.Add(nKey, mObj)
+            mCol.Add(FreeKey(mCol, ColCount), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -59,11 +59,7 @@ Public Class BLHColDiscountGuest
         Try
             ' The key is the count before adding, so loading 3 rows into an empty collection gives
             ' keys 0, 1, 2. If that key is already taken, the next free number is used instead.
-            Dim nKey As Integer = mCol.Count
-            While mCol.ContainsKey(nKey)
-                nKey += 1
-            End While
-            mCol.Add(nKey, mObj)
+            mCol.Add(FreeKey(mCol, mCol.Count), mObj)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
