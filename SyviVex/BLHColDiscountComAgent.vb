@@ -641,8 +641,8 @@ Public Class BLHColDiscountComAgent
                 drAdd.Tag = "BNH_ADDNEW"
             End If
 
-            For Each mObj As BLHColDiscountComAgent In Me
-                mObj.ShowToXceedGrid(grid, False)
+            For Each mObj As BLHDiscountComAgent In Me
+                mObj.ShowToXceedGrid(grid)
 
             Next
 

@@ -637,7 +637,7 @@ Public Class BLHColDiscountGuest
                 dr.Tag = "ZENLETEC_ADDNEW"
             End If
 
-            For Each mObj As BLHColDiscountGuest In Me
+            For Each mObj As BLHDiscountGuest In Me
                 mObj.ShowToXceedGrid(grid)
             Next
             Return True
