@@ -4,7 +4,7 @@ Imports VB = Microsoft.VisualBasic
 Imports System.io
 ''' <summary>
 ''' Settings loaded from SOLVIZA05.INI. Each file-backed property reads its value from mCol by an
-''' upper-case key on every Get, so the private field only holds the last value read.
+''' upper-case key on every Get and writes it there on Set, so Save keeps what was set.
 ''' </summary>
 Public Class BLHotelINI
     Private mvarPathApp As String = "" 'local copy
@@ -95,6 +95,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarSERVER_LINK_DB = Value
+            mCol.Item("SERVER_LINK_DB") = Value
         End Set
     End Property
 
@@ -105,6 +106,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarSERVER_LINK = Value
+            mCol.Item("SERVER_LINK") = Value
         End Set
     End Property
 
@@ -115,6 +117,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPKM_PORT = Value
+            mCol.Item("PKM_PORT") = Value
         End Set
     End Property
 
@@ -125,6 +128,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarAUTO_SETTLED = Value
+            mCol.Item("AUTO_SETTLED") = Value
         End Set
     End Property
 
@@ -135,6 +139,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarMAY_IN_NHIET = Value
+            mCol.Item("MAY_IN_NHIET") = Value
         End Set
     End Property
 
@@ -145,6 +150,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPOS_INTERFACE = Value
+            mCol.Item("POS_INTERFACE") = Value
         End Set
     End Property
 
@@ -155,6 +161,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_CAPTAINORDER_MINS = Value
+            mCol.Item("PRINTER_CAPTAINORDER_MINS") = Value
         End Set
     End Property
 
@@ -165,6 +172,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarTINH_DISCOUNT_SAU_THUE = Value
+            mCol.Item("TINH_DISCOUNT_SAU_THUE") = Value
         End Set
     End Property
 
@@ -175,6 +183,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarKHONG_NHAP_VOUCHER_NO = Value
+            mCol.Item("KHONG_NHAP_VOUCHER_NO") = Value
         End Set
     End Property
 
@@ -185,6 +194,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_REPORTS = Value
+            mCol.Item("PRINTER_REPORTS") = Value
         End Set
     End Property
 
@@ -195,6 +205,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_CAPTAINORDER_WHAT = Value
+            mCol.Item("PRINTER_CAPTAINORDER_WHAT") = Value
         End Set
     End Property
 
@@ -205,6 +216,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_CAPTAINORDER_BAR = Value
+            mCol.Item("PRINTER_CAPTAINORDER_BAR") = Value
         End Set
     End Property
 
@@ -215,6 +227,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_CAPTAINORDER_KITCHEN = Value
+            mCol.Item("PRINTER_CAPTAINORDER_KITCHEN") = Value
         End Set
     End Property
 
@@ -225,6 +238,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPRINTER_INVOICE = Value
+            mCol.Item("PRINTER_INVOICE") = Value
         End Set
     End Property
 
@@ -235,6 +249,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_VAT = Value
+            mCol.Item("ACCOUNT_CODE_VAT") = Value
         End Set
     End Property
 
@@ -245,6 +260,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_TTDB = Value
+            mCol.Item("ACCOUNT_CODE_TTDB") = Value
         End Set
     End Property
 
@@ -255,6 +271,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_SC = Value
+            mCol.Item("ACCOUNT_CODE_SC") = Value
         End Set
     End Property
 
@@ -265,6 +282,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarKHONG_TINH_VAT = Value
+            mCol.Item("KHONG_TINH_VAT") = Value
         End Set
     End Property
 
@@ -275,6 +293,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarKHONG_TINH_SC = Value
+            mCol.Item("KHONG_TINH_SC") = Value
         End Set
     End Property
 
@@ -285,6 +304,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarCURRENCY_CODE = Value
+            mCol.Item("CURRENCY_CODE") = Value
         End Set
     End Property
 
@@ -295,6 +315,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_FOOD = Value
+            mCol.Item("ACCOUNT_CODE_FOOD") = Value
         End Set
     End Property
     Public Property ACCOUNT_CODE_BEV() As String
@@ -304,6 +325,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_BEV = Value
+            mCol.Item("ACCOUNT_CODE_BEV") = Value
         End Set
     End Property
     Public Property ACCOUNT_CODE_OTHER() As String
@@ -313,6 +335,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE_OTHER = Value
+            mCol.Item("ACCOUNT_CODE_OTHER") = Value
         End Set
     End Property
     Public Property ACCOUNT_CODE() As String
@@ -322,6 +345,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarACCOUNT_CODE = Value
+            mCol.Item("ACCOUNT_CODE") = Value
         End Set
     End Property
 
@@ -343,6 +367,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarOUTLET_CODE = Value
+            mCol.Item("OUTLET_CODE") = Value
         End Set
     End Property
     Public Property PA18_CODE() As String
@@ -352,6 +377,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_CODE = Value
+            mCol.Item("PA18_CODE") = Value
         End Set
     End Property
 
@@ -362,6 +388,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_UID = Value
+            mCol.Item("PA18_UID") = Value
         End Set
     End Property
 
@@ -372,6 +399,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_TABLE_DATABASE_4 = Value
+            mCol.Item("PA18_TABLE_DATABASE_4") = Value
         End Set
     End Property
 
@@ -382,6 +410,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_TABLE_DATABASE_3 = Value
+            mCol.Item("PA18_TABLE_DATABASE_3") = Value
         End Set
     End Property
 
@@ -392,6 +421,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_TABLE_DATABASE_2 = Value
+            mCol.Item("PA18_TABLE_DATABASE_2") = Value
         End Set
     End Property
 
@@ -402,6 +432,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_TABLE_DATABASE = Value
+            mCol.Item("PA18_TABLE_DATABASE") = Value
         End Set
     End Property
 
@@ -412,6 +443,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_PATH_DATABASE = Value
+            mCol.Item("PA18_PATH_DATABASE") = Value
         End Set
     End Property
 
@@ -422,6 +454,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_TEN_KHACHSAN = Value
+            mCol.Item("PA18_TEN_KHACHSAN") = Value
         End Set
     End Property
 
@@ -432,6 +465,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_DIACHI_KHACHSAN = Value
+            mCol.Item("PA18_DIACHI_KHACHSAN") = Value
         End Set
     End Property
 
@@ -442,6 +476,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPA18_MA_KS = Value
+            mCol.Item("PA18_MA_KS") = Value
         End Set
     End Property
 
@@ -452,6 +487,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_BO_PHAN = Value
+            mCol.Item("ISS_MA_BO_PHAN") = Value
         End Set
     End Property
 
@@ -462,6 +498,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_DATABASE_NAME = Value
+            mCol.Item("ISS_DATABASE_NAME") = Value
         End Set
     End Property
 
@@ -472,6 +509,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_ISS5 = Value
+            mCol.Item("ISS_MA_ISS5") = Value
         End Set
     End Property
 
@@ -482,6 +520,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_ISS4 = Value
+            mCol.Item("ISS_MA_ISS4") = Value
         End Set
     End Property
 
@@ -492,6 +531,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_ISS3 = Value
+            mCol.Item("ISS_MA_ISS3") = Value
         End Set
     End Property
 
@@ -502,6 +542,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_ISS2 = Value
+            mCol.Item("ISS_MA_ISS2") = Value
         End Set
     End Property
 
@@ -512,6 +553,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_ISS1 = Value
+            mCol.Item("ISS_MA_ISS1") = Value
         End Set
     End Property
 
@@ -522,6 +564,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_KHOAN_MUC = Value
+            mCol.Item("ISS_MA_KHOAN_MUC") = Value
         End Set
     End Property
 
@@ -532,6 +575,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_VU_VIEC = Value
+            mCol.Item("ISS_MA_VU_VIEC") = Value
         End Set
     End Property
 
@@ -542,6 +586,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_TIEN_TE = Value
+            mCol.Item("ISS_MA_TIEN_TE") = Value
         End Set
     End Property
 
@@ -552,6 +597,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_OUTLET = Value
+            mCol.Item("ISS_MA_OUTLET") = Value
         End Set
     End Property
 
@@ -562,6 +608,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_LOCATION = Value
+            mCol.Item("ISS_MA_LOCATION") = Value
         End Set
     End Property
 
@@ -572,6 +619,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_TKVT_CO = Value
+            mCol.Item("ISS_MA_TKVT_CO") = Value
         End Set
     End Property
 
@@ -582,6 +630,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_TKVT_NO = Value
+            mCol.Item("ISS_MA_TKVT_NO") = Value
         End Set
     End Property
 
@@ -592,6 +641,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_DVCS = Value
+            mCol.Item("ISS_MA_DVCS") = Value
         End Set
     End Property
 
@@ -602,6 +652,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarISS_MA_KHO = Value
+            mCol.Item("ISS_MA_KHO") = Value
         End Set
     End Property
 
@@ -615,6 +666,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPrintPreview = Value
+            mCol.Item("PRINTPREVIEW") = Value
         End Set
     End Property
 
@@ -626,6 +678,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarMiniBar = Value
+            mCol.Item("MINIBAR") = Value
         End Set
     End Property
 
@@ -638,6 +691,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant = Value
+            mCol.Item("RESTAURANT") = Value
         End Set
     End Property
 
@@ -648,6 +702,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant1 = Value
+            mCol.Item("RESTAURANT1") = Value
         End Set
     End Property
 
@@ -658,6 +713,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant2 = Value
+            mCol.Item("RESTAURANT2") = Value
         End Set
     End Property
 
@@ -668,6 +724,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant3 = Value
+            mCol.Item("RESTAURANT3") = Value
         End Set
     End Property
 
@@ -678,6 +735,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant4 = Value
+            mCol.Item("RESTAURANT4") = Value
         End Set
     End Property
 
@@ -688,6 +746,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant5 = Value
+            mCol.Item("RESTAURANT5") = Value
         End Set
     End Property
 
@@ -698,6 +757,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant6 = Value
+            mCol.Item("RESTAURANT6") = Value
         End Set
     End Property
 
@@ -708,6 +768,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarRestaurant7 = Value
+            mCol.Item("RESTAURANT7") = Value
         End Set
     End Property
 
@@ -722,6 +783,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarDEF_UserName = Value
+            mCol.Item("DEF_USERNAME") = Value
         End Set
     End Property
 
@@ -736,6 +798,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarDEF_PassWord = Value
+            mCol.Item("DEF_PASSWORD") = Value
         End Set
     End Property
 
@@ -761,6 +824,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarPathBMP = Value
+            mCol.Item("PATHBMP") = Value
         End Set
     End Property
     Public Property ServerName() As String
@@ -774,6 +838,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarServerName = Value
+            mCol.Item("SERVER_NAME") = Value
         End Set
     End Property
     Public Property PathReports() As String
@@ -794,6 +859,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mVarPathReports = Value
+            mCol.Item("PATH_REPORTS") = Value
         End Set
     End Property
     Public Property DatabaseName() As String
@@ -807,6 +873,7 @@ Public Class BLHotelINI
         End Get
         Set(ByVal Value As String)
             mvarDatabaseName = Value
+            mCol.Item("DATABASE_NAME") = Value
         End Set
     End Property
 

@@ -17,10 +17,11 @@ Public Class SettingsFileTests
             Assert.Equal("hotel", ini.DEF_UserName)
             Assert.Null(ini.DEF_PassWord)
 
-            ' Save writes back what Load read, in key order, trimmed; "A=B=C" is dropped.
+            ' Save writes back what Load read and what was set, in key order, trimmed; "A=B=C" is dropped.
+            ini.DatabaseName = "HotelSystem2"
             File.Delete(sFile)
             Assert.True(ini.Save())
-            Assert.Equal("DATABASE_NAME=HotelSystem|DEF_USERNAME=hotel|SERVER_NAME=SRV01|", _
+            Assert.Equal("DATABASE_NAME=HotelSystem2|DEF_USERNAME=hotel|SERVER_NAME=SRV01|", _
                          File.ReadAllText(sFile).Replace(vbCrLf, "|").Replace(vbLf, "|"))
         Finally
             If sOld Is Nothing Then File.Delete(sFile) Else File.WriteAllText(sFile, sOld)
