@@ -354,7 +354,7 @@ Public Class ZENLETECDefineApps
         ZENLETECWalkIn = 4
         ZENLETECAgent = 5
         ZENLETECCompany = 6
-        ZENLETECOther = 6
+        ZENLETECOther = 7
     End Enum
     Public Enum TypePhanLoaiHangHoaDichVu
         ZENLETECHangHoaMiniBar = 1
