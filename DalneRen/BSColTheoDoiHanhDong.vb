@@ -420,11 +420,10 @@ Public Class BSColTheoDoiHanhDong
     End Function
 
     ''' <summary>
-    ''' Removes by ID. This finds only entries added with the ID-keyed Add; entries keyed by count
-    ''' are left in place.
+    ''' Removes the entry that holds this object, whatever key it was added with.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BSTheoDoiHanhDong)
-        mCol.Remove(mObj.ID)
+        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
 
     Public Sub Remove(ByRef Key As Object)

@@ -44,7 +44,7 @@ Public Class BLColTheoDoiTyGia
 
     Public Sub Add(ByRef mObj As BLTheoDoiTyGia, ByRef KeyID As Boolean)
         Try
-            ' Keyed by the record's ID, which is the key that Remove(mObj) looks up.
+            ' Keyed by the record's ID.
             mCol.Add(mObj.ID, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -346,9 +346,9 @@ Public Class BLColTheoDoiTyGia
     End Function
 
     Public Sub Remove(ByRef mObj As BLTheoDoiTyGia)
-        ' Removes by ID, so it matches only records added with their ID as key. SortedList ignores
-        ' a key it does not hold.
-        mCol.Remove(mObj.ID)
+        ' Removes the entry that holds this object, whatever key it was added with. If it is
+        ' missing, nothing is removed.
+        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
 
     Public Sub Remove(ByRef Key As Object)

@@ -73,8 +73,7 @@ Public Class BLHColDiscountGuest
     End Sub
     Public Sub Add(ByRef mObj As BLHDiscountGuest, ByRef KeyID As Boolean)
         Try
-            ' KeyID is only used to pick this overload; its value is ignored. Remove(mObj) looks
-            ' entries up by this ID key.
+            ' KeyID is only used to pick this overload; its value is ignored.
             mCol.Add(mObj.ID, mObj)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -488,9 +487,9 @@ Public Class BLHColDiscountGuest
 
     ' Removes an instance from the collection
     Public Sub Remove(ByRef mObj As BLHDiscountGuest)
-        ' Removes by ID, so it only finds entries added with Add(mObj, True). If the key is
-        ' missing, SortedList does nothing.
-        mCol.Remove(mObj.ID)
+        ' Removes the entry that holds this object, whatever key it was added with. If it is
+        ' missing, nothing is removed.
+        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
 
     ' Removes an instance from the collection based on an index key
