@@ -533,8 +533,9 @@ Public Class BSNguoiDung
         End If
         Dim strPWD As String
         strPWD = mvarPassword
+        If mvarID = 0 Then strPWD = symm.EncryptingMd5(mvarPassword, "<MD5_ENCODE_KEY>", "<MD5_CODE_KEY>")
         SQL.Parameters.AddWithValue("@mvarUserName", strUser)
-        SQL.Parameters.AddWithValue("@mvarPassword", mvarPassword)
+        SQL.Parameters.AddWithValue("@mvarPassword", strPWD)
         SQL.Parameters.AddWithValue("@mvarDescription", strDescription)
         SQL.Parameters.AddWithValue("@mvarNhom", mvarNhom.ID)
         SQL.Parameters.AddWithValue("@mvarCapDo", mvarCapDo)
@@ -935,8 +936,8 @@ Public Class BSNguoiDung
         Try
             Dim symm As New BSSymmCrypto
             symm.Provider = BSSymmCrypto.SymmProvEnum.DES
-            Dim strUser As String
-            strUser = symm.Encrypting(UserName, "<DES_KEY>")
+            Dim strUser As String = UserName
+            If mvarIsCrytoUserName Then strUser = symm.Encrypting(UserName, "<DES_KEY>")
 
             strSQL = "SELECT UserName FROM " & TableName & " WHERE UserName=@UserName"
             SQL.CommandText = strSQL

@@ -76,7 +76,7 @@ Public Class PRINOVOTests
     Private Shared ReadOnly ClickOK As Action(Of Form) = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
     ' A user created in the user manager (after a retyped password that differs is refused) is
-    ' stored with its group and logs in; the list holds the hash that is stored.
+    ' stored with its group, is found by its name and logs in; the list holds the hash that is stored.
     <Fact>
     Public Sub UserManagerCreatesAUserWhoLogsIn()
         Assert.True(TestHost.OpenDatabase())
@@ -97,6 +97,7 @@ Public Class PRINOVOTests
             Assert.Equal(1, Loaded(sUser).Nhom.ID)
             Assert.Equal(Loaded(sUser).Password, nd.Password)
             Assert.True(LogsIn(sUser, "mk1"))
+            Assert.True(nd.CheckUserName(sUser))
         Finally
             frm.Close()
         End Try
