@@ -740,6 +740,7 @@ Public Class BLHAccTaiKhoanGiamTru
             Else
 
                 myItem = CType(Lv, ListViewItem)
+                myList = myItem.ListView
 
             End If
 
@@ -795,6 +796,7 @@ Public Class BLHAccTaiKhoanGiamTru
             Else
 
                 myItem = CType(Lv, ListViewItem)
+                myList = myItem.ListView
 
             End If
 

@@ -142,7 +142,7 @@ Public Class SyviVexTests
     End Sub
 
     ' A deduction account entered with its kind and user, stamped with the server's date, found
-    ' by its code.
+    ' by its code and shown into a row of a list.
     <Fact>
     Public Sub AnAccountEnteredIsFoundByItsCode()
         Dim mCol As New BLHColAccTaiKhoanGiamTru With {.DBWork = Example.SQLOpen, .DataIOMethod = IO, .Title = "Tài khoản giảm trừ"}
@@ -159,6 +159,19 @@ Public Class SyviVexTests
         Assert.Equal(BLHAccTaiKhoanGiamTru.TypeFlagType.FoodBeverage, mTK.FlagType)
         Assert.Equal("admin", mTK.NguoiDung.UserName)
         Assert.Equal(Today, mTK.TGTN.Date)
+
+        ' Shown into a row of a two-column list, by the row and by its position, with no error.
+        Dim lv As New ListView
+        lv.Columns.Add("")
+        lv.Columns.Add("")
+        Dim itm As ListViewItem = lv.Items.Add("")
+        itm.SubItems.Add("")
+        Using d As New Dialogs(Dialogs.Close)
+            Assert.True(mTK.ShowToListView(itm))
+            Assert.True(mTK.ShowToListView(itm, 0))
+            Assert.Empty(d.Seen)
+        End Using
+        Assert.Equal(New String() {sTag, "Giảm trừ " & sTag}, New String() {itm.Text, itm.SubItems(1).Text})
     End Sub
 
     ' A guest's discount entered for the guest and user picked, then listed with the guest's name.
@@ -184,6 +197,12 @@ Public Class SyviVexTests
         Dim itm As ListViewItem = lv.Items.Cast(Of ListViewItem).Single(Function(x) CType(x.Tag, BLHDiscountGuest).Guest.ID = g.ID)
         Assert.Equal(New String() {g.FullName, "15", "10"}, New String() {itm.Text, itm.SubItems(1).Text, itm.SubItems(2).Text})
         Assert.Equal("admin", CType(itm.Tag, BLHDiscountGuest).NguoiDung.UserName)
+
+        ' Taken out of the loaded list, that discount alone is gone from it.
+        Dim nCount As Integer = mList.Count
+        mList.Remove(CType(itm.Tag, BLHDiscountGuest))
+        Assert.Equal(nCount - 1, mList.Count)
+        Assert.DoesNotContain(itm.Tag, mList.Cast(Of Object))
     End Sub
 
     ' A company's discount for stays of 3 to 7 nights, entered by the logged-in user, found for a
