@@ -242,6 +242,7 @@ Public Class BSThoiGianTruyNhap
     '==========================================================================
     Public Overrides Function Load() As Boolean
         Dim mCommand As New SqlCommand
+        Dim mReader As SqlClient.SqlDataReader
         Try
             Dim strStoredName As String
             strStoredName = TableName & "_Load"
@@ -250,7 +251,6 @@ Public Class BSThoiGianTruyNhap
             mCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mCommand.CommandType = CommandType.StoredProcedure
 
-            Dim mReader As SqlClient.SqlDataReader
             mReader = mCommand.ExecuteReader()
 
             ' Columns are read by position: 0 ID, 1 Parent, 2 user ID, 3 login, 4 logout. The
@@ -276,11 +276,13 @@ Public Class BSThoiGianTruyNhap
             Return True
         Catch ex As Exception
             Load = False
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Overrides Function Load(ByRef IsAccess As Boolean) As Boolean
         Dim mCommand As New OleDbCommand
+        Dim mReader As OleDbDataReader
         Try
             Dim strStoredName As String
             strStoredName = TableName & "_Load"
@@ -289,7 +291,6 @@ Public Class BSThoiGianTruyNhap
             mCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mCommand.CommandType = CommandType.StoredProcedure
 
-            Dim mReader As OleDbDataReader
             mReader = mCommand.ExecuteReader()
 
             ' Same column order as the SQL Server load.
@@ -310,6 +311,7 @@ Public Class BSThoiGianTruyNhap
             Return True
         Catch ex As Exception
             Load = False
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
