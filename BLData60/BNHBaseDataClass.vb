@@ -128,6 +128,14 @@ Public MustInherit Class BNHBaseDataClass
         Loop
         Return nKey
     End Function
+
+    ''' <summary>
+    ''' Takes out of mCol the entry that holds mObj, whatever key it was added with; nothing if none does.
+    ''' </summary>
+    Protected Shared Sub RemoveValue(ByVal mCol As SortedList, ByVal mObj As Object)
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
+    End Sub
 End Class
 
 ''' <summary>

@@ -423,7 +423,7 @@ Public Class BSColTheoDoiHanhDong
     ''' Removes the entry that holds this object, whatever key it was added with.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BSTheoDoiHanhDong)
-        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        RemoveValue(mCol, mObj)
     End Sub
 
     Public Sub Remove(ByRef Key As Object)

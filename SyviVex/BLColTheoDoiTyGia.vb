@@ -346,9 +346,7 @@ Public Class BLColTheoDoiTyGia
     End Function
 
     Public Sub Remove(ByRef mObj As BLTheoDoiTyGia)
-        ' Removes the entry that holds this object, whatever key it was added with. If it is
-        ' missing, nothing is removed.
-        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        RemoveValue(mCol, mObj)
     End Sub
 
     Public Sub Remove(ByRef Key As Object)

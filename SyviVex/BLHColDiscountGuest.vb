@@ -487,9 +487,7 @@ Public Class BLHColDiscountGuest
 
     ' Removes an instance from the collection
     Public Sub Remove(ByRef mObj As BLHDiscountGuest)
-        ' Removes the entry that holds this object, whatever key it was added with. If it is
-        ' missing, nothing is removed.
-        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        RemoveValue(mCol, mObj)
     End Sub
 
     ' Removes an instance from the collection based on an index key
